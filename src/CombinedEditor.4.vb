@@ -12,42 +12,6 @@ Imports System.Reflection
 Partial Public Class CombinedEditor
     Inherits MainStepsForm
 
-    Dim Parameter As System.Windows.Forms.Label
-    Dim InputValue As System.Windows.Forms.TextBox
-    Dim InputNumberValue As numberTextBox.numberTextBox
-    Dim SourceTextBox As System.Windows.Forms.TextBox
-    Dim ToolTip As System.Windows.Forms.ToolTip
-
-    Dim CurrentTBdata(,,) As String
-    Dim REDIM_CurrentTBdataFlag As Boolean
-
-    Dim lbSelectionsIndex As Integer
-    Dim lbDataSelectionsIndex As Integer
-    Dim NumberOfDataRows As Integer
-
-
-    Dim MinValue As numberTextBox.numberTextBox
-    Dim MaxValue As numberTextBox.numberTextBox
-
-    Public ParametersPlusRefsCount As Integer
-    Dim TextboxAccessibleName() As String
-    Dim CurrentChemBufferData(,,) As String
-    Dim CurrentDegrBufferData(,,) As String
-
-    Public fullPathFileName As String
-
-    Private TextboxTop() As Integer
-    Dim SheetNameSoil As String
-
-    Friend WithEvents TitleLVLB As System.Windows.Forms.Label
-    Friend WithEvents LBselections As System.Windows.Forms.ListBox
-    Friend WithEvents ParameterLabelSoil As System.Windows.Forms.Label
-    Friend WithEvents UnitsLabelSoil As System.Windows.Forms.Label
-    Friend WithEvents DefaultLabelSoil As System.Windows.Forms.Label
-    Friend WithEvents SourceLabelSoil As System.Windows.Forms.Label
-    Friend WithEvents MaxLabelSoil As System.Windows.Forms.Label
-    Friend WithEvents MinLabelSoil As System.Windows.Forms.Label
-    Friend WithEvents PanelBase As System.Windows.Forms.Panel
 
 
     Private Function buildDynamicTextboxesSoil(ByVal sheetName As String,

@@ -254,14 +254,14 @@ Partial Public Class CombinedEditor
 
                                     ' Any value accepted by IsNumericCommaPeriod passes without
                                     ' further checks.
-                                    If ModuleGlobalFuncs.IsNumericCommaPeriod(editedTextBoxData) Then      'allow comma period
+                                    If ModuleNF.IsNumericCommaPeriod(editedTextBoxData) Then      'allow comma period
                                         GoTo CycleLoopE0
                                     Else
 
 
                                         ' Apart from numbers, only NA, ND and "-" are accepted, in
                                         ' any case and after trimming.
-                                        If Not ModuleGlobalFuncs.IsNumericCommaPeriod(editedTextBoxData) And Not editedTextBoxData.ToUpper = "NA" And _
+                                        If Not ModuleNF.IsNumericCommaPeriod(editedTextBoxData) And Not editedTextBoxData.ToUpper = "NA" And _
                                            Not editedTextBoxData.ToUpper = "ND" And Not editedTextBoxData.ToUpper = "-" Then
 
                                             MsgBox("The Chemical '" & rowName & "' has invalid data" & Chr(10) & _
@@ -291,11 +291,11 @@ CycleLoopE0:
                                         Exit Function
                                     End If
 
-                                    If ModuleGlobalFuncs.IsNumericCommaPeriod(editedTextBoxData) Then      'allow comma period
+                                    If ModuleNF.IsNumericCommaPeriod(editedTextBoxData) Then      'allow comma period
                                         GoTo CycleLoopE1
                                     Else
 
-                                        If Not ModuleGlobalFuncs.IsNumericCommaPeriod(editedTextBoxData) And Not editedTextBoxData.ToUpper = "NA" And _
+                                        If Not ModuleNF.IsNumericCommaPeriod(editedTextBoxData) And Not editedTextBoxData.ToUpper = "NA" And _
                                           Not editedTextBoxData.ToUpper = "ND" And Not editedTextBoxData.ToUpper = "-" Then
 
                                             MsgBox("The Receptor '" & rowName & "' has invalid data" & Chr(10) & _

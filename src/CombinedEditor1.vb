@@ -93,15 +93,6 @@ Partial Public Class CombinedEditor : Inherits MainStepsForm
 
     'Listview variables and constants
     Dim LV As LVstruct
-    ''' <summary>
-    ''' This is a value type. Assigning an LVstruct copies both indices, but the copy still refers
-    ''' to the same ListView through x.
-    ''' </summary>
-    Structure LVstruct
-        Dim x As ListView
-        Dim Subitem_ColIndex As Integer
-        Dim DataRowsIndex As Integer
-    End Structure
 
     'variables needed to manage dynamic textboxes used to edit project tab parameters and ref values
     Dim ValuesPlusOptionalsColCount As Integer

@@ -38,6 +38,7 @@ Partial Public Class MainSteps
         Public EXLwkbs As Workbooks
         Public EXLwkb As Workbook
         Public EXLsheet As Worksheet
+        Public activeSheet As Integer
     End Structure
 
     ''' <summary>

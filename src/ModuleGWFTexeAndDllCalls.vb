@@ -96,7 +96,7 @@ Module ModuleGWFTexeAndDllCalls
 
             'If executable    returns code Err = 183 (eof error during Open statement in GFWT.dll), so switch to use of executables instead.
             If GWFTfortranCode <> "QuickWin" Then
-                ReadRegistryKey(DLLorEXEfirst, "RISC5", "DLLorEXEfirst", "Value") ' if value set to DLLfirst, then fix
+                ReadRegistryKey(MainSteps.DLLorEXEfirst, "RISC5", "DLLorEXEfirst", "Value") ' if value set to DLLfirst, then fix
                 ' The run path follows DLLorEXEfirstTemp, not the registry value read above. With
                 ' this assignment the executable is tried first on every run.
                 DLLorEXEfirstTemp = "EXEfirst"

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.IO
-Imports System.String
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports VB = Microsoft.VisualBasic
 
@@ -173,7 +172,7 @@ Partial Module ModuleGlobalFuncs
             ReDim PD.FandTunits(lastRow)
             ReDim PD.FandTgroupFirstRowIndex(PD.GroupsStep3aTotalNumber - 1)
             ReDim PD.FandTgroupLastRowIndex(PD.GroupsStep3aTotalNumber - 1)
-            Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+            Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             PD.ValidVariableNamesCount = 0 ' Counter for the total number of static, variable names for all groups
             Dim jj As Integer = 0 ' Very top part of sheet is the main menu
             ' Rows are read from 1 to lastRow; row 0 is never read.
@@ -222,7 +221,7 @@ Partial Module ModuleGlobalFuncs
             GlobalCatchMessage("", "ModuleGlobalFuncs", "getFandTDefnsData", ex.Message)
         Finally
             ' This restores the cursor on every path, including errors.
-            Cursor.Current = System.Windows.Forms.Cursors.Default
+            Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         End Try
 
     End Function

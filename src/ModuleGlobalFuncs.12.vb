@@ -32,7 +32,7 @@ Partial Module ModuleGlobalFuncs
             ' Set first so that every early Exit Function returns False.
             ReadFromDB_SoilParameters = False
 
-            AllFtUsedRange = sEXL_FT_DB.EXLapp.UsedRange
+            AllFtUsedRange = sEXL_FT_DB.EXLsheet.UsedRange
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
             'Show progress Form

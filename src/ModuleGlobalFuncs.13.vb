@@ -13,7 +13,7 @@ Partial Module ModuleGlobalFuncs
             Dim i As Integer, packet_index As Integer, pValue As String, key As String, isValid As Boolean
             Dim WorkBookName = "F&T DB"
             Dim offset As Integer, dataColsCount As Integer, packet_number As Integer, currRow As Integer, currCol As Integer
-            Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+            Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             frm_progress.Show()
             With DB
                 ' In a Label, "&&" shows as a single "&".

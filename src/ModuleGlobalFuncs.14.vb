@@ -2,7 +2,6 @@
 
 Imports System
 Imports System.Web
-Imports System.String
 Imports System.Math
 Imports Microsoft.Office.Interop.Excel
 
@@ -76,7 +75,7 @@ Partial Module ModuleGlobalFuncs
 
             ' Cells on a used range are relative to its top-left cell, so the layout rows and
             ' columns below match sheet coordinates only when the used range starts at A1.
-            rngx = sEXLreceptor.EXLapp.UsedRange
+            rngx = sEXLreceptor.EXLsheet.UsedRange
             span.Show()
             span.LabelSheetName.Text = "  Loading data from sheet   '" & sheetName & "'"
             ' Update repaints the label right away, because the loops below keep the UI thread
@@ -92,61 +91,61 @@ Partial Module ModuleGlobalFuncs
             '           Variable flags and names
             '           Data packets
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_row = DB.Sheet_title_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_row = DB.Sheet_title_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_col = DB.Sheet_title_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_col = DB.Sheet_title_last_col               ' one more than names must appear
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_row = PDNS.DB.Sheet_title_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_row = PDNS.DB.Sheet_title_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_col = PDNS.DB.Sheet_title_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_col = PDNS.DB.Sheet_title_last_col               ' one more than names must appear
 
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_label_row = DB.Sheet_parameters_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_row = DB.Sheet_parameters_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_row = DB.Sheet_parameters_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col = DB.Sheet_parameters_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col = DB.Sheet_parameters_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col_Alpha = DB.Sheet_parameters_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col_Alpha = DB.Sheet_parameters_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_label_row = PDNS.DB.Sheet_parameters_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_row = PDNS.DB.Sheet_parameters_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_row = PDNS.DB.Sheet_parameters_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col = PDNS.DB.Sheet_parameters_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col = PDNS.DB.Sheet_parameters_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col_Alpha = PDNS.DB.Sheet_parameters_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col_Alpha = PDNS.DB.Sheet_parameters_last_col_Alpha
 
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_label_row = DB.Sheet_keys_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_row = DB.Sheet_keys_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_row = DB.Sheet_keys_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col = DB.Sheet_keys_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col = DB.Sheet_keys_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col_Alpha = DB.Sheet_keys_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col_Alpha = DB.Sheet_keys_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_label_row = PDNS.DB.Sheet_keys_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_row = PDNS.DB.Sheet_keys_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_row = PDNS.DB.Sheet_keys_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col = PDNS.DB.Sheet_keys_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col = PDNS.DB.Sheet_keys_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col_Alpha = PDNS.DB.Sheet_keys_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col_Alpha = PDNS.DB.Sheet_keys_last_col_Alpha
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_row = DB.Sheet_units_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_row = DB.Sheet_units_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_col = DB.Sheet_units_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_col = DB.Sheet_units_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_row = PDNS.DB.Sheet_units_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_row = PDNS.DB.Sheet_units_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_col = PDNS.DB.Sheet_units_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_col = PDNS.DB.Sheet_units_last_col
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_label_row = DB.Sheet_data_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_row = DB.Sheet_data_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_row = DB.Sheet_data_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col = DB.Sheet_data_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col = DB.Sheet_data_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col_Alpha = DB.Sheet_data_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col_Alpha = DB.Sheet_data_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_label_row = PDNS.DB.Sheet_data_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_row = PDNS.DB.Sheet_data_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_row = PDNS.DB.Sheet_data_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col = PDNS.DB.Sheet_data_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col = PDNS.DB.Sheet_data_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col_Alpha = PDNS.DB.Sheet_data_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col_Alpha = PDNS.DB.Sheet_data_last_col_Alpha
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_label_row = DB.Sheet_footnotes_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_row = DB.Sheet_footnotes_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_row = DB.Sheet_footnotes_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col = DB.Sheet_footnotes_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col = DB.Sheet_footnotes_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col_Alpha = DB.Sheet_footnotes_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col_Alpha = DB.Sheet_footnotes_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_label_row = PDNS.DB.Sheet_footnotes_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_row = PDNS.DB.Sheet_footnotes_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_row = PDNS.DB.Sheet_footnotes_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col = PDNS.DB.Sheet_footnotes_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col = PDNS.DB.Sheet_footnotes_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col_Alpha = PDNS.DB.Sheet_footnotes_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col_Alpha = PDNS.DB.Sheet_footnotes_last_col_Alpha
 
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_label_row = DB.Sheet_variables_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_row = DB.Sheet_variables_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_row = DB.Sheet_variables_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col = DB.Sheet_variables_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col = DB.Sheet_variables_last_col               ' one more than names must appear
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_label_row = PDNS.DB.Sheet_variables_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_row = PDNS.DB.Sheet_variables_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_row = PDNS.DB.Sheet_variables_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col = PDNS.DB.Sheet_variables_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col = PDNS.DB.Sheet_variables_last_col               ' one more than names must appear
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_database = DB.Sheet_title_database
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_database = PDNS.DB.Sheet_title_database
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col_Alpha = DB.Sheet_variables_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col_Alpha = DB.Sheet_variables_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col_Alpha = PDNS.DB.Sheet_variables_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col_Alpha = PDNS.DB.Sheet_variables_last_col_Alpha
 
             ' This is reset so the count below does not add onto an earlier load into the same
             ' slot. The per-packet arrays get this many slots, and c_package_variable_str indexes
@@ -442,7 +441,7 @@ Partial Module ModuleGlobalFuncs
                 Next rf
             End If
 
-            Cursor.Current = Cursors.Default
+            Windows.Forms.Cursor.Current = Cursors.Default
             result = True
 
         Catch ex As Exception

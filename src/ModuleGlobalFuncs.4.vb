@@ -107,7 +107,7 @@ Partial Module ModuleGlobalFuncs
             End With
 
             If SelectFlag Then
-                tEXL.EXLsheet.Sheets(SheetName).select()
+                tEXL.EXLapp.Sheets(SheetName).select()
             End If
 
             GetSheet = True

@@ -3,7 +3,6 @@ Imports Microsoft.Office.Interop.Excel
 Imports System.Console
 Imports System.Math
 Imports System.IO
-Imports System.String
 Imports System.Diagnostics.EventLog
 Imports System.Configuration.Install
 Imports System.Windows.Forms

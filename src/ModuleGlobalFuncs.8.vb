@@ -39,7 +39,7 @@ Partial Module ModuleGlobalFuncs
 
                 Exit Try
             End If
-            Cursor.Current = Cursors.WaitCursor
+            Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
             PDNS.DB.Sheet_title_database = ""
             For j = PDNS.DB.Sheet_title_first_col To PDNS.DB.Sheet_title_last_col
@@ -220,7 +220,7 @@ Partial Module ModuleGlobalFuncs
                     PDNS.DB.Sheet_footnotes(DBrow) = Trim(tEXLeco.EXLsheet.Cells(DBrow + PDNS.DB.Sheet_footnotes_first_row, PDNS.DB.Sheet_footnotes_first_col).Value)
                 Next DBrow
             End If
-            Cursor.Current = Cursors.Default
+            Windows.Forms.Cursor.Current = Cursors.Default
             ReadFromDB_EcoParameters = True
 
         Catch ex As Exception

@@ -67,7 +67,7 @@ Public Class Step3DC
 
                 ' Cancel or closing the dialog leaves the result False and skips the second
                 ' checkmark refresh.
-                If DirectInputForm.ShowDialog() <> DialogResult.OK Then Exit Function
+                If DirectInputForm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Function
 
                 SetDCcheckmarks()        '4/16/13
 
@@ -86,7 +86,7 @@ Public Class Step3DC
             ' followed by the units in parentheses, such as "Title (units)".
             DirectInputForm_MC.DCconcentrationTitle.Text = DCtitle(DCindex0to1) & " (" & DCunits(DCindex0to1) & ")"
 
-            If DirectInputForm_MC.ShowDialog() <> DialogResult.OK Then Exit Function
+            If DirectInputForm_MC.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Function
 
             SetDCcheckmarks()
 

@@ -51,7 +51,7 @@ Public Class Step3dGWFT
 
             ' ModelNames must have at least one entry. Otherwise the exception is reported by the
             ' Catch.
-            If PD.ModelNames.Item(0).ToUpper = "Dissolved".ToUpper Then
+            If PD.ModelNames(0).ToUpper = "Dissolved".ToUpper Then
                 PulseTime.Visible = True
                 PulseTimeLabel.Visible = True
             Else
@@ -196,7 +196,7 @@ Public Class Step3dGWFT
             End If
             ' Pulse time is checked and stored only for the Dissolved model, matching its
             ' visibility set in OnLoad.
-            If PD.ModelNames.Item(0).ToUpper = "Dissolved".ToUpper Then
+            If PD.ModelNames(0).ToUpper = "Dissolved".ToUpper Then
                 If myIsNumeric(fromNtb_toProgNum(PulseTime.Text)) Then
                     If Val(fromNtb_toProgNum(PulseTime.Text)) <= 0 Or Val(fromNtb_toProgNum(PulseTime.Text)) > Val(fromNtb_toProgNum(SimulationTime.Text)) Then
                         MsgBox("Time step must be greater than 0 and <= Simulation time in years")
