@@ -427,7 +427,7 @@ Partial Public Class CombinedEditor
 
                     Select Case (ControlFlag)
 
-                        Case DataFlag.BufferPRJforDisplayEdit
+                        Case DataFlagPRJ.GetDataFromCurrentBufferData
 
                             If column <= NumberChemsUBound Then  ' for chems
                                 ' The name prefix chooses the buffer slot: "Data" is slot 0, a
@@ -448,7 +448,7 @@ Partial Public Class CombinedEditor
 
                             End If
 
-                        Case DataFlag.WriteToPRJ
+                        Case DataFlagPRJ.MoveDataToCurrentBufferData
 
                             ' These data are in fact being moved to the CurrentChemBufferData, the same buffer that the Display Edit uses.
 
@@ -471,11 +471,11 @@ Partial Public Class CombinedEditor
 
                             End If
 
-                        Case DataFlag.RestoreData
-                            MsgBox("Should not be able to get to module 'CombinedEditor', Function  'MoveDataPRJ', location ControlFlag = 'DataFlag.RestoreData'  at this time.  Code not tested")
+                        Case DataFlagPRJ.RestoreData
+                            MsgBox("Should not be able to get to module 'CombinedEditor', Function  'MoveDataPRJ', location ControlFlag = 'DataFlagPRJ.RestoreData'  at this time.  Code not tested")
                             Exit Function
 
-                        Case DataFlag.RestoreOriginalData
+                        Case DataFlagPRJ.RestoreFromEXCELData
 
                             If column <= NumberChemsUBound Then  ' for chems
                                 If Mid(TextboxName, 1, 4) = "Data" Then  ' Data '
@@ -504,10 +504,10 @@ Partial Public Class CombinedEditor
 
                             End If
 
-                        ' CopyRefsOnly performs no action in this method.
-                        Case DataFlag.CopyRefsOnly
+                        ' GetDataFromTextBoxes performs no action in this method.
+                        Case DataFlagPRJ.GetDataFromTextBoxes
 
-                        Case DataFlag.VerifyData
+                        Case DataFlagPRJ.VerifyTextboxIsValidData
 
                             ' Only number boxes are checked. Blank, numeric, NA, ND and "-" are
                             ' accepted, with case ignored. An entry with both comma and period is
@@ -545,8 +545,8 @@ Partial Public Class CombinedEditor
                             End If
 
 
-                        Case DataFlag.VerifyTextboxValueMatchesPRJ
-                            MsgBox("Should not be able to get to module 'CombinedEditor', Function  'MoveDataPRJ', location ControlFlag = 'DataFlag.VerifyTextboxValueMatchesPRJ'  at this time.  Code not tested")
+                        Case DataFlagPRJ.VerifyTextboxValueMatchesPRJ
+                            MsgBox("Should not be able to get to module 'CombinedEditor', Function  'MoveDataPRJ', location ControlFlag = 'DataFlagPRJ.VerifyTextboxValueMatchesPRJ'  at this time.  Code not tested")
 
                             If AccessNamePoint.GetType Is GetType(numberTextBox.numberTextBox) Then
 

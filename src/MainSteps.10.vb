@@ -202,6 +202,19 @@ Partial Public Class MainSteps
         EditDatabase()
     End Sub
 
+    ''' <summary>
+    ''' Opens the ImageTest form, which shows the same pictures loaded from the Bitmaps files and
+    ''' from the image lists side by side.
+    ''' </summary>
+    Private Sub btImageTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btImageTest.Click
+        Try
+            Dim r As New ImageTest
+            r.ShowDialog()
+        Catch ex As Exception
+            GlobalCatchMessage("", "MainSteps", "btImageTest_Click", ex.Message)
+        End Try
+    End Sub
+
     Private Sub EditDatabase()
 
         'open the ElementSelect form to allow user to enter data to selected element

@@ -42,6 +42,36 @@ Partial Public Class MainSteps
     End Structure
 
     ''' <summary>
+    ''' CHEMtbPRJ in ProjectData is saved and CHEMtbEXCEL in ProjectData_NonSer is not. As with
+    ''' LBecoData, copies share their arrays.
+    ''' </summary>
+    <Serializable()> _
+    Public Structure LBchemData
+        Dim activated As Boolean
+        Dim numChemsActive As Integer
+        Dim numLBrows As Integer
+        Dim numLBcols As Integer
+        Dim chemNamesActive() As String
+        Dim CASnumbersActive() As String
+        Dim Chem_inUse_UseDefaultsActive() As Boolean
+        Dim ChemicalNamesFromPRJ() As String
+        Dim IndexIntoEXCELchemNames() As Integer
+        Dim paramDesc() As String
+        Dim LBpanels() As oneLBpanel
+    End Structure
+
+    ''' <summary>
+    ''' Held in ProjectData_NonSer as CHEMtbVerification, so it is not saved. Its ArrayLists start
+    ''' as Nothing.
+    ''' </summary>
+    <Serializable()> _
+    Public Structure LBchemDataVerification
+        Dim chemMismatchesPRJ As ArrayList
+        Dim chemMismatchesData As ArrayList
+        Dim chemIndexIntoChemStructure As ArrayList
+    End Structure
+
+    ''' <summary>
     ''' Copying a value of this structure copies only the array references, so both copies share the
     ''' same arrays, and changing an element through one changes it in the other. ECOtbPRJ in
     ''' ProjectData is saved and ECOtbEXCEL in ProjectData_NonSer is not, but both use this type.
@@ -290,6 +320,264 @@ Partial Public Class MainSteps
         Dim RecDBandMC_performValidityCheckOfPacketDataCol() As Boolean
     End Structure
 
+    ''' <summary>
+    ''' The chemical data set in use, PDNS.CHEM. It is filled from a DBchemEcoData sheet and is not
+    ''' saved. Each cell of the packet arrays is an ArrayList that is Nothing until created.
+    ''' </summary>
+    Structure CHEMdata
+        Dim needToRead_Chem_DB As Boolean
+        Dim needToRead_Chem_DB_names As Boolean
+        Dim needInitialData As Boolean
+        Dim Chem_needToSetInUseFlags As Boolean
+        Dim Chem_footnotesCount As Integer
+        Dim Chem_footnotes() As String
+        Dim Chem_title_database As String
+        Dim Chem_title_first_row As Integer
+        Dim Chem_title_last_row As Integer
+        Dim Chem_title_first_col As Integer
+        Dim Chem_title_last_col As Integer
+
+        Dim Chem_parameters_label_row As Integer
+        Dim Chem_parameters_first_row As Integer
+        Dim Chem_parameters_last_row As Integer
+        Dim Chem_parameters_first_col As Integer
+        Dim Chem_parameters_last_col As Integer
+        Dim Chem_parameters_first_col_Alpha As String
+        Dim Chem_parameters_last_col_Alpha As String
+
+        Dim Chem_keys_label_row As Integer
+        Dim Chem_keys_first_row As Integer
+        Dim Chem_keys_last_row As Integer
+        Dim Chem_keys_first_col As Integer
+        Dim Chem_keys_last_col As Integer
+        Dim Chem_keys_first_col_Alpha As String
+        Dim Chem_keys_last_col_Alpha As String
+
+        Dim Chem_units_first_row As Integer
+        Dim Chem_units_last_row As Integer
+        Dim Chem_units_first_col As Integer
+        Dim Chem_units_last_col As Integer
+
+        Dim Chem_data_label_row As Integer
+        Dim Chem_data_first_row As Integer
+        Dim Chem_data_last_row As Integer
+        Dim Chem_data_first_col As Integer
+        Dim Chem_data_last_col As Integer
+        Dim Chem_data_first_col_Alpha As String
+        Dim Chem_data_last_col_Alpha As String
+
+        Dim Chem_footnotes_label_row As Integer
+        Dim Chem_footnotes_first_row As Integer
+        Dim Chem_footnotes_last_row As Integer
+        Dim Chem_footnotes_first_col As Integer
+        Dim Chem_footnotes_last_col As Integer
+        Dim Chem_footnotes_first_col_Alpha As String
+        Dim Chem_footnotes_last_col_Alpha As String
+
+        Dim Chem_variables_label_row As Integer
+        Dim Chem_variables_first_row As Integer
+        Dim Chem_variables_last_row As Integer
+        Dim Chem_variables_first_col As Integer
+        Dim Chem_variables_last_col As Integer
+        Dim Chem_variables_first_col_Alpha As String
+        Dim Chem_variables_last_col_Alpha As String
+        Dim Chem_data_packets_count As Integer
+
+        Dim Chem_dataRowsCount As Integer
+        Dim Chem_totalCount As Integer
+        Dim Chem_selectedActiveCount As Integer
+        Dim Chem_logKowPacketCol As Integer
+        Dim Chem_names() As String
+        Dim Chem_CASnumbers() As String
+        Dim Chem_parameterNames() As String
+        Dim Chem_units() As String
+        Dim Chem_variableNames() As String
+        Dim Chem_inUse() As Boolean
+        Dim Chem_inUse_UseDefaults() As Boolean
+        Dim Chem_indexIntoCHEMtb() As Integer
+        Dim Chem_selectedChemicals_mapIndexIntoChemicalData() As Integer
+        Dim Chem_DegradationRateLowDefault() As String
+        Dim Chem_DegradationRateLowDefaultSelected() As String
+        Dim Chem_parameterDegrRateHigh() As String
+        Dim Chem_parameterMCL() As String
+        Dim Chem_dataPacketsStr(,) As ArrayList
+        Dim Chem_dataPacketsStrOrg(,) As ArrayList
+        Dim Chem_dataPacketsFlags() As dataPacketFlags
+        Dim Chem_data_performValidityCheckOfPacketDataCol() As Boolean
+
+        Dim Chem_mammalianToxicity() As ArrayList
+        Dim Chem_mammalianToxicityOrg() As ArrayList
+        Dim Chem_avianToxicity() As ArrayList
+        Dim Chem_avianToxicityOrg() As ArrayList
+        Dim Chem_uptakeToxicity(,) As ArrayList
+        Dim Chem_uptakeToxicityOrg(,) As ArrayList
+        Dim Chem_otherToxicity(,) As ArrayList
+        Dim Chem_otherToxicityOrg(,) As ArrayList
+    End Structure
+
+    ''' <summary>
+    ''' One eco data set (PDNS.ECO_REC, ECO_MT, ECO_AT and ECO_TOX(eSMU to ePTECO)), laid out as
+    ''' CHEMdata. Not saved.
+    ''' </summary>
+    Structure ECOdata
+        Dim needToRead_Eco_Receptor_DB As Boolean
+        Dim needToRead_Mammalian_Toxicity As Boolean
+        Dim needToRead_Avian_Toxicity As Boolean
+        Dim needToRead_Uptake As Boolean
+        Dim ECO_Scenario As String
+        Dim Eco_footnotesCount As Integer
+        Dim Eco_footnotes() As String
+        Dim Eco_title_database As String
+        Dim Eco_title_first_row As Integer
+        Dim Eco_title_last_row As Integer
+        Dim Eco_title_first_col As Integer
+        Dim Eco_title_last_col As Integer
+
+        Dim Eco_parameters_label_row As Integer
+        Dim Eco_parameters_first_row As Integer
+        Dim Eco_parameters_last_row As Integer
+        Dim Eco_parameters_first_col As Integer
+        Dim Eco_parameters_last_col As Integer
+        Dim Eco_parameters_first_col_Alpha As String
+        Dim Eco_parameters_last_col_Alpha As String
+
+        Dim Eco_keys_label_row As Integer
+        Dim Eco_keys_first_row As Integer
+        Dim Eco_keys_last_row As Integer
+        Dim Eco_keys_first_col As Integer
+        Dim Eco_keys_last_col As Integer
+        Dim Eco_keys_first_col_Alpha As String
+        Dim Eco_keys_last_col_Alpha As String
+
+        Dim Eco_units_first_row As Integer
+        Dim Eco_units_last_row As Integer
+        Dim Eco_units_first_col As Integer
+        Dim Eco_units_last_col As Integer
+
+        Dim Eco_data_label_row As Integer
+        Dim Eco_data_first_row As Integer
+        Dim Eco_data_last_row As Integer
+        Dim Eco_data_first_col As Integer
+        Dim Eco_data_last_col As Integer
+        Dim Eco_data_first_col_Alpha As String
+        Dim Eco_data_last_col_Alpha As String
+
+        Dim Eco_footnotes_label_row As Integer
+        Dim Eco_footnotes_first_row As Integer
+        Dim Eco_footnotes_last_row As Integer
+        Dim Eco_footnotes_first_col As Integer
+        Dim Eco_footnotes_last_col As Integer
+        Dim Eco_footnotes_first_col_Alpha As String
+        Dim Eco_footnotes_last_col_Alpha As String
+
+        Dim Eco_variables_label_row As Integer
+        Dim Eco_variables_first_row As Integer
+        Dim Eco_variables_last_row As Integer
+        Dim Eco_variables_first_col As Integer
+        Dim Eco_variables_last_col As Integer
+        Dim Eco_variables_first_col_Alpha As String
+        Dim Eco_variables_last_col_Alpha As String
+        Dim Eco_data_packets_count As Integer
+
+        Dim Eco_parametersTotalCount As Integer
+        Dim Eco_receptorCount As Integer
+        Dim Eco_receptorCountOfConcern As Integer
+        Dim Eco_receptorNames() As String
+        Dim Eco_receptorsInUseOfConcern() As Boolean
+        Dim Eco_inUse() As Boolean
+        Dim Eco_editorIndex() As Integer
+        Dim Eco_indexInto_REC_MT_AT_TOXtb() As Integer
+        Dim Eco_parameterNames() As String
+        Dim Eco_units() As String
+        Dim Eco_variableNames() As String
+        Dim Eco_dataPacketsStr(,) As ArrayList
+        Dim Eco_dataPacketsStrOrg(,) As ArrayList
+        Dim Eco_dataPacketsFlags() As dataPacketFlags
+        Dim Eco_data_performValidityCheckOfPacketDataCol() As Boolean
+    End Structure
+
+    ''' <summary>
+    ''' The layout and contents of one database sheet as read from Excel (chemical, eco, receptor
+    ''' or soil). The Chem_Sheet_, Eco_Sheet_ and Soil_Sheet_ members are used only for that kind
+    ''' of sheet. Not saved.
+    ''' </summary>
+    Structure DBchemEcoData
+        Dim Sheet_footnotesCount As Integer
+        Dim Sheet_footnotes() As String
+        Dim Sheet_title_database As String
+        Dim Sheet_title_first_row As Integer
+        Dim Sheet_title_last_row As Integer
+        Dim Sheet_title_first_col As Integer
+        Dim Sheet_title_last_col As Integer
+
+        Dim Sheet_parameters_label_row As Integer
+        Dim Sheet_parameters_first_row As Integer
+        Dim Sheet_parameters_last_row As Integer
+        Dim Sheet_parameters_first_col As Integer
+        Dim Sheet_parameters_last_col As Integer
+        Dim Sheet_parameters_first_col_Alpha As String
+        Dim Sheet_parameters_last_col_Alpha As String
+
+        Dim Sheet_keys_label_row As Integer
+        Dim Sheet_keys_first_row As Integer
+        Dim Sheet_keys_last_row As Integer
+        Dim Sheet_keys_first_col As Integer
+        Dim Sheet_keys_last_col As Integer
+        Dim Sheet_keys_first_col_Alpha As String
+        Dim Sheet_keys_last_col_Alpha As String
+
+        Dim Sheet_units_first_row As Integer
+        Dim Sheet_units_last_row As Integer
+        Dim Sheet_units_first_col As Integer
+        Dim Sheet_units_last_col As Integer
+
+        Dim Sheet_data_label_row As Integer
+        Dim Sheet_data_first_row As Integer
+        Dim Sheet_data_last_row As Integer
+        Dim Sheet_data_first_col As Integer
+        Dim Sheet_data_last_col As Integer
+        Dim Sheet_data_first_col_Alpha As String
+        Dim Sheet_data_last_col_Alpha As String
+
+        Dim Sheet_footnotes_label_row As Integer
+        Dim Sheet_footnotes_first_row As Integer
+        Dim Sheet_footnotes_last_row As Integer
+        Dim Sheet_footnotes_first_col As Integer
+        Dim Sheet_footnotes_last_col As Integer
+        Dim Sheet_footnotes_first_col_Alpha As String
+        Dim Sheet_footnotes_last_col_Alpha As String
+
+        Dim Sheet_variables_label_row As Integer
+        Dim Sheet_variables_first_row As Integer
+        Dim Sheet_variables_last_row As Integer
+        Dim Sheet_variables_first_col As Integer
+        Dim Sheet_variables_last_col As Integer
+        Dim Sheet_variables_first_col_Alpha As String
+        Dim Sheet_variables_last_col_Alpha As String
+        Dim Sheet_data_packets_count As Integer
+
+        Dim Sheet_dataRowsCount As Integer
+        Dim Sheet_rowNames() As String
+        Dim Sheet_CASnumbers() As String
+        Dim Sheet_rowParameterNames() As String
+        Dim Sheet_units() As String
+        Dim Sheet_variableNames() As String
+        Dim Sheet_selectedChemEco_mapIndexIntoChemEcoData() As Integer
+        Dim Sheet_dataPacketsStr(,) As ArrayList
+        Dim Sheet_dataPacketsFlags() As dataPacketFlags
+
+        Dim Chem_Sheet_DegradationRateLowDefault() As String
+        Dim Chem_Sheet_DegradationRateLowDefaultSelected() As String
+        Dim Chem_Sheet_parameterDegrRateHigh() As String
+        Dim Chem_Sheet_parameterMCL() As String
+        Dim Chem_Sheet_performValidityCheckOfPacketDataCol() As Boolean
+        Dim Eco_Sheet_inUse() As Boolean
+        Dim Eco_Sheet_editorIndex() As Integer
+        Dim Eco_Sheet_performValidityCheckOfPacketDataCol() As Boolean
+        Dim Soil_Sheet_Types() As String
+        Dim Soil_Sheet_performValidityCheckOfPacketDataCol() As Boolean
+    End Structure
+
     <Serializable()> _
     Structure dataPacketFlags
         Dim highestIndex As Integer
@@ -340,6 +628,36 @@ Partial Public Class MainSteps
         Dim RecData_MC_UserDataStr(,) As String
     End Structure
 
+    ''' <summary>
+    ''' Saved through ProjectData.RDC. The second index of each array is the chemical.
+    ''' </summary>
+    <Serializable()> _
+    Structure DCdata
+        Dim DCindexCurrentlySelected As Integer
+        Dim DCchemConcentrationsStr(,) As String
+        Dim DCchemConcentrations_BackCalcStr(,) As String
+        Dim DCuseDefaultValuesFlag(,) As Boolean
+        Dim DCtop(,) As Integer
+        Dim DCleft(,) As Integer
+    End Structure
+
+    ''' <summary>
+    ''' Saved through ProjectData.RDC_MC.
+    ''' </summary>
+    <Serializable()> _
+    Structure DCMC_Textbox
+        Dim DCtb_MC_RowCount As Integer
+        Dim DCtb_MC_Descriptions() As String
+        Dim DCtb_MC_DataTop(,) As Integer
+        Dim DCtb_MC_DataLeft(,) As Integer
+        Dim DCtb_MC_DataName(,) As String
+        Dim DCtb_MC_DataValid() As Boolean
+        Dim DCtb_MC_useDefaultValuesFlag(,) As Boolean
+        Dim DCtb_MC_DefaultDataStr(,,) As String
+        Dim DCtb_MC_UserDataStr(,,) As String
+        Dim DCtb_MC_Data_Str(,,) As String
+    End Structure
+
 
     ''' <summary>
     ''' Saved through ProjectData.theFiles(), so the full byte contents of each file are stored
@@ -363,6 +681,27 @@ Partial Public Class MainSteps
         ''' </summary>
         Dim fullPath As String
         Dim data() As Byte
+    End Structure
+
+    ''' <summary>
+    ''' The contents of one GRF file, filled by ReadGRFfileData. Not saved.
+    ''' </summary>
+    Structure GRFfileData
+        Dim NumDataSets As Integer
+        Dim NumDataPointsPerSet As Integer
+        Dim TimeInterval As Double
+        Dim GRFfileDataArray() As GRFdataSet
+    End Structure
+
+    ''' <summary>
+    ''' One data set of a GRF file: the chemical and its values at each time step.
+    ''' </summary>
+    Structure GRFdataSet
+        Dim Chemical As String
+        Dim IsSelected As Boolean
+        Dim Xmax As Double
+        Dim Ymax As Double
+        Dim Yvalues() As Double
     End Structure
 
     ''' <summary>
@@ -395,6 +734,31 @@ Partial Public Class MainSteps
         Dim ToolTipText() As String
         Dim Calculated() As String
         Dim InitialDefault() As Double
+    End Structure
+
+    ''' <summary>
+    ''' The chemical-specific parameter list, PDNS.CS and PDNS.ECO_CS. Not saved. As in PlantUptake,
+    ''' the input values are strings and Min and Max are Doubles.
+    ''' </summary>
+    Public Structure ChemicalSpecific
+        Dim needToRead_ChemicalSpecific As Boolean
+        Dim Count As Integer
+        Dim XLSsheetName() As String
+        Dim Descriptions() As String
+        Dim Units() As String
+        Dim InputValuesStr() As String
+        Dim Min() As Double
+        Dim Max() As Double
+        Dim ToolTipText() As String
+        Dim Default_Database() As String
+        Dim DefaultChemicalParameterName() As String
+        Dim ChemPacket_inUseStep3Or4() As Integer
+        Dim Parameters_inUseStep3() As Boolean
+        Dim Parameters_inUseStep4() As Boolean
+        Dim Used_In_Step3Model() As Used_In_Step3Model_Data
+        Dim Used_In_Step4Route() As String
+        Dim Used_In_Food_Web() As String
+        Dim Used_In_Plant_Uptake() As String
     End Structure
 
     ''' <summary>
@@ -474,6 +838,24 @@ Partial Public Class MainSteps
 
     End Structure
 
+    ''' <summary>
+    ''' One soil parameter across the soil types, an element of SFTDefns.SoilPRJ(), so it is saved.
+    ''' The per-type arrays are indexed by soil type.
+    ''' </summary>
+    <Serializable()> Public Structure FandT_DB_Soil
+        Dim Soil_parameterName As String
+        Dim Soil_Units As String
+        Dim SoilParamTypesCol As Integer
+        Dim Soil_UnitsCol As Integer
+        Dim Soil_ValuesRow As Integer
+        Dim Soil_TypesCount As Integer
+        Dim Soil_Types() As String
+        Dim Soil_ValuesStr() As String
+        Dim Soil_MinSoilRangeStr() As String
+        Dim Soil_MaxSoilRangeStr() As String
+        Dim Soil_ReferenceStr() As String
+    End Structure
+
 
     ''' <summary>
     ''' Saved through ProjectData.SbPRJ, so every row and column bound here persists with the
@@ -523,6 +905,77 @@ Partial Public Class MainSteps
         Dim Soil_variables_last_col As Integer
         Dim Soil_variables_first_col_Alpha As String
         Dim Soil_variables_last_col_Alpha As String
+    End Structure
+
+    ''' <summary>
+    ''' The soil database contents: PD.SOILDB and the two halves of SoilUnique, all saved. Bounds
+    ''' as in SoilBounds, data packets as in DBchemEcoData.
+    ''' </summary>
+    <Serializable()> _
+    Structure FandT_DB_Soil_from_file
+        Dim needToRead_FandT_DB_soil As Boolean
+        Dim Soil_FootnotesCount As Integer
+        Dim Soil_Footnotes() As String
+        Dim Soil_title_database As String
+        Dim Soil_header_label_col As Integer
+        Dim Soil_title_first_row As Integer
+        Dim Soil_title_last_row As Integer
+        Dim Soil_title_first_col As Integer
+        Dim Soil_title_last_col As Integer
+
+        Dim Soil_parameters_label_row As Integer
+        Dim Soil_parameters_first_row As Integer
+        Dim Soil_parameters_last_row As Integer
+        Dim Soil_parameters_first_col As Integer
+        Dim Soil_parameters_last_col As Integer
+        Dim Soil_parameters_first_col_Alpha As String
+        Dim Soil_parameters_last_col_Alpha As String
+
+        Dim Soil_keys_label_row As Integer
+        Dim Soil_keys_first_row As Integer
+        Dim Soil_keys_last_row As Integer
+        Dim Soil_keys_first_col As Integer
+        Dim Soil_keys_last_col As Integer
+        Dim Soil_keys_first_col_Alpha As String
+        Dim Soil_keys_last_col_Alpha As String
+
+        Dim Soil_units_first_row As Integer
+        Dim Soil_units_last_row As Integer
+        Dim Soil_units_first_col As Integer
+        Dim Soil_units_last_col As Integer
+
+        Dim Soil_data_label_row As Integer
+        Dim Soil_data_first_row As Integer
+        Dim Soil_data_last_row As Integer
+        Dim Soil_data_first_col As Integer
+        Dim Soil_data_last_col As Integer
+        Dim Soil_data_first_col_Alpha As String
+        Dim Soil_data_last_col_Alpha As String
+
+        Dim Soil_footnotes_label_row As Integer
+        Dim Soil_footnotes_first_row As Integer
+        Dim Soil_footnotes_last_row As Integer
+        Dim Soil_footnotes_first_col As Integer
+        Dim Soil_footnotes_last_col As Integer
+        Dim Soil_footnotes_first_col_Alpha As String
+        Dim Soil_footnotes_last_col_Alpha As String
+
+        Dim Soil_variables_label_row As Integer
+        Dim Soil_variables_first_row As Integer
+        Dim Soil_variables_last_row As Integer
+        Dim Soil_variables_first_col As Integer
+        Dim Soil_variables_last_col As Integer
+        Dim Soil_variables_first_col_Alpha As String
+        Dim Soil_variables_last_col_Alpha As String
+        Dim Soil_data_packets_count As Integer
+
+        Dim Soil_Types() As String
+        Dim Soil_rowNames() As String
+        Dim Soil_units() As String
+        Dim Soil_dataPacketsStr(,) As ArrayList
+        Dim Soil_dataPacketsStrOrg(,) As ArrayList
+        Dim Soil_dataPacketsFlags() As dataPacketFlags
+        Dim Soil_data_performValidityCheckOfPacketDataCol() As Boolean
     End Structure
 
     ''' <summary>
@@ -576,11 +1029,36 @@ Partial Public Class MainSteps
         Dim UseCommaInNumber As Boolean  'this tells you if the spreadsheet is hard-coded to use commas or not
     End Structure
 
+    ''' <summary>
+    ''' Saved through UserData.FV. Each member holds the UTC date of one program or database file
+    ''' as text from getUTCFileInfo.
+    ''' </summary>
+    <Serializable()> Public Structure FileVersions
+        Dim ECOreceptorCalculationsVer As String
+        Dim HumanReceptorDatabaseVer As String
+        Dim MasterMacrosVer As String
+        Dim RISCchemicalDBver As String
+        Dim RISCinternalDatabaseVer As String
+        Dim SoilPropertiesDatabaseVer As String
+        Dim RISC5Ver As String
+        Dim GWFT_64_DialogVer As String
+        Dim riscCalcV5Ver As String
+    End Structure
+
     <Serializable()> Structure Used_In_Step3Model_Data
         Dim Packed As String
         Dim count As Integer
         Dim Unpacked() As String
     End Structure
+
+    ''' <summary>
+    ''' Flags in ProjectData.DegradationUseDefault. Values taken from the literals the code uses
+    ''' there: 0 before and 1 after the chemical's default is loaded (2, a saved value, is unnamed).
+    ''' </summary>
+    Enum PD_DegradationDefaults
+        defaultNotUsed = 0
+        defaultInitialized = 1
+    End Enum
 
 #End Region
 

@@ -184,7 +184,7 @@ Partial Public Class MainSteps
             If Not ReadRegistryKey(EXCELcultureOverrideOn, "Risc5", "SetEXCELcultureOverride", "FirstKey") Then
                 EXCELcultureOverrideOn = "False"
             End If
-            ' A missing key gives "False", but a key that exists and is empty gives "True".
+            ' A failed read gives "False". A missing key reads as "", like an empty one, and gives "True".
             ' Comparing a String to Nothing in VB is the same as comparing it to "".
             If EXCELcultureOverrideOn = "" Or EXCELcultureOverrideOn = Nothing Then
                 EXCELcultureOverrideOn = "True"

@@ -331,8 +331,7 @@ Partial Public Class MainSteps
                 If PDNS.DefaultExt.ToUpper = ".PRJ" Then
                     ' Keeps the folder without its trailing backslash. "C:\P\site.prj" gives
                     ' "C:\P".
-                    index = InStrRev(OpenFileDialog1.FileName, "\")
-                    ProjectPath = Mid(OpenFileDialog1.FileName, 1, index - 1)
+                    ProjectPath = Path.GetDirectoryName(OpenFileDialog1.FileName)
                     ' Stored so the next open dialog starts in this folder.
                     WriteRegistryKey("RISC5", "ProjectPath", "Value", ProjectPath)
 

@@ -137,6 +137,35 @@ Module ModuleGWFTexeAndDllCalls
     End Function
 
     ''' <summary>
+    ''' Copies GWFT.dll from TopLevelPathGwftDll into the step's work folder (GWFTdllCopiedPathFwd
+    ''' for Step3d, GWFTdllCopiedPathBkw for Step5), the path the FixedPath Declares load it from.
+    ''' When no GWFT.dll is installed there is nothing to copy and the run uses
+    ''' gwft_64_Dialog.exe, so that is no failure. Returns False for another step name or when the
+    ''' copy fails.
+    ''' </summary>
+    Private Function CopyGWFTdllFile(ByVal argStep3dOrStep5 As String) As Boolean
+        Dim dllSource, dllCopy As String
+        Dim retValue As Boolean = False
+        Try
+            If argStep3dOrStep5.ToUpper = "Step3d".ToUpper Then
+                dllCopy = GWFTdllCopiedPathFwd
+            ElseIf argStep3dOrStep5.ToUpper = "Step5".ToUpper Then
+                dllCopy = GWFTdllCopiedPathBkw
+            Else
+                Exit Try
+            End If
+            dllSource = TopLevelPathGwftDll & "\GWFT.dll"
+            If System.IO.File.Exists(dllSource) Then
+                System.IO.File.Copy(dllSource, dllCopy, True)
+            End If
+            retValue = True
+        Catch ex As Exception
+            GlobalCatchMessage("", "ModuleGWFTexeAndDllCalls", "CopyGWFTdllFile", ex.Message)
+        End Try
+        Return retValue
+    End Function
+
+    ''' <summary>
     ''' Runs gwft_64_Dialog.exe in its own window and blocks until it exits, then checks the step's
     ''' message file. Returns False if the program is missing, the message file shows failure, or an
     ''' exception occurs.

@@ -182,6 +182,37 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
         End Try
     End Sub
 
+    Public Sub copyLogfileStep5(ByRef ProgressLB As System.Windows.Forms.ListBox)
+        ' Open Log File & write to a ListBox
+        'If file is found, copy into Progress ListBox on Step5 form
+        Try
+            ' RiskCalcV5 runs in the current folder (FOR_temp\Fwd\Step5 or FOR_temp\Bkw\Step5, which
+            ' the Step 5 forms change to before starting it), so its log is read from there.
+            Dim directoryOut As String = System.IO.Directory.GetCurrentDirectory
+            Dim FNameIn As String = directoryOut & "\logfileStep5.log"
+            Dim FNameOut As String = directoryOut & "\logfileStep5.txt"
+            If IO.File.Exists(FNameIn) Then
+                '-- first copy logfileStep5.log to logfileStep5.txt, then open logfileStep5.log and write it to the listBox
+                FileCopy(FNameIn, FNameOut)
+                Dim FS5 As New System.IO.FileStream(FNameIn, IO.FileMode.Open)
+                Dim SR5 As New System.IO.StreamReader(FS5)
+                ProgressLB.Items.Add(" ")
+                Dim temp5 As String = SR5.ReadLine
+                While (temp5 IsNot Nothing)
+                    ProgressLB.Items.Add(temp5)
+                    temp5 = SR5.ReadLine
+                End While
+                ProgressLB.Items.Add(" ")
+                SR5.Close()
+                FS5.Close()
+            Else
+                MsgBox("Error: Unable to open file: " & FNameIn)
+            End If
+        Catch Except As Exception
+            GlobalCatchMessage("", "ModuleGlobalFuncs", "copyLogfileStep5", Except.Message)
+        End Try
+    End Sub
+
     Public Function selectExeOrDLLfile(ByRef GWFTretYesNoCancel As String, ByRef programDLL As String, ByRef programQW As String, ByVal Step3dOrStep5 As String) As Boolean
         selectExeOrDLLfile = Nothing            '-- return false if an error occurs in this routine
         Try

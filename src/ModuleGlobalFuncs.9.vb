@@ -334,7 +334,6 @@ ending:
                     ECO.Eco_dataPacketsFlags(iPacket).inUseFlag(0) = True
                     ECO.Eco_dataPacketsFlags(iPacket).highestIndex = 0
                     ECO.Eco_dataPacketsFlags(iPacket).DBcolumnOffsetFromValue(0) = 0
-                    ECO.Eco_receptorNames(iPacket) = Trim(tWSheetEco(ECO.Eco_parameters_first_row, iKey))
                     ECO.Eco_units(iPacket) = Trim(tWSheetEco(ECO.Eco_units_first_row, iKey))
                     ECO.Eco_variableNames(iPacket) = Trim(tWSheetEco(ECO.Eco_variables_first_row, iKey))
                     ' not needed but leave to match DB file

@@ -54,6 +54,7 @@ Module ModuleGlobalVariables
     Public Const SOIL_PACKET_SIZE = 4
     Public Const RECPT_PACKET_SIZE = 2
     Public Const RECPT_MC_PACKET_SIZE = 6
+    Public Const dataPacketArrayLastIndex As Integer = CHEM_ECO_PACKET_SIZE - 1 ' last index of a Chem_Eco packet
 
     ' Define number of sheets in  Excel databases (Human and/or Eco)
     Public Const SHEETS_NUM As Integer = 12 ' 11 for Receptor database; 12 for Chemical database
@@ -249,6 +250,12 @@ Module ModuleGlobalVariables
 "Benthic", _
 "Fish", _
 "Plant"}
+    ' Indexes into Toxicity_Uptakes and PDNS.ECO_TOX, in the same order
+    Public Const eSMU As Integer = 0
+    Public Const eWORM As Integer = 1
+    Public Const eBENTHIC As Integer = 2
+    Public Const eFISH As Integer = 3
+    Public Const ePTECO As Integer = 4
 
     Public ECO_REC_Param_keys() As String = New String() _
 {"SCI_NAME", _

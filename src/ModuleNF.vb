@@ -34,6 +34,24 @@ Module ModuleNF
         End Try
     End Function
 
+    Public Function commaPeriodMsgLite(ByVal numberTextBoxText As String) As Boolean
+        ' shorter message than commaPeriodMsg: only the separator not valid in the number
+        Try
+            ' True once the message has been shown, and False only when an error is caught.
+            commaPeriodMsgLite = False
+
+            If NR.UseCommaInNumber Then
+                MsgBox("Period (.) not valid in number  = " + numberTextBoxText)
+            Else
+                MsgBox("Comma (,) not valid in number  = " + numberTextBoxText)
+            End If
+
+            commaPeriodMsgLite = True
+        Catch ex As Exception
+            GlobalCatchMessage("", "ModuleNF", "commaPeriodMsgLite", ex.Message)
+        End Try
+    End Function
+
     Public Function InStrCommaPeriod(ByVal numberTextBoxText As String) As Integer
         Try
             ' Gives the 1-based position of the separator that the current option does not allow,

@@ -829,6 +829,22 @@ finale:
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The screen's own choices (toxicity values, deterministic or Monte Carlo) are already in PD
+    ''' when ContinueB_Click calls this; the sub-editors keep their own data. Apply marks the
+    ''' project as needing to be saved, and returns False only when an exception occurs.
+    ''' </summary>
+    Private Function Apply() As Boolean
+        Apply = False
+        Try
+            'makes sure project file data will be saved
+            MainSteps.PDNS.NeedToSaveProjectFile = True
+            Apply = True
+        Catch ex As Exception
+            GlobalCatchMessage("", "Step4Master", "Apply", ex.Message)
+        End Try
+    End Function
+
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         Try
             ' The form stays hidden while its fields and geometry are set, then it is shown and
@@ -936,6 +952,23 @@ finale:
 
     '======================================================================================================================================
 
+
+    ''' <summary>
+    ''' The five inhalation routes by their route numbers, the PD.Routes indices. The numbers are the
+    ''' route constants of ModuleConsts (SOIL_ING = 1 to SED_DERMAL = 17), which follow the rows of
+    ''' the "Route Defns" sheet and the Step4aHuman check boxes (routes(1) to routes(17)). Of the 17
+    ''' routes five are inhalation routes: groundwater (6, cbGWinh), irrigation water (9,
+    ''' cbIrrigInh), indoor air (11), outdoor air (12) and particulates (15). AmbAirInhal,
+    ''' IndoorAirInhal and SprayInhal (irrigation spray) name theirs; CropTrimInhal (dust) and
+    ''' IgnoreInhal take the other two. gotInhalationRoutes tests all five together.
+    ''' </summary>
+    Private Enum Routes
+        IgnoreInhal = ModuleConsts.GW_INH
+        SprayInhal = ModuleConsts.IRRIG_INH
+        IndoorAirInhal = ModuleConsts.IAIR
+        AmbAirInhal = ModuleConsts.OAIR
+        CropTrimInhal = ModuleConsts.PARTICULATES
+    End Enum
 
     Private Function gotInhalationRoutes() As Boolean
         ' control visibility of inhalation toxicity values

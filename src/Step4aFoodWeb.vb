@@ -909,6 +909,49 @@ Public Class Step4aFoodWeb
         End Try
     End Function
 
+    ''' <summary>
+    ''' Stores an arrow from the label whose AccessibleName is fromNode (a food source, soil or
+    ''' sediment, water) to the label of toNode (the receptor), found by findLabel, as the next
+    ''' column of arrowPoints and arrowLabels; paintArrows draws it. The arrow runs between the
+    ''' facing sides of the two labels: left or right sides when the labels do not overlap
+    ''' horizontally, otherwise top and bottom. Nothing is stored when either label is not found.
+    ''' </summary>
+    Private Sub storeNewArrow(ByVal fromNode As String, ByVal toNode As String)
+        Dim lbFrom, lbTo As Label
+        Dim xFrom, yFrom, xTo, yTo As Integer
+        Dim pFrom, pTo As System.Drawing.Point
+        Try
+            If Not findLabel(fromNode, lbFrom, xFrom, yFrom) Then Exit Sub
+            If Not findLabel(toNode, lbTo, xTo, yTo) Then Exit Sub
+
+            If xFrom + lbFrom.Width < xTo Then                     'source left of receptor
+                pFrom = New System.Drawing.Point(xFrom + lbFrom.Width, yFrom + lbFrom.Height \ 2)
+                pTo = New System.Drawing.Point(xTo, yTo + lbTo.Height \ 2)
+            ElseIf xTo + lbTo.Width < xFrom Then                   'source right of receptor
+                pFrom = New System.Drawing.Point(xFrom, yFrom + lbFrom.Height \ 2)
+                pTo = New System.Drawing.Point(xTo + lbTo.Width, yTo + lbTo.Height \ 2)
+            ElseIf yFrom < yTo Then                                'source above receptor
+                pFrom = New System.Drawing.Point(xFrom + lbFrom.Width \ 2, yFrom + lbFrom.Height)
+                pTo = New System.Drawing.Point(xTo + lbTo.Width \ 2, yTo)
+            Else                                                   'source below receptor
+                pFrom = New System.Drawing.Point(xFrom + lbFrom.Width \ 2, yFrom)
+                pTo = New System.Drawing.Point(xTo + lbTo.Width \ 2, yTo + lbTo.Height)
+            End If
+
+            ' The arrays keep exactly arrowCount columns, so OnLoad's count from the upper bound
+            ' agrees with arrowCount.
+            arrowCount = arrowCount + 1
+            ReDim Preserve arrowLabels(1, arrowCount - 1)
+            ReDim Preserve arrowPoints(1, arrowCount - 1)
+            arrowLabels(0, arrowCount - 1) = fromNode
+            arrowLabels(1, arrowCount - 1) = toNode
+            arrowPoints(0, arrowCount - 1) = pFrom
+            arrowPoints(1, arrowCount - 1) = pTo
+        Catch ex As System.Exception
+            Call GlobalCatchMessage("", "Step4aFoodWeb", "storeNewArrow", ex.Message)
+        End Try
+    End Sub
+
 
 #End Region
 

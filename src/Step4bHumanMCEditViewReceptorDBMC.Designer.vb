@@ -1,6 +1,7 @@
 Imports System.Data.SqlClient
 Imports Microsoft.Office.Interop
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Step4bHumanMCEditViewReceptorDBMC
     Inherits MainStepsForm
 

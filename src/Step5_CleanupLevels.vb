@@ -394,6 +394,26 @@ Partial Public Class Step5_CleanupLevels
         End Try
     End Function
 
+    ''' <summary>
+    ''' A row's checkbox chooses its individual target: checked, the concentration box (column 0)
+    ''' is used; cleared, the carcinogenic risk and hazard quotient boxes (columns 1 and 2) are.
+    ''' Only the boxes in use are enabled, as the rows are built, and Apply verifies just those.
+    ''' The row number follows "TextBoxRow_" in the checkbox's AccessibleName.
+    ''' </summary>
+    Private Sub DynamicChkBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim chkBox As CheckBox
+        Dim row As Integer
+        Try
+            chkBox = CType(sender, CheckBox)
+            row = CInt(Val(Mid(chkBox.AccessibleName, Len("TextBoxRow_") + 1)))
+            Step5NumberTextBoxes(0, row).Enabled = chkBox.Checked
+            Step5NumberTextBoxes(1, row).Enabled = Not chkBox.Checked
+            Step5NumberTextBoxes(2, row).Enabled = Not chkBox.Checked
+        Catch ex As Exception
+            GlobalCatchMessage("", "Step5_CleanupLevels", "DynamicChkBox_CheckedChanged", ex.Message)
+        End Try
+    End Sub
+
     Private Sub setInitialStatesOnScreen()
     End Sub
 

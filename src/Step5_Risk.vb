@@ -444,7 +444,7 @@ Public Class Step5_Risk
         End Try
     End Sub
 
-    Private Function writeExposureDataSummedToSingleColumn(ByRef SW As StreamWriter) As Boolean
+    Friend Function writeExposureDataSummedToSingleColumn(ByRef SW As StreamWriter) As Boolean
         Try
             ' Stays False if any row fails, so the caller sees False after the error is reported.
             writeExposureDataSummedToSingleColumn = False

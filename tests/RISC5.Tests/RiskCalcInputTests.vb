@@ -1,0 +1,195 @@
+Imports RISC5
+
+Public Class RiskCalcInputTests
+
+    ' A small human project: Arsenic and Benzene in use (Toluene not), soil ingestion (route 1) and
+    ' indoor air inhalation (route 11), two receptor rows, direct soil and indoor air concentrations.
+    ' Summed intake factor = (2 + 1) + (0.5 + 0.25) = 3.75.
+    Private Shared Sub MakeProject()
+        MainSteps.PD = New MainSteps.ProjectData
+        MainSteps.PDNS = New MainSteps.ProjectData_NonSer
+        MainSteps.PD.ProjectDesc = "Risk test"
+        MainSteps.PD.Step2Choice = "Human"
+        MainSteps.PD.rbUseURF = True
+        MainSteps.PD.rbUseRfC = True
+
+        With MainSteps.PDNS.CHEM
+            .Chem_totalCount = 3
+            .Chem_selectedActiveCount = 2
+            .Chem_inUse = New Boolean() {True, False, True}
+            .Chem_names = New String() {"Arsenic", "Toluene", "Benzene"}
+            .Chem_CASnumbers = New String() {"7440-38-2", "108-88-3", "71-43-2"}
+            .Chem_variableNames = New String() {"CAS", "SFO", "URF", "RfDo", "RfC"}
+            Dim values(,) As String = {{"7440-38-2", "1.5", "4.3", "0.0003", "ND"},
+                                       {"108-88-3", "ND", "ND", "0.08", "5"},
+                                       {"71-43-2", "0.055", "0.0078", "0.004", "0.03"}}
+            ReDim .Chem_dataPacketsStr(2, 4)
+            For c As Integer = 0 To 2
+                For k As Integer = 0 To 4
+                    .Chem_dataPacketsStr(c, k) = New ArrayList From {values(c, k), "ref"}
+                Next
+            Next
+        End With
+        With MainSteps.PDNS.CS
+            .Count = 5
+            .Descriptions = New String() {"CAS number", "Oral slope factor", "Unit risk factor", "Oral reference dose", "Reference concentration"}
+            .Units = New String() {"-", "1/(mg/kg-d)", "1/(ug/m3)", "mg/kg-d", "mg/m3"}
+            .DefaultChemicalParameterName = New String() {"CAS", "SFO", "URF", "RfDo", "RfC"}
+            .ChemPacket_inUseStep3Or4 = New Integer() {0, 1, 2, 3, 4}
+            .Parameters_inUseStep4 = New Boolean() {False, True, True, True, True}
+        End With
+
+        MainSteps.PD.Routes = New Boolean(17) {}
+        MainSteps.PD.Routes(1) = True
+        MainSteps.PD.Routes(11) = True
+        MainSteps.PD.RoutesDescriptions = New String(16) {}
+        MainSteps.PD.RoutesAssociatedMedia = New String(16) {}
+        MainSteps.PD.RoutesDescriptions(0) = "Soil ingestion"
+        MainSteps.PD.RoutesAssociatedMedia(0) = "Soil"
+        MainSteps.PD.RoutesDescriptions(10) = "Indoor air inhalation"
+        MainSteps.PD.RoutesAssociatedMedia(10) = "Indoor Air"
+
+        With MainSteps.PD.RecTb
+            .RecTB_Det_RowCount = 2
+            .RecTB_UserDataStr = New String(,) {{"2", "0.5"}, {"1", "0.25"}}
+            .RecTB_Tag = New String() {"EF", "IR"}
+            .RecTB_Descriptions = New String() {"Exposure frequency", "Ingestion rate"}
+            .RecTB_Units = New String() {"d/yr", "kg/d"}
+        End With
+
+        MainSteps.PD.nDirectMedia = 2
+        MainSteps.PD.DCsourcesInUse = New Integer() {0, 4}
+        MainSteps.PD.DCsourcesInUseTitle = New String() {"Soil", "Indoor Air"}
+        ReDim MainSteps.PD.RDC.DCchemConcentrationsStr(5, 2)
+        ReDim MainSteps.PD.RDC.DCchemConcentrations_BackCalcStr(1, 2)
+        MainSteps.PD.RDC.DCchemConcentrationsStr(0, 0) = "10"
+        MainSteps.PD.RDC.DCchemConcentrationsStr(0, 2) = "20"
+        MainSteps.PD.RDC.DCchemConcentrationsStr(4, 0) = "0.1"
+        MainSteps.PD.RDC.DCchemConcentrationsStr(4, 2) = "0.5"
+    End Sub
+
+    Private Shared Function TempFolder() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "risc5-risk-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ' Runs the engine stand-in the way the program does: no arguments, started in its work folder.
+    Private Shared Sub RunRiskCalc(ByVal dir As String)
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "riskCalcV5.exe")
+        Dim psi As New Diagnostics.ProcessStartInfo(exe) With {.WorkingDirectory = dir, .UseShellExecute = False}
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
+            Assert.True(p.WaitForExit(60000))
+        End Using
+        Assert.Equal("Completed successfully", File.ReadAllLines(Path.Combine(dir, "RiskCalc.msg"))(0))
+    End Sub
+
+    ' The risk column of RiskCalcV5.out for one chemical and route.
+    Private Shared Function RiskOf(ByVal dir As String, ByVal chem As String, ByVal route As String, Optional ByVal column As Integer = 6) As Double
+        For Each line As String In File.ReadAllLines(Path.Combine(dir, "RiskCalcV5.out"))
+            Dim f() As String = line.Split(ControlChars.Tab)
+            If f(0) = chem AndAlso f.Length > column AndAlso f(1) = route Then Return Double.Parse(f(column), Globalization.CultureInfo.InvariantCulture)
+        Next
+        Throw New Exception("no row for " & chem & " route " & route)
+    End Function
+
+    <Fact>
+    Public Sub RiskRunWritesTheProjectAndTheEngineComputesFromIt()
+        MakeProject()
+        Dim dir As String = TempFolder()
+        Dim progress As New ListBox
+        Assert.True(BuildFortranInputFile("Risk", "One", Path.Combine(dir, "RiskCalcV5.in"), progress, New Button, New Button,
+                                          False, False, 0, False, 0, "Risk", "Risk", "Forward"))
+        Dim text As String = File.ReadAllText(Path.Combine(dir, "RiskCalcV5.in"))
+        For Each expected As String In {"'Arsenic', '7440-38-2'", "'Benzene', '71-43-2'", "1.5,      'SFO'", "0.0078,      'URF'",
+                                        "-1,      'RfC'", "'Soil ingestion'", "'Indoor air inhalation'", " 3,   'EF'", " .75,   'IR'",
+                                        "10,   'Arsenic'", "0.5,   'Benzene'"}
+            Assert.Contains(expected, text)
+        Next
+        Assert.DoesNotContain("Toluene", text)
+        Assert.Equal(1, progress.Items.Count)
+
+        RunRiskCalc(dir)
+        ' risk = concentration x summed intake factor x slope factor; HQ = C x IF / RfD
+        Assert.Equal(10 * 3.75 * 1.5, RiskOf(dir, "Arsenic", "1"), 6)
+        Assert.Equal(0.1 * 3.75 * 4.3, RiskOf(dir, "Arsenic", "11"), 6)
+        Assert.Equal(20 * 3.75 / 0.004, RiskOf(dir, "Benzene", "1", 7), 3)
+        ' RfC is ND for Arsenic: no hazard from inhalation
+        Assert.Equal(0.0, RiskOf(dir, "Arsenic", "11", 7))
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' Clean-up without models: pass One writes the clean-up levels to backcalc.dat, the program
+    ' reads them back, and the final BackCalc pass meets the target risk.
+    <Fact>
+    Public Sub CleanupLevelsComeBackThroughBackcalcDat()
+        MakeProject()
+        MainSteps.PD.Step5IndCBstate = New Boolean() {False, False}
+        MainSteps.PD.Step5IndTBvaluesStr = New String(,) {{"", ""}, {"1e-5", "1e-4"}, {"1", "2"}}
+        Dim dir As String = TempFolder()
+        MainSteps.fortranOutBkwStep5Dir = dir
+        Dim fileNameIn As String = dir & "\RiskCalcV5.in"
+
+        Assert.True(BuildFortranInputFile("Clean-up", "One", fileNameIn, New ListBox, New Button, New Button,
+                                          False, False, 0, False, 1, "Individual", "None", "Forward"))
+        Assert.Contains("'F',-1,1e-5,1,   'Arsenic'", File.ReadAllText(Path.Combine(dir, "RiskCalcV5.in")))
+        RunRiskCalc(dir)
+        Assert.True(readBackcalculationDataFile())
+        ' Soil: min(1e-5 / (3.75 x 1.5), 1 / (3.75 / 0.0003)); indoor air: 1e-5 / (3.75 x 4.3)
+        Assert.Equal(1.0E-5 / (3.75 * 1.5), Val(MainSteps.PD.RDC.DCchemConcentrations_BackCalcStr(0, 0)), 10)
+        Assert.Equal(1.0E-5 / (3.75 * 4.3), Val(MainSteps.PD.RDC.DCchemConcentrations_BackCalcStr(1, 0)), 10)
+
+        Assert.True(BuildFortranInputFile("Risk", "Three", fileNameIn, New ListBox, New Button, New Button,
+                                          False, False, 0, False, 1, "Individual", "None", "BackCalc"))
+        RunRiskCalc(dir)
+        Assert.Equal(1.0E-5, RiskOf(dir, "Arsenic", "1"), 9)
+        Assert.Equal(1.0E-4, RiskOf(dir, "Benzene", "1"), 8)
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' Monte Carlo risk run through Step 5's own Start Simulation: the form writes the input, starts
+    ' the engine in FOR_temp\Fwd\Step5 and reads its status file back.
+    <Fact>
+    Public Sub MonteCarloRiskRunFromTheStep5Form()
+        MakeProject()
+        With MainSteps.PD.RecTb
+            .RecTB_MC_RowCount = 1
+            .RecTB_MC_UserDataStr = New String(,) {{"Uniform"}, {"0"}, {"0"}, {"2"}, {"4"}}
+            .RecTB_MC_Tag = New String() {"IF"}
+            .RecTB_MC_Descriptions = New String() {"Intake factor"}
+            .RecTB_MC_Units = New String() {"-"}
+        End With
+        MainSteps.PD.tbMCruns = "20"
+        MainSteps.PD.tbMCkey = "7"
+        MainSteps.PD.rbMCselectKeyChecked = True
+        Dim user As String = TempFolder()
+        Dim fwd As String = Path.Combine(user, "FOR_temp", "Fwd", "Step5")
+        Directory.CreateDirectory(fwd)
+        Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Fwd", "Step3"))
+        Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Bkw", "Step5"))
+        MainSteps.RISC5userDirPath = user
+        MainSteps.fortranOutFwdStep3Dir = user & "\FOR_temp\Fwd\Step3"
+        MainSteps.fortranOutFwdStep5Dir = user & "\FOR_temp\Fwd\Step5"
+        MainSteps.fortranOutBkwStep5Dir = user & "\FOR_temp\Bkw\Step5"
+        MainSteps.TopLevelPathRiskcalcV5Exe = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
+
+        ' A main window that is not shown has its Risk/Clean-up choice hidden: Monte Carlo mode.
+        Using mainForm As New MainSteps, form As New Step5_Risk
+            form.Step5RiscPtr = mainForm
+            form.Show()
+            CType(form.Controls.Find("StartSimulation", True)(0), Button).PerformClick()
+            Assert.True(CType(form.Controls.Find("ProgressLB", True)(0), ListBox).Items.Contains("Risk calculations completed"))
+        End Using
+        Assert.Equal(1, MainSteps.PD.Step_5CalcType_Complete)
+        Assert.Equal(New String() {"Completed successfully", "20"}, File.ReadAllLines(Path.Combine(fwd, "RiskCalc.msg")))
+        ' Each run: total risk = IF x (sum of C x SF), IF drawn between 2 and 4.
+        Dim perUnitIntake As Double = 10 * 1.5 + 0.1 * 4.3 + 20 * 0.055 + 0.5 * 0.0078
+        Dim lines() As String = File.ReadAllLines(Path.Combine(fwd, "RiskMCexcel_risk.out"))
+        Assert.Equal(6 + 20 + 1, lines.Length)
+        For run As Integer = 6 To 25
+            Assert.InRange(Double.Parse(lines(run).Split(ControlChars.Tab)(2), Globalization.CultureInfo.InvariantCulture) / perUnitIntake, 1.99999, 4.00001)
+        Next
+        Directory.Delete(user, True)
+    End Sub
+
+End Class
