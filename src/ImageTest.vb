@@ -24,7 +24,7 @@ Public Class ImageTest
 
             BitMapsPath = MainSteps.UIrisc5Path & "\Bitmaps"
 
-            imgFromFile = Image.FromFile(BitMapsPath & "\Check_bmp.gif")
+            imgFromFile = Image.FromStream(IO.File.OpenRead(BitMapsPath & "\Check_bmp.gif"))
 
             ' The thumbnail is square with side equal to the button height, so a wider image is
             ' squeezed. The callback is Nothing, so abort is never used.
@@ -37,7 +37,7 @@ Public Class ImageTest
 
 
             BmpBaseFromFileName = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\Surface Soil onsite.gif"
-            BmpBaseFromFile = New Bitmap(BmpBaseFromFileName)
+            BmpBaseFromFile = New Bitmap(IO.File.OpenRead(BmpBaseFromFileName))
 
 
             key = "Surface Soil onsite.gif"

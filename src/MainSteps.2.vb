@@ -416,7 +416,7 @@ Partial Public Class MainSteps
             Try
                 ' MkDir throws if the folder already exists, so the error is ignored on every
                 ' start after the first.
-                MkDir("C:\RISC5userDir/ProjectDir")
+                MkDir(RISC5userDirPath & "/ProjectDir")
             Catch exSystem As System.Exception
             End Try
 
@@ -424,7 +424,7 @@ Partial Public Class MainSteps
             ' and loading goes on to the registry check.
             Try
                 freeTimeExceeded = freeTimeExceededCheck()
-                Dim k = "C:\RISC5userDir\ProjectDir"
+                Dim k = RISC5userDirPath & "\ProjectDir"
 
                 freeFileTimesExceeded = freeFileTimeExceededCheck(k)
 

@@ -302,8 +302,6 @@ Public Sub Flush_ExcelDotExe_TimerEventProcessor(ByVal myObject As Object, _
                 ProjectPathDuplicate = "" '** no project duplicate when running an installed version
             End If
 
-            ' All user folders sit under this fixed root, whatever the exe location.
-            RISC5userDirPath = "C:\" & "RISC5userDir"
             GWFTdllCopiedPathFwd = RISC5userDirPath & "\FOR_temp\Fwd\Step3\GWFT.dll"
             GWFTdllCopiedPathBkw = RISC5userDirPath & "\FOR_temp\Bkw\Step5\GWFT.dll"
 
@@ -441,7 +439,7 @@ Public Sub Flush_ExcelDotExe_TimerEventProcessor(ByVal myObject As Object, _
             Try
                 ' Windows accepts the forward slash here. loc 3 usually means the Help folder
                 ' already exists, and the copies still go ahead.
-                MkDir("C:\RISC5userDir/Help")
+                MkDir(RISC5userDirPath & "/Help")
                 loc = 2
             Catch ex As Exception
                 loc = 3 '** if helpDir already there will get the exception here

@@ -254,16 +254,16 @@ Partial Public Class MainSteps
             ' Unlike the other databases, the internal database is read from the program folder,
             ' not from InputsPath.
             ModuleGlobalVariables.project_fullPath_RISC_Internal_Database = UIrisc5Path & "\InputFiles\RISC Internal Database.XLS"
-            ModuleGlobalVariables.project_fullPath_Human_Receptor_database(0) = InputsPath & "\Human Receptor database.XLS"
-            ModuleGlobalVariables.project_fullPath_Human_Receptor_database(1) = InputsPath & "\Human Receptor database.XLS"
+            ModuleGlobalVariables.project_fullPath_Human_Receptor_database(0) = InputsPath & "\Human receptor database.XLS"
+            ModuleGlobalVariables.project_fullPath_Human_Receptor_database(1) = InputsPath & "\Human receptor database.XLS"
 
-            ModuleGlobalVariables.project_fullPath_Eco_Receptor_database = InputsPath & "\Eco Receptor Calculations.XLS"
+            ModuleGlobalVariables.project_fullPath_Eco_Receptor_database = InputsPath & "\ECO Receptor Calculations.XLS"
 
             ModuleGlobalVariables.project_fullPath_Soil_properties_database = InputsPath & "\Soil properties database.XLS"
 
             ModuleGlobalVariables.project_fullPath_Eco_Results_format_template = InputsPath & "\Eco Results format template.XLS"
             ' This is the same file as project_fullPath_Eco_Receptor_database above.
-            ModuleGlobalVariables.project_fullPath_Eco_Receptor_Calculations = InputsPath & "\Eco Receptor Calculations.XLS"
+            ModuleGlobalVariables.project_fullPath_Eco_Receptor_Calculations = InputsPath & "\ECO Receptor Calculations.XLS"
 
             PDNS.DefaultExt = ".PRJ"
 

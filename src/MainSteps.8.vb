@@ -538,29 +538,29 @@ Partial Public Class MainSteps
                     Dim imagepath As String
                     Step3combinedDirectConcentrationsAndOrModels.LabelDC1.Text = PD.DCsourcesInUseTitle(0)
                     ' Titles other than Soil, Surface Water and Sediment leave the button image as
-                    ' designed. Image.FromFile throws when the bitmap file is missing, which ends
+                    ' designed. File.OpenRead throws when the bitmap file is missing, which ends
                     ' in the catch below.
                     If PD.DCsourcesInUseTitle(0) = "Soil" Then
                         imagepath = UIrisc5Path & "\Bitmaps\soil w grass profile.jpg"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromFile(imagepath)
+                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(0) = "Surface Water" Then
                         imagepath = UIrisc5Path & "\Bitmaps\b lake.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromFile(imagepath)
+                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(0) = "Sediment" Then
                         imagepath = UIrisc5Path & "\Bitmaps\crab.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromFile(imagepath)
+                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     End If
                     Step3combinedDirectConcentrationsAndOrModels.LabelDC2.Text = PD.DCsourcesInUseTitle(1)
 
                     If PD.DCsourcesInUseTitle(1) = "Soil" Then
                         imagepath = UIrisc5Path & "\Bitmaps\soil w grass profile.jpg"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromFile(imagepath)
+                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(1) = "Surface Water" Then
                         imagepath = UIrisc5Path & "\Bitmaps\b lake.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromFile(imagepath)
+                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(1) = "Sediment" Then
                         imagepath = UIrisc5Path & "\Bitmaps\crab.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromFile(imagepath)
+                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     End If
 
                 End If

@@ -68,7 +68,11 @@ Partial Public Class MainSteps
     Public Shared fortranOutFwdStep3Dir As String
     Public Shared fortranOutFwdStep5Dir As String
     Public Shared fortranOutBkwStep5Dir As String
-    Public Shared RISC5userDirPath As String
+    ''' <summary>
+    ''' All user folders sit under this fixed root, whatever the exe location: C:\RISC5userDir on
+    ''' Windows, and the same folder in the user's home elsewhere, where "C:" names no drive.
+    ''' </summary>
+    Public Shared RISC5userDirPath As String = If(IO.Path.DirectorySeparatorChar = "\"c, "C:\", Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\") & "RISC5userDir"
 
     ''' <summary>
     ''' Starts at -1. This is Int16 while the argument code below is Integer, so values stored here

@@ -10,7 +10,8 @@ Module ModuleBuildRiskCalcV5in
     ''' in single quotes. Blocks in order: run settings, chemicals with their Step 4 chemical-specific
     ''' (toxicity) values, the exposure routes in use, the receptor parameters, the exposure point
     ''' concentrations, and for a clean-up pass its targets. Returns False after a message when a
-    ''' value is missing or the file cannot be written.
+    ''' value is missing or the file cannot be written. GoBackB and ContinueB are left as they are;
+    ''' the callers show them once the run has finished.
     ''' </summary>
     Public Function BuildFortranInputFile(ByVal RiskOrCleanup As String, ByVal passOneTwoThree As String, ByVal fileNameIn As String,
                                           ByVal ProgressLB As ListBox, ByVal GoBackB As Button, ByVal ContinueB As Button,

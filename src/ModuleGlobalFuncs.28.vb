@@ -225,7 +225,7 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
     Public Sub myManual()          '-- open the help file
         Dim RISC5HLPFname As String
         ' The help file is looked for under UIrisc5Path in the Help folder.
-        RISC5HLPFname = UIrisc5Path & "\Help\RISC95.HLP"
+        RISC5HLPFname = UIrisc5Path & "\Help\Risc95.hlp"
         myProcess.StartInfo.FileName = RISC5HLPFname
         myProcess.Start()
     End Sub

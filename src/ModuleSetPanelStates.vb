@@ -51,11 +51,11 @@ Module ModuleSetPanelStates
                         ' Any Step2Choice other than "Human" gets the ecological text and image.
                         My.Forms.MainSteps.LabelStep4Text.Text = "Describe the Receptors"
                         Dim theFilePath_Image1 As String = UIrisc5Path & ("\Bitmaps\b family trans.gif")
-                        My.Forms.MainSteps.Step4.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
+                        My.Forms.MainSteps.Step4.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
                         My.Forms.MainSteps.LabelStep5Text.Text = "Make Risk Calculations"
                     Else  ''eco
                         Dim theFilePath_Image1 As String = UIrisc5Path & ("\Bitmaps\pawprint.gif")
-                        My.Forms.MainSteps.Step4.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
+                        My.Forms.MainSteps.Step4.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
                         My.Forms.MainSteps.LabelStep4Text.Text = "Ecological Risk Evaluation"
                         My.Forms.MainSteps.LabelStep5Text.Text = "Make Food Web Calculations"
                     End If
@@ -181,7 +181,7 @@ Original_End:
         Dim theFilePath_YellowSquare As String
         Dim theFilePath_Image1 As String
         Dim theFilePath_Image2 As String
-        ' Each Image.FromFile call reads the bitmap from disk again. If a file is missing, the
+        ' Each image load reads the bitmap from disk again. If a file is missing, the
         ' exception stops the remaining assignments for that step, so its Enabled state may not be
         ' updated. The routine then returns False.
         Try
@@ -196,77 +196,77 @@ Original_End:
 
                 If panelName = "Step1" Then
                     If test = "Yellow" Then
-                        .pbStep1.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                        .LabelStep1.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .LabelStep1Text.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .pbStep1.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                        .LabelStep1.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .LabelStep1Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         MainstepsPanel.Step1.Enabled = True
                     ElseIf test = "Gray" Then
-                        .pbStep1.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                        .LabelStep1.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .LabelStep1Text.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                        .pbStep1.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                        .LabelStep1.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .LabelStep1Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                         MainstepsPanel.Step1.Enabled = False
                     End If
                 ElseIf panelName = "Step2" Then
                     If test = "Yellow" Then
-                        .pbStep2.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                        .LabelStep2.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .pbStep2.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                        .LabelStep2.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         ' Step2's text label takes the large rectangle bitmap, while the other
                         ' steps' text labels take the square one.
-                        .LabelStep2Text.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
+                        .LabelStep2Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
                         MainstepsPanel.Step2.Enabled = True
                     ElseIf test = "Gray" Then
-                        .pbStep2.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                        .LabelStep2.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .LabelStep2Text.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
+                        .pbStep2.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                        .LabelStep2.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .LabelStep2Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
                         MainstepsPanel.Step2.Enabled = False
                     End If
                 ElseIf panelName = "Step3" Then
                     If test = "Yellow" Then
-                        .pbStep3.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                        .LabelStep3.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .LabelStep3Text.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .pbStep3.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                        .LabelStep3.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .LabelStep3Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         MainstepsPanel.Step3.Enabled = True
                     ElseIf test = "Gray" Then
-                        .pbStep3.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                        .LabelStep3.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .LabelStep3Text.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                        .pbStep3.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                        .LabelStep3.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .LabelStep3Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                         MainstepsPanel.Step3.Enabled = False
                     End If
                 ElseIf panelName = "Step4" Then
                     If test = "Yellow" Then
-                        .pbStep4.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                        .LabelStep4.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .LabelStep4Text.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .pbStep4.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                        .LabelStep4.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .LabelStep4Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         MainstepsPanel.Step4.Enabled = True
                     ElseIf test = "Gray" Then
-                        .pbStep4.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                        .LabelStep4.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .LabelStep4Text.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                        .pbStep4.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                        .LabelStep4.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .LabelStep4Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                         MainstepsPanel.Step4.Enabled = False
                     End If
                 ElseIf panelName = "Step5" Then
                     If test = "Yellow" Then
-                        .pbStep5.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                        .LabelStep5.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .LabelStep5Text.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .pbStep5.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                        .LabelStep5.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .LabelStep5Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         MainstepsPanel.Step5.Enabled = True
 
                         ' The Step 5 radio buttons and their panel follow the Step5 colour and
                         ' enabled state. They are only shown when set__Step_3_complete__Flag makes
                         ' them visible.
-                        .Step5Risk.BackgroundImage = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .Step5CleanUpLevels.BackgroundImage = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .RadioPanelStep5.BackgroundImage = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .Step5Risk.BackgroundImage = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .Step5CleanUpLevels.BackgroundImage = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .RadioPanelStep5.BackgroundImage = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         MainstepsPanel.Step5.Enabled = True
                         MainstepsPanel.Step5Risk.Enabled = True
                         MainstepsPanel.Step5CleanUpLevels.Enabled = True
 
                     ElseIf test = "Gray" Then
-                        .pbStep5.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
+                        .pbStep5.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
                         ' The Step5 number label gets the gray rectangle here, while the other
                         ' steps' number labels get the gray square.
-                        .LabelStep5.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                        .LabelStep5Text.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                        .LabelStep5.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                        .LabelStep5Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                         MainstepsPanel.Step5.Enabled = False
                         ' BackColor is reset to the system control colour before the gray
                         ' background image is applied.
@@ -275,23 +275,23 @@ Original_End:
                         .RadioPanelStep5.BackColor = System.Drawing.SystemColors.Control
 
 
-                        .Step5Risk.BackgroundImage = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .Step5CleanUpLevels.BackgroundImage = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .RadioPanelStep5.BackgroundImage = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                        .Step5Risk.BackgroundImage = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .Step5CleanUpLevels.BackgroundImage = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .RadioPanelStep5.BackgroundImage = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                         MainstepsPanel.Step5.Enabled = False
                         MainstepsPanel.Step5Risk.Enabled = False
                         MainstepsPanel.Step5CleanUpLevels.Enabled = False
                     End If
                 ElseIf panelName = "Step6" Then
                     If test = "Yellow" Then
-                        .pbStep6.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                        .LabelStep6.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
-                        .LabelStep6Text.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                        .pbStep6.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                        .LabelStep6.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
+                        .LabelStep6Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                         MainstepsPanel.Step6.Enabled = True
                     ElseIf test = "Gray" Then
-                        .pbStep6.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                        .LabelStep6.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
-                        .LabelStep6Text.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                        .pbStep6.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                        .LabelStep6.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
+                        .LabelStep6Text.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                         MainstepsPanel.Step6.Enabled = False
 
                     End If
@@ -639,7 +639,7 @@ Original_End:
             Else
                 theFilePath_YellowSquare = UIrisc5Path & ("\Bitmaps\Gray Rectangle Lg.gif")
             End If
-            localControl.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+            localControl.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
 
         Catch ex As Exception
             GlobalCatchMessage("", "ModuleSetPanelStates", "setControlTypeColor", ex.Message)
@@ -839,8 +839,8 @@ Original_End:
 
             If argStep4n = "Step4bHuman" Then
                 If argColor = "Yellow" Then
-                    Step4MasterPanel.pbStep4bHuman.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                    Step4MasterPanel.LabelStep4bHumanText.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                    Step4MasterPanel.pbStep4bHuman.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                    Step4MasterPanel.LabelStep4bHumanText.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                     ' With direct media and Monte Carlo chosen in Step 3, Monte Carlo is forced on
                     ' and the choice is hidden. The label then names the Monte Carlo parameters.
                     If PD.nDirectMedia > 0 Then
@@ -857,8 +857,8 @@ Original_End:
                     End If
 
                 ElseIf argColor = "Gray" Then
-                    Step4MasterPanel.pbStep4bHuman.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                    Step4MasterPanel.LabelStep4bHumanText.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                    Step4MasterPanel.pbStep4bHuman.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                    Step4MasterPanel.LabelStep4bHumanText.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                     If PD.nDirectMedia > 0 Then
                         Step4MasterPanel.Step4bHumanDeterministic.Visible = False
                         Step4MasterPanel.Step4bHumanMonteCarlo.Visible = False
@@ -877,19 +877,19 @@ Original_End:
                 End If
             ElseIf argStep4n = "Step4cHuman" Then
                 If argColor = "Yellow" Then
-                    Step4MasterPanel.pbStep4cHuman.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                    Step4MasterPanel.LabelStep4cHumanText.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                    Step4MasterPanel.pbStep4cHuman.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                    Step4MasterPanel.LabelStep4cHumanText.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                 ElseIf argColor = "Gray" Then
-                    Step4MasterPanel.pbStep4cHuman.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                    Step4MasterPanel.LabelStep4cHumanText.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                    Step4MasterPanel.pbStep4cHuman.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                    Step4MasterPanel.LabelStep4cHumanText.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                 End If
             ElseIf argStep4n = "Step4dHuman" Then
                 If argColor = "Yellow" Then
-                    Step4MasterPanel.pbStep4dHuman.Image = System.Drawing.Image.FromFile(theFilePath_Image2)
-                    Step4MasterPanel.LabelStep4dHumanText.Image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                    Step4MasterPanel.pbStep4dHuman.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image2))
+                    Step4MasterPanel.LabelStep4dHumanText.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                 ElseIf argColor = "Gray" Then
-                    Step4MasterPanel.pbStep4dHuman.Image = System.Drawing.Image.FromFile(theFilePath_Image1)
-                    Step4MasterPanel.LabelStep4dHumanText.Image = System.Drawing.Image.FromFile(theFilePath_GraySquare)
+                    Step4MasterPanel.pbStep4dHuman.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_Image1))
+                    Step4MasterPanel.LabelStep4dHumanText.Image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_GraySquare))
                 End If
             End If
 
@@ -954,7 +954,7 @@ Original_End:
             End If
             For Each localControl In theParentControl.Controls
                 If localControl.GetType Is GetType(Panel) Then
-                    localControl.image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                    localControl.image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                 End If
             Next localControl
         Catch ex As Exception
@@ -1043,7 +1043,7 @@ Original_End:
             End If
             For Each localControl In theParentControl.Controls
                 If localControl.GetType Is GetType(Panel) Then
-                    localControl.image = System.Drawing.Image.FromFile(theFilePath_YellowSquare)
+                    localControl.image = System.Drawing.Image.FromStream(IO.File.OpenRead(theFilePath_YellowSquare))
                 End If
             Next localControl
         Catch ex As Exception

@@ -47,11 +47,11 @@ Partial Public Class Step3a
                 ' keeps "\Bitmaps\x.gif", which is then rebased onto UIrisc5Path.
                 ipath = InStr(PD.BmpBase1Filename.ToUpper, ("UIrisc5").ToUpper)
                 BmpBase1Name = Mid(PD.BmpBase1Filename, ipath + Len("UIrisc5"))
-                BmpBase1 = New Bitmap(UIrisc5Path & BmpBase1Name)
+                BmpBase1 = New Bitmap(IO.File.OpenRead(UIrisc5Path & BmpBase1Name))
             Catch ex As Exception
                 ' Any failure to load the stored diagram falls back to the on-site surface soil
                 ' picture, so the step always has a base bitmap.
-                BmpBase1 = New Bitmap(UIrisc5Path & "\Bitmaps_bmp\onsite\Surface Soil onsite.gif")
+                BmpBase1 = New Bitmap(IO.File.OpenRead(UIrisc5Path & "\Bitmaps_bmp\onsite\Surface Soil onsite.gif"))
             End Try
 
             'default button states
@@ -194,7 +194,7 @@ Partial Public Class Step3a
                 Dim BmpFile As String, tPath As String
                 tPath = UIrisc5Path & "\Bitmaps"
                 BmpFile = tPath & "\Check_bmp.gif"
-                tImage = System.Drawing.Image.FromFile(BmpFile)
+                tImage = System.Drawing.Image.FromStream(IO.File.OpenRead(BmpFile))
                 ' The thumbnail is square with a side equal to the button height, e.g. a 30 px
                 ' button gets a 30x30 checkmark.
                 tButton.Image = tImage.GetThumbnailImage(tButton.Height, tButton.Height, Nothing, IntPerPtr)

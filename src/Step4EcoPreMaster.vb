@@ -52,7 +52,7 @@ Public Class Step4EcoPreMaster
                     lbSWsedSoil.Text = "Surface Water"
                     Dim Str As String = MainSteps.UIrisc5Path & "\Bitmaps\b fish trans.gif"
                     ' Changes the image on the step selector form, not on this form.
-                    My.Forms.MainSteps.Step4.Image = Image.FromFile(Str)
+                    My.Forms.MainSteps.Step4.Image = Image.FromStream(IO.File.OpenRead(Str))
                 Else
                     pnlViewFirstCriteria.Visible = False
                 End If
@@ -86,7 +86,7 @@ Public Class Step4EcoPreMaster
                 Dim Str As String = MainSteps.UIrisc5Path & "\Bitmaps\soil w grass profile.jpg"
                 ' The soil picture replaces the surface water button image, so the one button
                 ' serves both food web types.
-                pbViewFirstCriteria.Image = Image.FromFile(Str)
+                pbViewFirstCriteria.Image = Image.FromStream(IO.File.OpenRead(Str))
             End If
 
             setStep4EcoPreMasterPanelsColorYellowArgs(Me)

@@ -925,17 +925,17 @@ finale:
                 ' Reset Background image if aquatic or terrestrial is chosen. 
                 Dim fileName As String
                 ' An aquatic web without surface water keeps the existing background image.
-                ' Image.FromFile throws if the bitmap is absent, and the Catch below handles it.
+                ' File.OpenRead throws if the bitmap is absent, and the Catch below handles it.
                 If MainSteps.PD.aquaticFoodWeb Then
                     If MainSteps.PD.ExposureMediaSW Then
                         fileName = MainSteps.UIrisc5Path & "\Bitmaps\b fish trans.gif"
-                        MainSteps.Step4.Image = Image.FromFile(fileName)
+                        MainSteps.Step4.Image = Image.FromStream(IO.File.OpenRead(fileName))
                     End If
 
                 Else
 
                     fileName = MainSteps.UIrisc5Path & "\Bitmaps\justworms.jpg"
-                    MainSteps.Step4.Image = Image.FromFile(fileName)
+                    MainSteps.Step4.Image = Image.FromStream(IO.File.OpenRead(fileName))
 
                 End If
             Else

@@ -38,7 +38,7 @@ Public Class ViewAllResults
             End If
 
 
-            VCfNameResTarg = "Master macros.xls"
+            VCfNameResTarg = "Master macros.XLS"
 
             '----------------------------------------------------
             'Copy the master macro file from InputFiles to the

@@ -1694,27 +1694,27 @@ Public Class Step2
                 ' OnSite is.
                 bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\"
                 bmpFName = "Direct Source IAir.gif"
-                BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+                BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
             ElseIf SourceChosen = "OAir" Then
                 bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\"
                 bmpFName = "Direct Source OAir.gif"
-                BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+                BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
             ElseIf SourceChosen = "SoiltoIAir" Then
                 bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\"
                 bmpFName = "Soil Onsite IAir.gif"
-                BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+                BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
             ElseIf SourceChosen = "SoilGas" Then
                 bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\"
                 bmpFName = "SoilGas Onsite IAir.gif"
-                BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+                BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
             ElseIf SourceChosen = "SW" Then
                 bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\"
                 bmpFName = "SW onsite.gif"
-                BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+                BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
             ElseIf SourceChosen = "SWSed" Then
                 bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\onsite\"
                 bmpFName = "SW onsite.gif"
-                BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+                BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
             End If
             ' Always True, even after a failed load. A source not matched above keeps the previous
             ' bitmap.
@@ -1856,9 +1856,9 @@ Public Class Step2
             End If
             ' The load is tried again once. A second failure goes up to GetBitmapFile, whose catch
             ' absorbs it.
-            BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+            BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
         Catch ex As Exception
-            BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+            BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
         End Try
     End Sub    'getbmpfilenamesoil
     '=============================================================================
@@ -1940,9 +1940,9 @@ Public Class Step2
                     End If
                 End If
             End If
-            BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+            BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
         Catch ex As Exception
-            BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+            BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
         End Try
     End Sub    'getBMPFilenameSatsoil
     '================================================================
@@ -2027,9 +2027,9 @@ Public Class Step2
                     End If
                 End If
             End If
-            BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+            BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
         Catch ex As Exception
-            BmpBase1 = New Bitmap(saveFileName(bmpDir & bmpFName))
+            BmpBase1 = New Bitmap(IO.File.OpenRead(saveFileName(bmpDir & bmpFName)))
         End Try
     End Sub    'getBMPFilenameGW
 

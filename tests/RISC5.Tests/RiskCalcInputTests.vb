@@ -10,6 +10,7 @@ Public Class RiskCalcInputTests
         MainSteps.PDNS = New MainSteps.ProjectData_NonSer
         MainSteps.PD.ProjectDesc = "Risk test"
         MainSteps.PD.Step2Choice = "Human"
+        MainSteps.PD.Step3HumanDCdeterministicChosen = True
         MainSteps.PD.rbUseURF = True
         MainSteps.PD.rbUseRfC = True
 
@@ -84,7 +85,7 @@ Public Class RiskCalcInputTests
         Assert.Equal("Completed successfully", File.ReadAllLines(Path.Combine(dir, "RiskCalc.msg"))(0))
     End Sub
 
-    ' The risk column of RiskCalcV5.out for one chemical and route.
+    ' A column of RiskCalcV5.out for one chemical and route: 6 the risk, 7 the hazard quotient.
     Private Shared Function RiskOf(ByVal dir As String, ByVal chem As String, ByVal route As String, Optional ByVal column As Integer = 6) As Double
         For Each line As String In File.ReadAllLines(Path.Combine(dir, "RiskCalcV5.out"))
             Dim f() As String = line.Split(ControlChars.Tab)

@@ -72,6 +72,7 @@ Public Class ShippedDataTests
                 Assert.Equal(New String() {"Residential adult", "Residential child"}, MainSteps.PD.RDBMC(sheet).RecDBandMC_Col_Descriptions)
             Next
 
+            ' MainSteps_Load raises this flag after SetInitialStates.
             MainSteps.PDNS.CHEM.needToRead_Chem_DB_names = True
             Assert.True(getChemDataBoundsPRJ(), Said())
             Assert.Equal(New String() {"Benzene", "Toluene", "Trichloroethylene"}, MainSteps.PDNS.CHEM.Chem_names)
@@ -94,6 +95,7 @@ Public Class ShippedDataTests
         Finally
             watcher.Stop()
             Directory.SetCurrentDirectory(cwd)
+            Try : Directory.Delete(userDir, True) : Catch : End Try
         End Try
         Assert.True(messages.Count = 0, Said())
     End Sub
