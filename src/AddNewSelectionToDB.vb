@@ -30,7 +30,7 @@ Public Class AddNewSelectionToDB
     ''' OK is offered only while a name is given.
     ''' </summary>
     Private Sub NewSelectionName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewSelectionName.TextChanged
-        btOK.Enabled = True
+        btOK.Enabled = (Trim(NewSelectionName.Text) <> "")
     End Sub
 
     ''' <summary>

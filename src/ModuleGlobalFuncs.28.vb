@@ -409,10 +409,10 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
                 PD.myUserData.userSystemCode = PD.myUserData.userSystemCode & "0"
             End If
             ' X86 is tested before 64, so an identifier containing both yields "3". A missing
-            ' Identifier value makes ToUpper throw, which ends in the catch and returns False.
-            If InStr((PD.myUserData.X86or64bitFromRegistry.ToUpper), "X86") > 0 Then
+            ' Identifier value (no such key off Windows) adds "0".
+            If InStr(UCase(PD.myUserData.X86or64bitFromRegistry), "X86") > 0 Then
                 PD.myUserData.userSystemCode = PD.myUserData.userSystemCode & Trim("3")
-            ElseIf InStr((PD.myUserData.X86or64bitFromRegistry.ToUpper), "64") > 0 Then
+            ElseIf InStr(UCase(PD.myUserData.X86or64bitFromRegistry), "64") > 0 Then
                 PD.myUserData.userSystemCode = PD.myUserData.userSystemCode & Trim("6")
             Else
                 PD.myUserData.userSystemCode = PD.myUserData.userSystemCode & Trim("0")
