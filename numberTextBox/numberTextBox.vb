@@ -24,7 +24,17 @@ Namespace numberTextBox
         Public Property DefaultValueStr As String = ""
         ' "None", "Range" or "Default"
         Public Property ValueCheck As String = "None"
+        ' The forms set the decimal mark after the text, so the colour is set again here.
+        Private useComma As Boolean
         Public Property UseCommaInNumber As Boolean
+            Get
+                Return useComma
+            End Get
+            Set(ByVal value As Boolean)
+                useComma = value
+                setBackColor()
+            End Set
+        End Property
         ' takes "Use Kow" (uptake factor for plants)
         Public Property UseKow As Boolean
         ' takes a CAS number, e.g. 71-43-2
@@ -36,8 +46,9 @@ Namespace numberTextBox
         Public Property ComboBoxDependent As Boolean
         Public Property ComboBoxItemSelected As Boolean
 
-        ' Text when the box got the focus; only an entry changed since then is refused.
-        Private textAtEnter As String = ""
+        ' Text when the box got the focus; only an entry changed since then is refused. Nothing
+        ' until the box is entered: Mono validates every box of a form as it closes.
+        Private textAtEnter As String = Nothing
 
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
             textAtEnter = Text
@@ -47,7 +58,7 @@ Namespace numberTextBox
         Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
             Dim msg As String
 
-            If Text <> textAtEnter Then
+            If textAtEnter IsNot Nothing AndAlso Text <> textAtEnter Then
                 msg = entryMessage()
                 If msg <> "" Then
                     MsgBox(msg)

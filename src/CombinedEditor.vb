@@ -563,11 +563,10 @@ exitLabel:
                 End If
                 .UseCommaInNumber = NR.UseCommaInNumber
                 .Text = fromProgNum_toNtb(valueStr)
-                ' Bounds are looked up by on-screen row position, not by indexPacketsOrCS, so the
-                ' Min and Max arrays must follow the order rows are shown in. A parameter that is
-                ' not in use gets no row and uses no slot.
-                .Min = PDNS.XLS_ChemicalSpecificMin(indexParamInUseRow)
-                .Max = PDNS.XLS_ChemicalSpecificMax(indexParamInUseRow)
+                ' Bounds are looked up by the parameter's Chemical-Specific index, so a parameter
+                ' that is not in use and gets no row does not shift the bounds of the rows below.
+                .Min = PDNS.XLS_ChemicalSpecificMin(indexPacketsOrCS)
+                .Max = PDNS.XLS_ChemicalSpecificMax(indexPacketsOrCS)
                 .TextAlign = HorizontalAlignment.Right
                 TextboxAccessibleName(indexTextbox) = .AccessibleName
                 If indexPacketsOrCS <= CHEMvariableNamesbound Then

@@ -39,6 +39,7 @@ Public Class DynamicInputFormStep3DC
             ElseIf ptrType.ToUpper = "Step3CombinedPtr".ToUpper Then
                 Step3CombinedPtr.Visible = False
             End If
+            UnscrolledY = DCconcentrationTitle.Location.Y
             ' If the rows cannot be built the load stops with the form already visible.
             If Not (buildDCconcentrationsEditSets(top)) Then Exit Sub
             'built at runtime

@@ -41,6 +41,10 @@ Partial Public Class MainSteps
             ' The file may have been moved or renamed since it was written; Save goes back to it.
             PD.CurrentSaveFileName = fileName
             PD.CurrentShortFileName = Path.GetFileName(fileName)
+            ' checkForNoUserUniqueSoilsInPRJfile compares the soils the project was saved with
+            ' and those of the soil database now in use.
+            PD.SOILTest.SOILDBuniquePRJ = PD.SOILDB
+            If Not GetTheSoilDBdata(PDNS.DB, PD.SOILTest.SOILDBuniqueEXCEL) Then Exit Try
 
             If createEXCELdataPacketStructurePairsFromPRJfile(exitNOW) AndAlso _
                synchronizeChemicalArrays() AndAlso _

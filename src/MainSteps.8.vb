@@ -542,25 +542,25 @@ Partial Public Class MainSteps
                     ' in the catch below.
                     If PD.DCsourcesInUseTitle(0) = "Soil" Then
                         imagepath = UIrisc5Path & "\Bitmaps\soil w grass profile.jpg"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
+                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(0) = "Surface Water" Then
                         imagepath = UIrisc5Path & "\Bitmaps\b lake.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
+                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(0) = "Sediment" Then
                         imagepath = UIrisc5Path & "\Bitmaps\crab.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
+                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     End If
                     Step3combinedDirectConcentrationsAndOrModels.LabelDC2.Text = PD.DCsourcesInUseTitle(1)
 
                     If PD.DCsourcesInUseTitle(1) = "Soil" Then
                         imagepath = UIrisc5Path & "\Bitmaps\soil w grass profile.jpg"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
+                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(1) = "Surface Water" Then
                         imagepath = UIrisc5Path & "\Bitmaps\b lake.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
+                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     ElseIf PD.DCsourcesInUseTitle(1) = "Sediment" Then
                         imagepath = UIrisc5Path & "\Bitmaps\crab.gif"
-                        Step3combinedDirectConcentrationsAndOrModels.bDC1.Image = Image.FromStream(IO.File.OpenRead(imagepath))
+                        Step3combinedDirectConcentrationsAndOrModels.bDC2.Image = Image.FromStream(IO.File.OpenRead(imagepath))
                     End If
 
                 End If
@@ -662,6 +662,7 @@ Partial Public Class MainSteps
                                 PDNS.MapStep3aIndexGroupButtonsRequired(groupingCount) = row - Map_Step3a_data_first_row
                                 PD.GroupStep3aButtonsInUse(row - Map_Step3a_data_first_row) = True
                             End If
+                            If Not updateGroupFTDefns(UBound(Split(titleStr, ",")), Split(titleStr, ","), row - Map_Step3a_data_first_row) Then Exit Function
                             modelNameFound = True
                         End If
                     Next

@@ -364,6 +364,12 @@ Public Class MainStepsForm
             If PD.Step2Choice = "Ecological" Then
                 If Not create_ECOtbPRJandEXCEL_fromECOstructure(PDNS.ECO_REC, PD.ECOtbPRJ, True, True) Then Exit Function
             End If
+            ' The soils go with every project, read here if no step has needed them yet, since
+            ' opening compares them with the soil database of that day.
+            If PD.SOILDB.needToRead_FandT_DB_soil Then
+                If Not GetTheSoilDBdata(PDNS.DB, PD.SOILDB) Then Exit Function
+                PD.SOILDB.needToRead_FandT_DB_soil = False
+            End If
             If Not create_SOILtbPRJandEXCEL_fromSoilStructure(PD.SOILDB, PD.SOILtbPRJ, True, True) Then Exit Function
             ' 0 is the deterministic receptor database and 1 the Monte Carlo one.
             ReDim PD.RecDBMCtbPRJ(1)

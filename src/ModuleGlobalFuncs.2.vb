@@ -337,11 +337,11 @@ readAllSWQcriteriaData_Exit:
             For fileNum = 0 To numberOfFiles
 
                 orig_fp = PD.theFiles(indexTheFiles).oneFile(fileNum).fullPath
-                ' LastIndexOf is 0-based and Mid is 1-based, so fname keeps the leading backslash:
-                ' "C:\a\b.dat" gives "\b.dat". That is why no separator is added between dirName
-                ' and fname below. A path with no backslash makes Mid raise, and the function
-                ' returns False.
-                fname = Mid(orig_fp, orig_fp.LastIndexOf("\") + 1, orig_fp.Length)
+                ' LastIndexOfAny is 0-based and Mid is 1-based, so fname keeps the leading backslash
+                ' (a slash in a path written under Mono): "C:\a\b.dat" gives "\b.dat". That is why
+                ' no separator is added between dirName and fname below. A path with neither makes
+                ' Mid raise, and the function returns False.
+                fname = Mid(orig_fp, orig_fp.LastIndexOfAny("\/".ToCharArray) + 1, orig_fp.Length)
                 ofp = RISC5userDirPath & "\" & dirName & fname
 
                 ' open the binary file for output and write the data
@@ -419,7 +419,7 @@ readAllSWQcriteriaData_Exit:
                         orig_fp = PD.theFiles(indexTheFiles).oneFile(i).fullPath
                         ' fname keeps its leading backslash here as well, so "C:\a\b.xls" is
                         ' written as RISC5userDirPath\InputFiles_FromPRJfile\b.xls.
-                        fname = Mid(orig_fp, orig_fp.LastIndexOf("\") + 1, orig_fp.Length)
+                        fname = Mid(orig_fp, orig_fp.LastIndexOfAny("\/".ToCharArray) + 1, orig_fp.Length)
                         ofp = RISC5userDirPath & "\" & fileNamePrefix & fname
 
                         ' open the binary file for output and write the data

@@ -57,6 +57,48 @@ Partial Public Class Step5_CleanupLevels
         InitializeComponent()
     End Sub
 
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        Try
+            ' position the form:
+            Me.Left = FormLeft
+            Me.Top = FormTop
+            Me.Height = FormHeight
+            Me.Width = FormWidth
+
+            ' "None" when no fate and transport model is run: the rows then have no concentration
+            ' target. With models, "GW" offers each chemical's MCL as its target concentration.
+            If PD.noModelNames = 0 Then
+                model_SW_GW = "None"
+            ElseIf PD.GWmodel <> "None" Then
+                model_SW_GW = "GW"
+            Else
+                model_SW_GW = "SW"
+            End If
+            program = TopLevelPathRiskcalcV5Exe + "\riskCalcV5.exe"
+            EnableRequiredObjects()
+            tbProjectDesc.Text = PD.ProjectDesc
+            tbCurrentShortFileName.Text = PD.CurrentShortFileName
+            labVersionHead.Text = VersionPanel
+            lbSaveDate.Text = PD.SaveDate
+
+            GoBackB.Visible = True
+            Me.ContinueB.Visible = False
+
+            BuildTheToolTips()
+            If buildrbIndividualOptionEditSets(0) = False Then Exit Sub
+            rbCumulativeOption.Checked = (PD.Step5CleanupRadioBState = 2)
+
+            AddHandler myTimer.Tick, AddressOf TimerEventProcessor
+
+            Me.Visible = True
+            ' Shows this step and hides the MainSteps window.
+            Step5RiscPtr.Visible = False
+
+        Catch ex As Exception
+            GlobalCatchMessage("", "Step5_CleanupLevels", "OnLoad", ex.Message)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Exactly one GWFT menu item ends up checked. An unrecognized GWFTfortranCode leaves those
     ''' items unchanged. Returns False only on an exception.
@@ -974,7 +1016,7 @@ Partial Public Class Step5_CleanupLevels
                 Catch ex As Exception
                 End Try
                 Try
-                    Kill("\" + "logfileStep5.log")
+                    Kill("logfileStep5.log")
                 Catch ex As Exception
                 End Try
             End If

@@ -24,7 +24,8 @@
 '     the input; otherwise, when the input says the models are used, the largest concentration of
 '     the chemical in the fate and transport output folder: SW_max_conc.txt, Sed_max_conc.txt or
 '     Soil_max_conc.txt for those media, or else the largest value of the chemical's data set in a
-'     .GRF file whose title line or file name names the medium; otherwise 0.
+'     .GRF file named for the medium (GW, IAir, OAir, SW, Sed, Soil or the medium's name) or, after
+'     those, one whose title line names the medium; otherwise 0.
 '   Risk = C x IF x SF; hazard quotient HQ = C x IF / RfD; chemical and overall totals are sums.
 '   Risk per unit concentration of a medium = sum over the routes of that medium of IF x SF;
 '     hazard per unit concentration = sum of IF / RfD (Riskcoefv5.txt).
@@ -396,12 +397,20 @@ Module RiskCalcV5
                 Next
             End If
         End If
-        For Each grf As String In Directory.GetFiles(modelFolder)
-            If Path.GetExtension(grf).ToUpper <> ".GRF" Then Continue For
+        ' GRF files named for the medium (GW.GRF, Indoor Air.GRF, ...) first, then those whose title
+        ' line names it.
+        Dim grfFiles As New List(Of String)
+        For Each f As String In Directory.GetFiles(modelFolder)
+            If Path.GetExtension(f).ToUpper <> ".GRF" Then Continue For
+            Dim fileName As String = Squeeze(Path.GetFileNameWithoutExtension(f))
+            If fileName = MediumCodes(medium) OrElse fileName = Squeeze(MediumNames(medium)) Then grfFiles.Insert(0, f) Else grfFiles.Add(f)
+        Next
+        For Each grf As String In grfFiles
             Dim lines() As String = File.ReadAllLines(grf)
             If lines.Length < 4 Then Continue For
-            Dim label As String = Squeeze(lines(0) & " " & Path.GetFileNameWithoutExtension(grf))
-            If Not label.Contains(Squeeze(MediumNames(medium))) AndAlso Not label.Contains(MediumCodes(medium)) Then Continue For
+            Dim fileName As String = Squeeze(Path.GetFileNameWithoutExtension(grf))
+            If fileName <> MediumCodes(medium) AndAlso fileName <> Squeeze(MediumNames(medium)) AndAlso
+               Not Squeeze(lines(0)).Contains(Squeeze(MediumNames(medium))) Then Continue For
             Dim counts As List(Of String) = Fields(lines(3))
             Dim nSets As Integer = CInt(Num(counts(0))), nPoints As Integer = CInt(Num(counts(1)))
             Dim at As Integer = 4

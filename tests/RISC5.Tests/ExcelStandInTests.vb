@@ -103,14 +103,15 @@ Public Class ExcelStandInTests
         Assert.False(read)
     End Sub
 
-    ' Closes every message box the program shows while action runs: there is no one to press OK.
+    ' Closes each message box the program shows on this thread while action runs: there is no
+    ' one to press OK.
     Private Shared Sub WithMessageBoxesClosed(action As Action)
         Using closer As New Timer With {.Interval = 100}
             AddHandler closer.Tick, Sub()
                                         Dim open(Application.OpenForms.Count - 1) As Form
                                         DirectCast(Application.OpenForms, ICollection).CopyTo(open, 0)
                                         For Each f As Form In open
-                                            f.Close()
+                                            If Not f.InvokeRequired AndAlso f.GetType().Name.Contains("MessageBox") Then f.Close()
                                         Next
                                     End Sub
             closer.Start()

@@ -1,12 +1,12 @@
-Imports System.Collections.Generic
+Imports System.Reflection
 Imports RISC5
 
 Public Class ProjectFileTests
 
     ' The user folders of the program laid out in userDir as createInitialDirectories lays them
-    ' out under C:\RISC5userDir, with the shipped workbooks copied in as updateInputsPathDirectory
-    ' does; the workbooks are then loaded as MainSteps_Load loads them.
-    Private Shared Function startWithDatabases(ByVal userDir As String) As MainSteps
+    ' out, with the shipped workbooks copied in as updateInputsPathDirectory does; the workbooks
+    ' are then loaded as MainSteps_Load loads them.
+    Friend Shared Function startWithDatabases(ByVal userDir As String) As MainSteps
         MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
         MainSteps.RISC5userDirPath = userDir
         MainSteps.InputsPath = Path.Combine(userDir, "InputFiles")
@@ -19,25 +19,41 @@ Public Class ProjectFileTests
                             MainSteps.fortranOutBkwStep5Dir, ModuleGlobalVariables.ProjectPath}
             Directory.CreateDirectory(folder)
         Next
-        For Each workbook In Directory.GetFiles(Path.Combine(MainSteps.UIrisc5Path, "InputFiles"))
-            File.Copy(workbook, Path.Combine(MainSteps.InputsPath, Path.GetFileName(workbook)))
+        For Each workbook In {"ECO Receptor Calculations.XLS", "Human receptor database.XLS", "RISC Chemical DB.XLS", "Soil properties database.XLS"}
+            File.Copy(Path.Combine(MainSteps.UIrisc5Path, "InputFiles", workbook), Path.Combine(MainSteps.InputsPath, workbook))
         Next
 
         Dim main As New MainSteps
         Assert.True(main.SetInitialStates(True, "  Loading RISC5 Software"))
+        MainSteps.PDNS.CHEM.needToRead_Chem_DB_names = True
+        MainSteps.PDNS.CHEM.needToRead_Chem_DB = True
         Return main
     End Function
 
     ' A project saved to a file opens again with its description, chemicals, step states and the
-    ' engine results of the day.
+    ' engine results of the day. The program reports a failure in a message box: each box that
+    ' opens is recorded and closed.
     <Fact>
     Public Sub SavedProjectOpensAgainAsItWas()
         Dim userDir = Path.Combine(Path.GetTempPath(), "RISC5.ProjectFileTests." & Guid.NewGuid.ToString("N"))
         Dim currentDirectory = Directory.GetCurrentDirectory()
+        Dim messages As New List(Of String)
+        Dim watcher As New Timer With {.Interval = 100}
+        AddHandler watcher.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.GetType().Name.Contains("MessageBox") Then
+                        messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        watcher.Start()
         Try
             Using main = startWithDatabases(userDir)
+                ' Step 1 as GoToStep1 and Step1 commit it: the first two chemicals in use.
+                Assert.True(ModuleGlobalFuncs.getChemDataBoundsPRJ())
                 With MainSteps.PDNS.CHEM
-                    ' Step 1 as GoToStep1 and Step1 commit it: the first two chemicals in use.
                     ReDim .Chem_inUse(.Chem_dataRowsCount)
                     ReDim .Chem_inUse_UseDefaults(.Chem_dataRowsCount)
                     For chem = 0 To 1
@@ -55,7 +71,7 @@ Public Class ProjectFileTests
                 File.WriteAllText(result, "step 3 result")
 
                 Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Fuel depot.PRJ")
-                Assert.True(main.write_prj_bin_file(prj))
+                Assert.True(main.write_prj_bin_file(prj), String.Join(" | ", messages))
                 Assert.Equal("Fuel depot.PRJ", main.tbCurrentShortFileName.Text)
 
                 ' File > New, then the saved file is opened.
@@ -65,6 +81,7 @@ Public Class ProjectFileTests
                 File.Delete(result)
                 main.read_prj_bin_file(prj)
 
+                Assert.True(messages.Count = 0, String.Join(" | ", messages))
                 Assert.Equal("Former fuel depot", main.tbProjectDesc.Text)
                 Assert.Equal("Fuel depot.PRJ", main.tbCurrentShortFileName.Text)
                 Assert.True(MainSteps.PD.Step_1_complete)
@@ -76,6 +93,7 @@ Public Class ProjectFileTests
                 Assert.Equal("step 3 result", File.ReadAllText(result))
             End Using
         Finally
+            watcher.Dispose()
             Directory.SetCurrentDirectory(currentDirectory)
             Directory.Delete(userDir, True)
         End Try

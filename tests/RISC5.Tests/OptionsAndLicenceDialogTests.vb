@@ -1,0 +1,203 @@
+Imports System.Collections.Generic
+Imports System.Globalization
+Imports System.Reflection
+Imports RISC5
+
+Public Class OptionsAndLicenceDialogTests
+    Implements IDisposable
+
+    ' The values the dialogs write under HKEY_CURRENT_USER\Software\RISC5, as "key\value name".
+    ' Each test puts them back as they were; a missing one reads, and goes back, as "", which the
+    ' program takes the same way.
+    Private Shared ReadOnly written As String() = {"UseCommaInNumber\FirstKey", "SetEXCELcultureOverride\FirstKey",
+        "DLLorEXEfirst\Value", "RegID\Value", "LicKey\Value", "ThirdKey\Value", "FourthKey\Value"}
+    Private ReadOnly before As New Dictionary(Of String, String)
+    Private ReadOnly messages As New List(Of String)
+
+    Public Sub New()
+        For Each name In written
+            before(name) = registry(name)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each kept In before
+            WriteRegistryKey("RISC5", kept.Key.Split("\"c)(0), kept.Key.Split("\"c)(1), kept.Value)
+        Next
+    End Sub
+
+    Private Shared Function registry(ByVal name As String) As String
+        Dim value As String = Nothing
+        ReadRegistryKey(value, "RISC5", name.Split("\"c)(0), name.Split("\"c)(1))
+        Return value
+    End Function
+
+    ' While the program shows its modal dialogs, answer runs once on the dialog of type T when it
+    ' opens, and every message box (a form under Mono) is closed, its text kept in messages. The
+    ' answer is posted to the dialog rather than run in the tick: under Mono no tick comes while
+    ' one runs, so a message box that the answer opens would never close.
+    Private Function answering(Of T As Form)(ByVal answer As Action(Of T)) As Timer
+        Dim answered As Boolean = False
+        Dim watcher As New Timer With {.Interval = 100}
+        AddHandler watcher.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
+                        messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                        f.Close()
+                    ElseIf TypeOf f Is T AndAlso Not answered Then
+                        answered = True
+                        Dim dialog As T = DirectCast(CObj(f), T)
+                        f.BeginInvoke(New MethodInvoker(Sub() answer(dialog)))
+                    End If
+                Next
+            End Sub
+        watcher.Start()
+        Return watcher
+    End Function
+
+    ' Help > Accept New License Key: a typed key is checked and refused; the dialog stays open
+    ' with no result and nothing is stored as the key.
+    <Fact>
+    Public Sub TypedLicenseKeyIsRefused()
+        Dim stayedOpen As Boolean
+        Using main As New MainStepsForm,
+              watcher = answering(Of GetOrVerifyLicKey)(
+                  Sub(d)
+                      d.tbLicKey.Text = "ABCD-1234-EFGH-5678"
+                      d.btRegister.PerformClick()
+                      stayedOpen = d.Visible AndAlso d.DialogResult <> DialogResult.OK
+                      d.btCancel.PerformClick()
+                  End Sub)
+            main.AcceptNewLicenseKeyToolStripMenuItem.PerformClick()
+        End Using
+        Assert.True(stayedOpen)
+        Assert.NotEqual("ABCD-1234-EFGH-5678", registry("LicKey\Value"))
+    End Sub
+
+    ' Get License Key: the request for this machine's Registration ID is built and handed to the
+    ' mail program; with none here, the only message is OpenEmail's.
+    <Fact>
+    Public Sub LicenseKeyRequestIsHandedToTheMailProgram()
+        Dim shownID As String = Nothing, finished As Boolean, requestMade As Boolean
+        Using licence As New GetOrVerifyLicKey With {.GetRegistrationIDfromRegistry = True},
+              toLicence = answering(Of GetOrVerifyLicKey)(
+                  Sub(d)
+                      d.btGetLicenseKey.PerformClick()
+                      requestMade = Not d.btGetLicenseKey.Enabled
+                      d.btCancel.PerformClick()
+                  End Sub),
+              toEmail = answering(Of EmailForLicenseKey)(
+                  Sub(d)
+                      shownID = d.tbRegId.Text
+                      d.btEmail.PerformClick()
+                      finished = Not d.btEmail.Enabled And d.btLater.Text = "Finished"
+                      d.btLater.PerformClick()
+                  End Sub)
+            licence.ShowDialog()
+        End Using
+        Assert.Equal(registry("RegID\Value"), shownID)
+        Assert.True(verifyRegistrationIDvalidity(shownID))
+        Assert.True(finished)
+        Assert.True(requestMade)
+        Assert.All(messages, Sub(m) Assert.Contains("'OpenEmail'", m))
+    End Sub
+
+    ' Options > Select Number Format: the comma is kept in the registry, and a number box built
+    ' as the forms build it (text first, then the decimal mark) takes 1,5 as the program's 1.5.
+    <Fact>
+    Public Sub CommaDecimalMarkIsKeptAndTakenByNumberBoxes()
+        Try
+            Using main As New MainSteps,
+                  watcher = answering(Of SelectNumberFormat)(Sub(d)
+                                                                 d.rbCommaNumber.Checked = True
+                                                                 d.btOK.PerformClick()
+                                                             End Sub)
+                main.SelectNumberFormatToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal("TRUE", registry("UseCommaInNumber\FirstKey"))
+
+            Dim box As New numberTextBox.numberTextBox With {.Text = fromProgNum_toNtb("1.43")}
+            box.UseCommaInNumber = MainSteps.NR.UseCommaInNumber
+            Assert.Equal("1,43", box.Text)
+            Assert.NotEqual(Drawing.Color.Red, box.BackColor)
+            box.Text = "1,5"
+            Assert.NotEqual(Drawing.Color.Red, box.BackColor)
+            Assert.Equal("1.5", fromNtb_toProgNum(box.Text))
+        Finally
+            MainSteps.NR.UseCommaInNumber = False
+        End Try
+    End Sub
+
+    ' Options > Set EXCEL Culture Override: On is kept in the registry, and a file the program
+    ' writes under a comma culture then has period decimals.
+    <Fact>
+    Public Sub CultureOverrideIsKeptAndWritesEnUSNumbers()
+        Dim file As String = Path.GetTempFileName()
+        Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        MainSteps.EXCELcultureOverrideOn = "False"
+        Try
+            Using main As New MainSteps,
+                  watcher = answering(Of SetEXCELCultureOverride)(Sub(d)
+                                                                      d.rbSetOverrideOn.Checked = True
+                                                                      d.btOK.PerformClick()
+                                                                  End Sub)
+                main.SetEXCELCultureOverrideToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal("True", registry("SetEXCELcultureOverride\FirstKey"))
+
+            Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+            Assert.True(SaveRawData(file, "Benzene", 0, 0.5, {1.5}, {0.25}, {1.0}))
+            Assert.Contains("1.500000E+000", IO.File.ReadAllText(file))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    ' The hidden DLL or EXE choice is kept in the registry; a Debug menu choice is kept and checked.
+    <Fact>
+    Public Sub DLLorEXEAndDebugChoicesAreKept()
+        Dim dllOrExe As String = MainSteps.DLLorEXEfirst, fortranCode As String = MainSteps.GWFTfortranCode
+        Try
+            Using main As New MainSteps,
+                  watcher = answering(Of DLLorEXEfirst)(Sub(d)
+                                                            d.rbEXEfirst.Checked = True
+                                                            d.btOK.PerformClick()
+                                                        End Sub)
+                main.SelectDLLOrEXEToolStripMenuItem.PerformClick()
+                Assert.Equal("EXEfirst", registry("DLLorEXEfirst\Value"))
+
+                main.Debug_GWFT_Quickwin.PerformClick()
+                Assert.Equal("QuickWin", MainSteps.GWFTfortranCode)
+                Assert.True(main.Debug_GWFT_Quickwin.Checked)
+                Assert.False(main.Debug_GWFT_DLLfixedPath.Checked)
+            End Using
+        Finally
+            MainSteps.DLLorEXEfirst = dllOrExe
+            MainSteps.GWFTfortranCode = fortranCode
+        End Try
+    End Sub
+
+    ' Help > RISC5 Manual starts the shipped help file; Help > E-mail User Support, without the
+    ' project file, hands its mail to the mail program (only OpenEmail's message when there is none).
+    <Fact>
+    Public Sub ManualAndUserSupportAreHandedOver()
+        MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
+        Using main As New MainStepsForm,
+              watcher = answering(Of EmailToUserSupport)(Sub(d)
+                                                             d.cbIncludePRJfile.Checked = False
+                                                             d.btContinue.PerformClick()
+                                                         End Sub)
+            main.ManualToolStripMenuItem.PerformClick()
+            Assert.Equal(MainSteps.UIrisc5Path & "\Help\Risc95.hlp", MainSteps.myProcess.StartInfo.FileName)
+            Assert.True(IO.File.Exists(MainSteps.myProcess.StartInfo.FileName))
+            Application.DoEvents()
+            messages.Clear()
+
+            main.EmailUserSupportToolStripMenuItem.PerformClick()
+        End Using
+        Assert.All(messages, Sub(m) Assert.Contains("'OpenEmail'", m))
+    End Sub
+
+End Class
