@@ -449,9 +449,9 @@ Partial Public Class CombinedEditor
 
         Try
 
-            If CombinedEditType = EditType.EditDetMC_DB Or CombinedEditType = EditType.EditDetMC_DB_MC Then
+            If CombinedEditType = CombinedEditTypeList.EXCEL_DET Or CombinedEditType = CombinedEditTypeList.EXCEL_MC Then
                 LBselection_SelectedIndexChangedDetMC(sender, e)
-            ElseIf CombinedEditType = EditType.EditSoil Then
+            ElseIf CombinedEditType = CombinedEditTypeList.EXCEL_SOIL Then
                 LBSoilType_SelectedIndexChangedSoil(sender, e)
             End If
 
@@ -618,19 +618,19 @@ Partial Public Class CombinedEditor
             Cursor.Current = Cursors.WaitCursor
 
             ' Edit types not listed here print nothing.
-            If CombinedEditType = EditType.CEprj3 Or CombinedEditType = EditType.PRJprj4 Or CombinedEditType = EditType.DAT Then
+            If CombinedEditType = CombinedEditTypeList.STEP3C Or CombinedEditType = CombinedEditTypeList.STEP4C Or CombinedEditType = CombinedEditTypeList.STEP1 Then
                 PrintButtonPRJ()
-            ElseIf CombinedEditType = EditType.CEchemEco3 Or CombinedEditType = EditType.CEchemEco4 Then
+            ElseIf CombinedEditType = CombinedEditTypeList.EXCEL_CHEM Or CombinedEditType = CombinedEditTypeList.EXCEL_ECO Then
                 PrintButtonChemEco()
-            ElseIf CombinedEditType = EditType.EditDetMC_DB Then
+            ElseIf CombinedEditType = CombinedEditTypeList.EXCEL_DET Then
                 ' Both detection-limit modes share PrintButtonDetMC and differ only in the
                 ' RDBorRDBMC value set here.
                 RDBorRDBMC = RDorRDBMC.RDB
                 PrintButtonDetMC()
-            ElseIf CombinedEditType = EditType.EditDetMC_DB_MC Then
+            ElseIf CombinedEditType = CombinedEditTypeList.EXCEL_MC Then
                 RDBorRDBMC = RDorRDBMC.RDB_MC
                 PrintButtonDetMC()
-            ElseIf CombinedEditType = EditType.EditSoil Then
+            ElseIf CombinedEditType = CombinedEditTypeList.EXCEL_SOIL Then
                 PrintButtonSoil()
             End If
 

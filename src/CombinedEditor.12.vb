@@ -644,17 +644,6 @@ Partial Public Class CombinedEditor
         VerifyTextboxIsValidData = 5
         GetDataFromTextBoxes = 6
     End Enum
-    ' Values from ModuleConsts.CombinedEditTypeList and the callers (Step1 sets 0, Step4Master 2).
-    Enum EditType
-        DAT = 0
-        CEprj3 = 1
-        PRJprj4 = 2
-        CEchemEco3 = 3
-        CEchemEco4 = 4
-        EditDetMC_DB = 5
-        EditDetMC_DB_MC = 6
-        EditSoil = 7
-    End Enum
     Enum RDorRDBMC  ' index into SheetNameDetMC
         RDB = 0
         RDB_MC = 1

@@ -52,6 +52,7 @@ Partial Public Class MainSteps
             c = 3
 
             'Open EXCEL workbook, add a page, put in column headers, and autofit
+            If Not ModuleXPorVista.bindEXL(sEXL) Then Exit Try ' exit on failure
             sEXL.EXLsheet = sEXL.EXLapp.Workbooks.Add.Worksheets.Add
             CurrentHora = "Exposure Parameters Selected"
 

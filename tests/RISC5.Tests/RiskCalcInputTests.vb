@@ -5,7 +5,7 @@ Public Class RiskCalcInputTests
     ' A small human project: Arsenic and Benzene in use (Toluene not), soil ingestion (route 1) and
     ' indoor air inhalation (route 11), two receptor rows, direct soil and indoor air concentrations.
     ' Summed intake factor = (2 + 1) + (0.5 + 0.25) = 3.75.
-    Private Shared Sub MakeProject()
+    Friend Shared Sub MakeProject()
         MainSteps.PD = New MainSteps.ProjectData
         MainSteps.PDNS = New MainSteps.ProjectData_NonSer
         MainSteps.PD.ProjectDesc = "Risk test"
@@ -69,7 +69,7 @@ Public Class RiskCalcInputTests
         MainSteps.PD.RDC.DCchemConcentrationsStr(4, 2) = "0.5"
     End Sub
 
-    Private Shared Function TempFolder() As String
+    Friend Shared Function TempFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "risc5-risk-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Return dir

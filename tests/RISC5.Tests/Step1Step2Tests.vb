@@ -34,9 +34,10 @@ Public Class Step1Step2Tests
                 messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.Close()
             ElseIf TypeOf f Is CombinedEditor AndAlso onEditor IsNot Nothing Then
+                ' Run after this tick, so that the ticks close the boxes the editor opens.
                 Dim act = onEditor
                 onEditor = Nothing
-                act(DirectCast(f, CombinedEditor))
+                f.BeginInvoke(act, f)
             End If
         Next
     End Sub
