@@ -81,9 +81,11 @@ Namespace Microsoft.Office.Interop.Excel
         ' From the first to the last row and column that hold cells.
         Public ReadOnly Property UsedRange As Range
             Get
-                Dim rows = Enumerable.Range(Sheet.FirstRowNum, Sheet.LastRowNum - Sheet.FirstRowNum + 1).Select(Function(r) Sheet.GetRow(r)).Where(Function(r) r IsNot Nothing AndAlso r.LastCellNum > 0).ToList()
+                Dim rows = Enumerable.Range(Sheet.FirstRowNum, Sheet.LastRowNum - Sheet.FirstRowNum + 1).
+                    Select(Function(r) Sheet.GetRow(r)).Where(Function(r) r IsNot Nothing AndAlso r.LastCellNum > 0).ToList()
                 If rows.Count = 0 Then Return New Range(Me, 1, 1, 1, 1)
-                Return New Range(Me, rows.First.RowNum + 1, rows.Min(Function(r) r.FirstCellNum) + 1, rows.Last.RowNum + 1, rows.Max(Function(r) r.LastCellNum))
+                Return New Range(Me, rows.First.RowNum + 1, rows.Min(Function(r) r.FirstCellNum) + 1,
+                                 rows.Last.RowNum + 1, rows.Max(Function(r) r.LastCellNum))
             End Get
         End Property
 

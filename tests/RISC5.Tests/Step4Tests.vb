@@ -1,0 +1,411 @@
+Imports System.Reflection
+Imports NPOI.HSSF.UserModel
+Imports RISC5
+
+' Step 4 as a user goes through it. Steps 1 to 3 are done first from the main window on their
+' own forms; then the Step 4 buttons are clicked. Every message box that opens is recorded and
+' closed, and each form the program opens is handed to the next action queued for its type.
+Public Class Step4Tests
+    Implements IDisposable
+
+    Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.Step4Tests." & Guid.NewGuid.ToString("N"))
+    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
+    Private ReadOnly messages As New List(Of String)
+    Private ReadOnly watcher As New Timer With {.Interval = 100}
+    Private ReadOnly actions As New Queue(Of Tuple(Of Type, Action(Of Form)))
+    Private ReadOnly main As MainSteps
+
+    Public Sub New()
+        AddHandler watcher.Tick, AddressOf watch
+        watcher.Start()
+        main = ProjectFileTests.startWithDatabases(userDir)
+        main.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        watcher.Dispose()
+        main.Dispose()
+        Directory.SetCurrentDirectory(currentDirectory)
+        Directory.Delete(userDir, True)
+    End Sub
+
+    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name.Contains("MessageBox") Then
+                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.Close()
+            ElseIf actions.Count > 0 AndAlso f.Visible AndAlso f.GetType() Is actions.Peek().Item1 Then
+                actions.Dequeue().Item2.Invoke(f)
+                Return
+            End If
+        Next
+    End Sub
+
+    ' What the user does on the next form of type T that the program opens.
+    Private Sub onForm(Of T As Form)(ByVal act As Action(Of T))
+        actions.Enqueue(Tuple.Create(GetType(T), New Action(Of Form)(Sub(f) act(DirectCast(f, T)))))
+    End Sub
+
+    ' Clicks Continue; a form that does not close is noted and closed, so a refusal fails the
+    ' test instead of leaving it waiting.
+    Private Sub continueOn(ByVal f As MainStepsForm)
+        f.ContinueB.PerformClick()
+        If f.DialogResult = DialogResult.None Then
+            messages.Add(f.GetType().Name & " stayed open")
+            f.Close()
+        End If
+    End Sub
+
+    Private Shared Function controlsOf(Of T As Control)(ByVal parent As Control) As List(Of T)
+        Dim found As New List(Of T)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T Then found.Add(DirectCast(c, T))
+            found.AddRange(controlsOf(Of T)(c))
+        Next
+        Return found.OrderBy(Function(c) c.Top).ToList()
+    End Function
+
+    Private Shared Sub enter(ByVal box As Control, ByVal value As String)
+        box.Focus()
+        box.Text = value
+    End Sub
+
+    Private Function said() As String
+        Return String.Join(" | ", messages)
+    End Function
+
+    ' Steps 1 to 3 from the main window: Benzene and Toluene chosen, the scenario set on the
+    ' Step 2 form, and the measured concentrations of each medium entered in Step 3.
+    Private Sub doSteps1To3(ByVal scenario As Action(Of Step2), ByVal ParamArray concentrations()() As String)
+        onForm(Of Step1)(Sub(s)
+                             s.ChooseChemLVleft.Items(0).Selected = True
+                             s.ChooseChemLVleft.Items(1).Selected = True
+                             s.SelectButtonLV.PerformClick()
+                             continueOn(s)
+                         End Sub)
+        main.Step1.PerformClick()
+        onForm(Of Step2)(Sub(s)
+                             scenario(s)
+                             continueOn(s)
+                         End Sub)
+        main.Step2.PerformClick()
+        If concentrations.Length = 2 Then
+            onForm(Of Step3Combined)(Sub(s)
+                                         s.bDC1.PerformClick()
+                                         s.bDC2.PerformClick()
+                                         continueOn(s)
+                                     End Sub)
+        End If
+        For Each medium In concentrations
+            onForm(Of DynamicInputFormStep3DC)(Sub(s)
+                                                   Dim boxes = controlsOf(Of numberTextBox.numberTextBox)(s)
+                                                   For chem = 0 To medium.Length - 1
+                                                       enter(boxes(chem), medium(chem))
+                                                   Next
+                                                   continueOn(s)
+                                               End Sub)
+        Next
+        main.Step3.PerformClick()
+        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        Assert.True(main.Step4.Enabled)
+    End Sub
+
+    ' Human health, measured surface soil concentrations of 5 and 3 mg/kg.
+    Private Sub humanSoilProject()
+        doSteps1To3(Sub(s)
+                        s.rbHumanHealth.PerformClick()
+                        s.rbSoilSource.PerformClick()
+                        s.rbSurfaceSoil.PerformClick()
+                        s.rbDirect.PerformClick()
+                    End Sub, {"5", "3"})
+    End Sub
+
+    ' Aquatic ecosystem, measured surface water (0.7 and 0.2 mg/L) and sediment (12 and 4 mg/kg)
+    ' concentrations.
+    Private Sub aquaticProject()
+        doSteps1To3(Sub(s)
+                        s.rbEcological.PerformClick()
+                        s.rbAquatic.PerformClick()
+                        s.rbSWSedSource.PerformClick()
+                        s.rbDirect.PerformClick()
+                        s.cbSurfaceWaterPathways.Checked = True
+                        s.cbSedimentPathways.Checked = True
+                    End Sub, {"0.7", "0.2"}, {"12", "4"})
+    End Sub
+
+    ' Step 4a on the Step 4 screen: ingestion of soil and of vegetables.
+    Private Sub chooseSoilRoutes(ByVal step4 As Step4Master)
+        onForm(Of Step4aHuman)(Sub(a)
+                                   a.cbSoilIng.Checked = True
+                                   a.cbSoilVeg.Checked = True
+                                   continueOn(a)
+                               End Sub)
+        step4.Step4aHuman.PerformClick()
+    End Sub
+
+    ' The whole human Step 4 of the soil project: routes, the first receptor's body weight set to
+    ' 70 kg, the toxicity values and the plant uptake values as they are.
+    Private Sub completeHumanStep4()
+        onForm(Of Step4Master)(Sub(s)
+                                   chooseSoilRoutes(s)
+                                   onForm(Of Step4bHumanDetEditViewReceptorDB)(Sub(b)
+                                                                                   enter(controlsOf(Of numberTextBox.numberTextBox)(b.PanelSingleRecp1)(0), "70")
+                                                                                   continueOn(b)
+                                                                               End Sub)
+                                   s.Step4bHuman.PerformClick()
+                                   onForm(Of CombinedEditor)(AddressOf continueOn)
+                                   s.Step4cHuman.PerformClick()
+                                   onForm(Of Step4d)(AddressOf continueOn)
+                                   s.Step4dHuman.PerformClick()
+                                   continueOn(s)
+                               End Sub)
+        main.Step4.PerformClick()
+    End Sub
+
+    ' Job 21: the routes checked on Step 4a are kept in PD.Routes by route number and Step 4a is
+    ' complete; ingestion of vegetables brings in the plant uptake step 4d.
+    <Fact>
+    Public Sub Step4a_CheckedRoutesAreKept()
+        humanSoilProject()
+        Dim plantUptakeOffered As Boolean
+        onForm(Of Step4Master)(Sub(s)
+                                   chooseSoilRoutes(s)
+                                   plantUptakeOffered = s.PanelStep4dHuman.Visible And s.Step4dHuman.Enabled
+                                   continueOn(s)
+                               End Sub)
+        main.Step4.PerformClick()
+
+        Assert.True(messages.Count = 0, said())
+        With MainSteps.PD
+            Assert.Equal({True, False, True, False}, {.Routes(1), .Routes(2), .Routes(3), .Routes(4)})
+            Assert.True(.Step_4a_complete)
+        End With
+        Assert.True(plantUptakeOffered)
+    End Sub
+
+    ' Job 22: with an inhalation route, the slope factor chosen on the Step 4 screen is the one
+    ' the toxicity editor offers (the unit risk factor is greyed out); an edited slope factor is
+    ' kept and Step 4c is complete.
+    <Fact>
+    Public Sub Step4c_ChosenSlopeFactorIsEditedAndKept()
+        doSteps1To3(Sub(s)
+                        s.rbOAirSource.PerformClick()
+                        s.rbDirect.PerformClick()
+                    End Sub, {"0.01", "0.02"})
+        Dim sfi = Array.IndexOf(MainSteps.PDNS.CHEM.Chem_variableNames, "SFi")
+        Dim urf = Array.IndexOf(MainSteps.PDNS.CHEM.Chem_variableNames, "URF")
+        Dim urfEnabled As Boolean = True
+        onForm(Of Step4Master)(Sub(s)
+                                   onForm(Of Step4aHuman)(Sub(a)
+                                                              a.cbOAir.Checked = True
+                                                              continueOn(a)
+                                                          End Sub)
+                                   s.Step4aHuman.PerformClick()
+                                   s.rbUseSlopeFactor.PerformClick()
+                                   onForm(Of CombinedEditor)(Sub(editor)
+                                                                 Dim boxes = controlsOf(Of numberTextBox.numberTextBox)(editor)
+                                                                 urfEnabled = boxes.Single(Function(b) b.AccessibleName = "Data_" & urf & "_0").Enabled
+                                                                 enter(boxes.Single(Function(b) b.AccessibleName = "Data_" & sfi & "_0"), "0.03")
+                                                                 continueOn(editor)
+                                                             End Sub)
+                                   s.Step4cHuman.PerformClick()
+                                   continueOn(s)
+                               End Sub)
+        main.Step4.PerformClick()
+
+        Assert.True(messages.Count = 0, said())
+        Assert.False(urfEnabled)
+        Assert.False(MainSteps.PD.rbUseURF)
+        Assert.Equal("0.03", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, sfi)(0))
+        Assert.True(MainSteps.PD.Step_4c_complete)
+    End Sub
+
+    ' Job 23: a plant uptake parameter changed on Step 4d is kept and Step 4d is complete.
+    <Fact>
+    Public Sub Step4d_PlantUptakeValueIsKept()
+        humanSoilProject()
+        onForm(Of Step4Master)(Sub(s)
+                                   chooseSoilRoutes(s)
+                                   onForm(Of Step4d)(Sub(d)
+                                                         enter(controlsOf(Of numberTextBox.numberTextBox)(d)(0), "6")
+                                                         continueOn(d)
+                                                     End Sub)
+                                   s.Step4dHuman.PerformClick()
+                                   continueOn(s)
+                               End Sub)
+        main.Step4.PerformClick()
+
+        Assert.True(messages.Count = 0, said())
+        Assert.Equal("6", MainSteps.PD.PU.InputValuesStr(0))
+        Assert.True(MainSteps.PD.Step_4d_complete)
+    End Sub
+
+    ' Job 24: the receptor's edited body weight is kept; with routes, receptor, toxicity values
+    ' and plant uptake done, Step 4 is complete and Step 5 opens.
+    <Fact>
+    Public Sub Step4_ReceptorValueIsKeptAndStep5Opens()
+        humanSoilProject()
+        completeHumanStep4()
+
+        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        With MainSteps.PD.RecTb
+            Dim bodyWeight = Array.FindIndex(.RecTB_Descriptions, Function(d) d.StartsWith("Body weight"))
+            Assert.Equal("70", .RecData_UserDataStr(0, .RecTB_Descriptions_IndexIntoRecDefns(bodyWeight)))
+        End With
+        Assert.True(MainSteps.PD.Step_4Human_complete)
+        Assert.True(main.Step5.Enabled)
+    End Sub
+
+    ' Job 25: once Step 4 is done, Database > Copy Receptor Parameters to Excel builds the sheet
+    ' without an error.
+    <Fact>
+    Public Sub CopyReceptorParametersToExcel_RunsOnceStep4IsDone()
+        humanSoilProject()
+        completeHumanStep4()
+
+        main.CopyRecpToExcel.PerformClick()
+
+        Assert.True(messages.Count = 0, said())
+    End Sub
+
+    ' Job 26: one Yes on the ecological screening checklist means an evaluation may be needed:
+    ' the answers are kept and the first criteria button opens.
+    <Fact>
+    Public Sub Checklist_AYesOpensTheCriteria()
+        aquaticProject()
+        Dim criteriaOpen As Boolean
+        onForm(Of Step4EcoPreMaster)(Sub(s)
+                                         s.pbEcologicalScreeningChecklist.PerformClick()
+                                         s.rbQ3Yes.Checked = True
+                                         s.ContinueB.PerformClick()
+                                         criteriaOpen = s.pbViewFirstCriteria.Enabled
+                                         s.GoBackB.PerformClick()
+                                     End Sub)
+        main.Step4.PerformClick()
+
+        Assert.True(messages.Count = 0, said())
+        Assert.True(MainSteps.PD.rbQ3yes)
+        Assert.True(MainSteps.PD.Step_4_EcoPre_EcologicalScreeningChecklist_Complete)
+        Assert.True(criteriaOpen)
+    End Sub
+
+    ' With every answer No the evaluation is not needed: Continue ends Step 4 from the checklist.
+    <Fact>
+    Public Sub Checklist_AllNoEndsStep4()
+        aquaticProject()
+        Dim result As DialogResult
+        onForm(Of Step4EcoPreMaster)(Sub(s)
+                                         s.pbEcologicalScreeningChecklist.PerformClick()
+                                         s.ContinueB.PerformClick()
+                                         result = s.DialogResult
+                                     End Sub)
+        main.Step4.PerformClick()
+
+        Assert.Equal(DialogResult.OK, result)
+        Assert.True(MainSteps.PD.EcoScreenChecklistDone)
+        Assert.False(MainSteps.PD.Step_4_EcoPre_EcologicalScreeningChecklist_Complete)
+    End Sub
+
+    ' Job 27: the chosen surface water criteria are written to the summary workbook beside the
+    ' site concentrations (mg/L entered, ug/L shown). Opening the table afterwards needs Excel
+    ' itself, which is not on this machine; that message box is closed like any other.
+    <Fact>
+    Public Sub Criteria_TableHoldsTheSiteConcentrations()
+        aquaticProject()
+        onForm(Of Step4EcoPreMaster)(Sub(s)
+                                         s.pbEcologicalScreeningChecklist.PerformClick()
+                                         s.rbQ1yes.Checked = True
+                                         s.ContinueB.PerformClick()
+                                         onForm(Of DynamicInputFormStep4Criteria)(Sub(c)
+                                                                                      controlsOf(Of CheckBox)(c).ForEach(Sub(b) b.Checked = True)
+                                                                                      c.btCreateTable.PerformClick()
+                                                                                      continueOn(c)
+                                                                                  End Sub)
+                                         s.pbViewFirstCriteria.PerformClick()
+                                         s.GoBackB.PerformClick()
+                                     End Sub)
+        main.Step4.PerformClick()
+
+        Assert.True(MainSteps.PD.Step_4_EcoPre_ViewFirstCriteria_Complete)
+        Using stream = File.OpenRead(Path.Combine(userDir, "FOR_temp", "SWQ summary.XLS"))
+            Dim sheet = New HSSFWorkbook(stream).GetSheet("SWQ summary")
+            Assert.Equal({"Benzene", "700", "Toluene", "200"},
+                         {sheet.GetRow(5).GetCell(1).ToString(), sheet.GetRow(5).GetCell(3).ToString(),
+                          sheet.GetRow(6).GetCell(1).ToString(), sheet.GetRow(6).GetCell(3).ToString()})
+        End Using
+    End Sub
+
+    ' The aquatic Step 4 up to the food web: checklist answered, both criteria viewed, Build Food
+    ' Web clicked; onStep4 is what the user then does on the Step 4 screen.
+    Private Sub ecoStep4(ByVal onStep4 As Action(Of Step4Master))
+        onForm(Of Step4EcoPreMaster)(Sub(s)
+                                         s.pbEcologicalScreeningChecklist.PerformClick()
+                                         s.rbQ2Yes.Checked = True
+                                         s.ContinueB.PerformClick()
+                                         onForm(Of DynamicInputFormStep4Criteria)(AddressOf continueOn)
+                                         s.pbViewFirstCriteria.PerformClick()
+                                         onForm(Of DynamicInputFormStep4Criteria)(AddressOf continueOn)
+                                         s.pbViewSecondCriteria.PerformClick()
+                                         onForm(Of Step4Master)(Sub(m)
+                                                                    onStep4(m)
+                                                                    continueOn(m)
+                                                                End Sub)
+                                         s.pbBuildFoodWeb.PerformClick()
+                                         continueOn(s)
+                                     End Sub)
+        main.Step4.PerformClick()
+    End Sub
+
+    ' The food web of one receptor of concern (the first available) on a 2 ha site.
+    Private Sub buildFoodWeb(ByVal step4 As Step4Master)
+        onForm(Of Step4aFoodWeb)(Sub(w)
+                                     w.lvAllReceptors.Items(0).Selected = True
+                                     w.SelectButtonLV.PerformClick()
+                                     enter(w.ntbSiteSize, "2")
+                                     continueOn(w)
+                                 End Sub)
+        step4.Step4a_eco_web.PerformClick()
+    End Sub
+
+    ' Job 28: the receptor chosen for the food web is a receptor of concern, the site size is
+    ' kept and Step 4a is complete.
+    <Fact>
+    Public Sub FoodWeb_ReceptorOfConcernAndSiteSizeAreKept()
+        aquaticProject()
+        ecoStep4(AddressOf buildFoodWeb)
+
+        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        With MainSteps.PDNS.ECO_REC
+            Assert.Equal(1, .Eco_receptorCountOfConcern)
+            Assert.Equal({"Belted kingfisher"}, Enumerable.Range(0, .Eco_receptorsInUseOfConcern.Length).Where(Function(i) .Eco_receptorsInUseOfConcern(i)).Select(Function(i) .Eco_receptorNames(i)).ToArray())
+        End With
+        Assert.Equal(2.0, MainSteps.PD.SiteSize)
+        Assert.True(MainSteps.PD.Step_4aEco_Complete)
+    End Sub
+
+    ' Job 29: an edited mammalian NOAEL is put back by Restore, a new one is kept on Continue and
+    ' Step 4 is complete.
+    <Fact>
+    Public Sub EcoToxicity_EditedValueIsKeptAndRestoreGivesTheDatabaseValue()
+        aquaticProject()
+        Dim restored As String = Nothing
+        ecoStep4(Sub(s)
+                     buildFoodWeb(s)
+                     onForm(Of Step4bNewEco)(Sub(t)
+                                                 enter(t.ntbMamVal1, "30")
+                                                 t.RestoreButton.PerformClick()
+                                                 restored = t.ntbMamVal1.Text
+                                                 enter(t.ntbMamVal1, "31")
+                                                 continueOn(t)
+                                             End Sub)
+                     s.Step4b_eco_toxicity.PerformClick()
+                 End Sub)
+
+        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        Assert.Equal("26.36", restored)
+        Assert.Equal("31", CStr(MainSteps.PDNS.CHEM.Chem_mammalianToxicity(0)(1)))
+        Assert.True(MainSteps.PD.Step_4bEco_Complete)
+        Assert.True(MainSteps.PD.Step_4Eco_Complete)
+    End Sub
+
+End Class
