@@ -338,7 +338,7 @@ Partial Public Class CombinedEditor
                          ByRef nTb3 As numberTextBox.numberTextBox, ByRef nTb4 As numberTextBox.numberTextBox, _
                          ByRef tb5 As System.Windows.Forms.TextBox) As Boolean
 
-        Dim nTbCheck, tbx As numberTextBox.numberTextBox
+        Dim nTbCheck As numberTextBox.numberTextBox, tbx As System.Windows.Forms.TextBox
 
         Try
             get5TextBoxes = False

@@ -109,9 +109,7 @@ ByRef editedTextBoxData As String _
                         ElseIf ctrl.GetType() Is GetType(Windows.Forms.TextBox) Then
                             CType(ctrl, Windows.Forms.TextBox).Text = CurrentTBdata(lbDataPreviousSelectionIndex, colTB, jParamType)
                         ElseIf ctrl.GetType() Is GetType(Windows.Forms.ComboBox) Then
-                            ' The combo box keeps whatever it already shows, and flag 0 does not
-                            ' load it from CurrentTBdata.
-                            CType(ctrl, Windows.Forms.ComboBox).Text = CType(ctrl, Windows.Forms.ComboBox).Text
+                            CType(ctrl, Windows.Forms.ComboBox).Text = CurrentTBdata(lbDataPreviousSelectionIndex, colTB, jParamType)
                         End If
                     ElseIf ControlFlag = 1 Then
                         'transfer value from textbox to a variable which is to be moved to the EXCEL DB
@@ -366,18 +364,18 @@ ByVal lbSelectionsIndexArg As Integer _
                                 'do EXCEL DB
                                 '#2 InsertDefaults for Chem Eco (RecepChnem, RecepDeriv) and MC
                                 sEXL_FT_DB.EXLsheet.Cells(DB_XLS_Soil.Sheet_data_first_row + colTB, _
-                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbSelectionsIndex + jParamType) _
+                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbSelectionsIndexArg + jParamType) _
                                      .Value = fromNtb_toProgNum(CType(ctrl, Windows.Forms.TextBox).Text)
                                 ' The cell just written is at Sheet_data_first_row + colTB, and
                                 ' its column uses a fixed block width of 4 (def, min, max, sou).
-                                ' For example, first column 3, lbSelectionsIndex 2 and jParamType
+                                ' For example, first column 3, lbSelectionsIndexArg 2 and jParamType
                                 ' 1 give column 12. The packet string is updated as well, so flags
                                 ' 3 and 7 compare against and revert to what the sheet now holds.
                                 DB_XLS_Soil.Sheet_dataPacketsStr(colTB, lbDataPreviousSelectionIndex)(jParamType) = fromNtb_toProgNum(CType(ctrl, Windows.Forms.TextBox).Text)
                             ElseIf ctrl.GetType() Is GetType(Windows.Forms.TextBox) Then
                                 'rfm, mcr
                                 sEXL_FT_DB.EXLsheet.Cells(DB_XLS_Soil.Sheet_data_first_row + colTB, _
-                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbSelectionsIndex + jParamType) _
+                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbSelectionsIndexArg + jParamType) _
                                      .Value = CType(ctrl, Windows.Forms.TextBox).Text
                                 DB_XLS_Soil.Sheet_dataPacketsStr(colTB, lbDataPreviousSelectionIndex)(jParamType) = CType(ctrl, Windows.Forms.TextBox).Text
                             End If

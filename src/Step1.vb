@@ -408,9 +408,9 @@ Partial Public Class Step1
         Try
             chemSameTest = chemicalsAreSameTest()
             subsetOfOldTest = chemicalsAreSubsetOfOldTest()
-            ' The same-set test is checked first, so the subset branch runs only when some
-            ' original chemical has been removed.
-            If chemSameTest Then
+            ' The sets are the same when each holds the other, so the subset branch runs only
+            ' when some original chemical has been removed and none added.
+            If chemSameTest And subsetOfOldTest Then
                 ' do not change anything
             ElseIf subsetOfOldTest Then
                 PD.Step_5_complete = False

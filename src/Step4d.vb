@@ -315,8 +315,7 @@ Public Class Step4d
                         End If
                     Next jj
                     If ValueValid = True Then
-                        If ct.GetType Is GetType(TextBox) Then
-                            If myIsNumeric((CType(ct, TextBox).Text)) Then
+                            If ct.GetType Is GetType(TextBox) AndAlso myIsNumeric((CType(ct, TextBox).Text)) Then
                                 value = Val((CType(ct, TextBox).Text))
                                 ' With ContinueFlag False the limits are not enforced and the
                                 ' value is only copied to PD.
@@ -379,7 +378,6 @@ Public Class Step4d
                                     End If
                                 End If
                             End If
-                        End If
                     End If
                 End If
             Next ii

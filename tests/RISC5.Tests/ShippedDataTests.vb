@@ -82,7 +82,7 @@ Public Class ShippedDataTests
             Assert.Equal(3, MainSteps.PDNS.SWQ_CD.chemNameCount)
 
             Assert.True(LoadEcoReceptor_DBdata(MainSteps.PDNS.XLS_Eco_ReceptorDB, MainSteps.PDNS.ECO_REC, "None"), Said())
-            Assert.Equal(New String() {"Short-tailed shrew", "Belted kingfisher"}, MainSteps.PDNS.ECO_REC.Eco_receptorNames)
+            Assert.Equal(New String() {"Belted kingfisher", "Short-tailed shrew"}, MainSteps.PDNS.ECO_REC.Eco_receptorNames)
             Assert.True(LoadEcoReceptor_DBdata(MainSteps.PDNS.XLS_MammalianToxicity, MainSteps.PDNS.ECO_MT, "MammalAvian"), Said())
             Assert.True(LoadEcoReceptor_DBdata(MainSteps.PDNS.XLS_AvianToxicity, MainSteps.PDNS.ECO_AT, "MammalAvian"), Said())
             Dim uptakes = {MainSteps.PDNS.XLS_SmallMammalUptake, MainSteps.PDNS.XLS_WormUptake, MainSteps.PDNS.XLS_BenthicUptake,

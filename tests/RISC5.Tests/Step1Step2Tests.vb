@@ -157,14 +157,22 @@ Public Class Step1Step2Tests
                        molecularWeight.Text = "80.5"
                        editor.ContinueB.PerformClick()
                    End Sub
+        File.AppendAllText("/tmp/h15dbg.txt", "A0 " & String.Join(" | ", messages) & vbLf)
         step1.EditChemicalData.PerformClick()
         step1.ContinueB.PerformClick()
+        File.AppendAllText("/tmp/h15dbg.txt", "A " & String.Join(" | ", messages) & vbLf)
         Assert.Equal("80.5", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 1)(0))
 
         Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Edited.PRJ")
+        File.AppendAllText("/tmp/h15dbg.txt", "B0 " & String.Join(" | ", messages) & vbLf)
         Assert.True(main.write_prj_bin_file(prj))
+        File.AppendAllText("/tmp/h15dbg.txt", "B " & String.Join(" | ", messages) & vbLf)
+        File.AppendAllText("/tmp/h15dbg.txt", "C0 " & String.Join(" | ", messages) & vbLf)
         main.FILE_NEW.PerformClick()
+        File.AppendAllText("/tmp/h15dbg.txt", "C " & String.Join(" | ", messages) & vbLf)
+        File.AppendAllText("/tmp/h15dbg.txt", "D0 " & String.Join(" | ", messages) & vbLf)
         main.read_prj_bin_file(prj)
+        File.AppendAllText("/tmp/h15dbg.txt", "D " & String.Join(" | ", messages) & vbLf)
 
         Assert.True(messages.Count = 0, String.Join(" | ", messages))
         Assert.Equal({"Benzene"}, chemicalsInUse())

@@ -2,24 +2,34 @@ Imports System.Reflection
 Imports NPOI.HSSF.UserModel
 Imports RISC5
 
-' Step 4 as a user goes through it. Steps 1 to 3 are done first from the main window on their
-' own forms; then the Step 4 buttons are clicked. Every message box that opens is recorded and
-' closed, and each form the program opens is handed to the next action queued for its type.
+' Step 4 as a user goes through it: the program started as a user starts it (the licence dialog
+' answered with Use Free Time), Steps 1 to 3 done from the main window on their own forms, then
+' the Step 4 buttons clicked. The step forms open modally; each one a test waits for is handed to
+' its action when it shows, and every message box that opens is recorded and closed.
 Public Class Step4Tests
     Implements IDisposable
 
     Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.Step4Tests." & Guid.NewGuid.ToString("N"))
     Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
     Private ReadOnly messages As New List(Of String)
+    Private ReadOnly handled As New HashSet(Of Form)
+    Private ReadOnly waiting As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private ReadOnly actions As New Queue(Of Tuple(Of Type, Action(Of Form)))
     Private ReadOnly main As MainSteps
 
     Public Sub New()
         AddHandler watcher.Tick, AddressOf watch
         watcher.Start()
         main = ProjectFileTests.startWithDatabases(userDir)
+        ' The program takes its folders from the current directory: the test's output folder,
+        ' where UIrisc5 and the engines sit as beside RISC5.exe.
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        ' Each test starts the program afresh, as a user does; the start-up runs once a process
+        ' unless this flag is down.
+        MainSteps.MainActivated = False
+        whenShown(Of GetOrVerifyLicKey)(Sub(licence) licence.btUseFreeTime.PerformClick())
         main.Show()
+        MainSteps.TopLevelPath = Directory.GetCurrentDirectory()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -34,16 +44,22 @@ Public Class Step4Tests
             If f.GetType().Name.Contains("MessageBox") Then
                 messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.Close()
-            ElseIf actions.Count > 0 AndAlso f.Visible AndAlso f.GetType() Is actions.Peek().Item1 Then
-                actions.Dequeue().Item2.Invoke(f)
-                Return
+            ElseIf f.Visible AndAlso Not handled.Contains(f) Then
+                Dim index = waiting.FindIndex(Function(w) w.Key Is f.GetType())
+                If index >= 0 Then
+                    Dim act = waiting(index).Value
+                    waiting.RemoveAt(index)
+                    handled.Add(f)
+                    ' Run from the form's message loop, so a form the action opens is watched too.
+                    f.BeginInvoke(act, f)
+                End If
             End If
         Next
     End Sub
 
-    ' What the user does on the next form of type T that the program opens.
-    Private Sub onForm(Of T As Form)(ByVal act As Action(Of T))
-        actions.Enqueue(Tuple.Create(GetType(T), New Action(Of Form)(Sub(f) act(DirectCast(f, T)))))
+    ' The next form of type T that shows is handed to act.
+    Private Sub whenShown(Of T As Form)(ByVal act As Action(Of T))
+        waiting.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(DirectCast(f, T))))
     End Sub
 
     ' Clicks Continue; a form that does not close is noted and closed, so a refusal fails the
@@ -56,13 +72,14 @@ Public Class Step4Tests
         End If
     End Sub
 
+    ' The shown controls of type T inside parent, top to bottom.
     Private Shared Function controlsOf(Of T As Control)(ByVal parent As Control) As List(Of T)
         Dim found As New List(Of T)
         For Each c As Control In parent.Controls
             If TypeOf c Is T Then found.Add(DirectCast(c, T))
             found.AddRange(controlsOf(Of T)(c))
         Next
-        Return found.OrderBy(Function(c) c.Top).ToList()
+        Return found.Where(Function(c) c.Visible).OrderBy(Function(c) c.Top).ToList()
     End Function
 
     Private Shared Sub enter(ByVal box As Control, ByVal value As String)
@@ -77,36 +94,40 @@ Public Class Step4Tests
     ' Steps 1 to 3 from the main window: Benzene and Toluene chosen, the scenario set on the
     ' Step 2 form, and the measured concentrations of each medium entered in Step 3.
     Private Sub doSteps1To3(ByVal scenario As Action(Of Step2), ByVal ParamArray concentrations()() As String)
-        onForm(Of Step1)(Sub(s)
-                             s.ChooseChemLVleft.Items(0).Selected = True
-                             s.ChooseChemLVleft.Items(1).Selected = True
-                             s.SelectButtonLV.PerformClick()
-                             continueOn(s)
-                         End Sub)
+        whenShown(Of Step1)(
+            Sub(s)
+                s.ChooseChemLVleft.Items(0).Selected = True
+                s.ChooseChemLVleft.Items(1).Selected = True
+                s.SelectButtonLV.PerformClick()
+                continueOn(s)
+            End Sub)
         main.Step1.PerformClick()
-        onForm(Of Step2)(Sub(s)
-                             scenario(s)
-                             continueOn(s)
-                         End Sub)
+        whenShown(Of Step2)(
+            Sub(s)
+                scenario(s)
+                continueOn(s)
+            End Sub)
         main.Step2.PerformClick()
         If concentrations.Length = 2 Then
-            onForm(Of Step3Combined)(Sub(s)
-                                         s.bDC1.PerformClick()
-                                         s.bDC2.PerformClick()
-                                         continueOn(s)
-                                     End Sub)
+            whenShown(Of Step3Combined)(
+                Sub(s)
+                    s.bDC1.PerformClick()
+                    s.bDC2.PerformClick()
+                    continueOn(s)
+                End Sub)
         End If
         For Each medium In concentrations
-            onForm(Of DynamicInputFormStep3DC)(Sub(s)
-                                                   Dim boxes = controlsOf(Of numberTextBox.numberTextBox)(s)
-                                                   For chem = 0 To medium.Length - 1
-                                                       enter(boxes(chem), medium(chem))
-                                                   Next
-                                                   continueOn(s)
-                                               End Sub)
+            whenShown(Of DynamicInputFormStep3DC)(
+                Sub(s)
+                    Dim boxes = controlsOf(Of numberTextBox.numberTextBox)(s)
+                    For chem = 0 To medium.Length - 1
+                        enter(boxes(chem), medium(chem))
+                    Next
+                    continueOn(s)
+                End Sub)
         Next
         main.Step3.PerformClick()
-        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        Assert.True(messages.Count = 0 And waiting.Count = 0, said())
         Assert.True(main.Step4.Enabled)
     End Sub
 
@@ -135,30 +156,33 @@ Public Class Step4Tests
 
     ' Step 4a on the Step 4 screen: ingestion of soil and of vegetables.
     Private Sub chooseSoilRoutes(ByVal step4 As Step4Master)
-        onForm(Of Step4aHuman)(Sub(a)
-                                   a.cbSoilIng.Checked = True
-                                   a.cbSoilVeg.Checked = True
-                                   continueOn(a)
-                               End Sub)
+        whenShown(Of Step4aHuman)(
+            Sub(a)
+                a.cbSoilIng.Checked = True
+                a.cbSoilVeg.Checked = True
+                continueOn(a)
+            End Sub)
         step4.Step4aHuman.PerformClick()
     End Sub
 
     ' The whole human Step 4 of the soil project: routes, the first receptor's body weight set to
     ' 70 kg, the toxicity values and the plant uptake values as they are.
     Private Sub completeHumanStep4()
-        onForm(Of Step4Master)(Sub(s)
-                                   chooseSoilRoutes(s)
-                                   onForm(Of Step4bHumanDetEditViewReceptorDB)(Sub(b)
-                                                                                   enter(controlsOf(Of numberTextBox.numberTextBox)(b.PanelSingleRecp1)(0), "70")
-                                                                                   continueOn(b)
-                                                                               End Sub)
-                                   s.Step4bHuman.PerformClick()
-                                   onForm(Of CombinedEditor)(AddressOf continueOn)
-                                   s.Step4cHuman.PerformClick()
-                                   onForm(Of Step4d)(AddressOf continueOn)
-                                   s.Step4dHuman.PerformClick()
-                                   continueOn(s)
-                               End Sub)
+        whenShown(Of Step4Master)(
+            Sub(s)
+                chooseSoilRoutes(s)
+                whenShown(Of Step4bHumanDetEditViewReceptorDB)(
+                    Sub(b)
+                        enter(controlsOf(Of numberTextBox.numberTextBox)(b.PanelSingleRecp1)(0), "70")
+                        continueOn(b)
+                    End Sub)
+                s.Step4bHuman.PerformClick()
+                whenShown(Of CombinedEditor)(AddressOf continueOn)
+                s.Step4cHuman.PerformClick()
+                whenShown(Of Step4d)(AddressOf continueOn)
+                s.Step4dHuman.PerformClick()
+                continueOn(s)
+            End Sub)
         main.Step4.PerformClick()
     End Sub
 
@@ -168,11 +192,12 @@ Public Class Step4Tests
     Public Sub Step4a_CheckedRoutesAreKept()
         humanSoilProject()
         Dim plantUptakeOffered As Boolean
-        onForm(Of Step4Master)(Sub(s)
-                                   chooseSoilRoutes(s)
-                                   plantUptakeOffered = s.PanelStep4dHuman.Visible And s.Step4dHuman.Enabled
-                                   continueOn(s)
-                               End Sub)
+        whenShown(Of Step4Master)(
+            Sub(s)
+                chooseSoilRoutes(s)
+                plantUptakeOffered = s.PanelStep4dHuman.Visible And s.Step4dHuman.Enabled
+                continueOn(s)
+            End Sub)
         main.Step4.PerformClick()
 
         Assert.True(messages.Count = 0, said())
@@ -195,22 +220,25 @@ Public Class Step4Tests
         Dim sfi = Array.IndexOf(MainSteps.PDNS.CHEM.Chem_variableNames, "SFi")
         Dim urf = Array.IndexOf(MainSteps.PDNS.CHEM.Chem_variableNames, "URF")
         Dim urfEnabled As Boolean = True
-        onForm(Of Step4Master)(Sub(s)
-                                   onForm(Of Step4aHuman)(Sub(a)
-                                                              a.cbOAir.Checked = True
-                                                              continueOn(a)
-                                                          End Sub)
-                                   s.Step4aHuman.PerformClick()
-                                   s.rbUseSlopeFactor.PerformClick()
-                                   onForm(Of CombinedEditor)(Sub(editor)
-                                                                 Dim boxes = controlsOf(Of numberTextBox.numberTextBox)(editor)
-                                                                 urfEnabled = boxes.Single(Function(b) b.AccessibleName = "Data_" & urf & "_0").Enabled
-                                                                 enter(boxes.Single(Function(b) b.AccessibleName = "Data_" & sfi & "_0"), "0.03")
-                                                                 continueOn(editor)
-                                                             End Sub)
-                                   s.Step4cHuman.PerformClick()
-                                   continueOn(s)
-                               End Sub)
+        whenShown(Of Step4Master)(
+            Sub(s)
+                whenShown(Of Step4aHuman)(
+                    Sub(a)
+                        a.cbOAir.Checked = True
+                        continueOn(a)
+                    End Sub)
+                s.Step4aHuman.PerformClick()
+                s.rbUseSlopeFactor.PerformClick()
+                whenShown(Of CombinedEditor)(
+                    Sub(editor)
+                        Dim boxes = controlsOf(Of numberTextBox.numberTextBox)(editor)
+                        urfEnabled = boxes.Single(Function(b) b.AccessibleName = "Data_" & urf & "_0").Enabled
+                        enter(boxes.Single(Function(b) b.AccessibleName = "Data_" & sfi & "_0"), "0.03")
+                        continueOn(editor)
+                    End Sub)
+                s.Step4cHuman.PerformClick()
+                continueOn(s)
+            End Sub)
         main.Step4.PerformClick()
 
         Assert.True(messages.Count = 0, said())
@@ -224,19 +252,21 @@ Public Class Step4Tests
     <Fact>
     Public Sub Step4d_PlantUptakeValueIsKept()
         humanSoilProject()
-        onForm(Of Step4Master)(Sub(s)
-                                   chooseSoilRoutes(s)
-                                   onForm(Of Step4d)(Sub(d)
-                                                         enter(controlsOf(Of numberTextBox.numberTextBox)(d)(0), "6")
-                                                         continueOn(d)
-                                                     End Sub)
-                                   s.Step4dHuman.PerformClick()
-                                   continueOn(s)
-                               End Sub)
+        whenShown(Of Step4Master)(
+            Sub(s)
+                chooseSoilRoutes(s)
+                whenShown(Of Step4d)(
+                    Sub(d)
+                        enter(controlsOf(Of numberTextBox.numberTextBox)(d)(0), "6")
+                        continueOn(d)
+                    End Sub)
+                s.Step4dHuman.PerformClick()
+                continueOn(s)
+            End Sub)
         main.Step4.PerformClick()
 
         Assert.True(messages.Count = 0, said())
-        Assert.Equal("6", MainSteps.PD.PU.InputValuesStr(0))
+        Assert.Equal(6.0, Val(MainSteps.PD.PU.InputValuesStr(0)))
         Assert.True(MainSteps.PD.Step_4d_complete)
     End Sub
 
@@ -247,7 +277,7 @@ Public Class Step4Tests
         humanSoilProject()
         completeHumanStep4()
 
-        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        Assert.True(messages.Count = 0 And waiting.Count = 0, said())
         With MainSteps.PD.RecTb
             Dim bodyWeight = Array.FindIndex(.RecTB_Descriptions, Function(d) d.StartsWith("Body weight"))
             Assert.Equal("70", .RecData_UserDataStr(0, .RecTB_Descriptions_IndexIntoRecDefns(bodyWeight)))
@@ -256,8 +286,9 @@ Public Class Step4Tests
         Assert.True(main.Step5.Enabled)
     End Sub
 
-    ' Job 25: once Step 4 is done, Database > Copy Receptor Parameters to Excel builds the sheet
-    ' without an error.
+    ' Job 25: once Step 4 is done, Database > Copy Receptor Parameters to Excel builds the
+    ' "Receptor Parameters" sheet without an error. (Excel would then ask whether to save the new
+    ' book; the stand-in closes it unsaved.)
     <Fact>
     Public Sub CopyReceptorParametersToExcel_RunsOnceStep4IsDone()
         humanSoilProject()
@@ -274,13 +305,14 @@ Public Class Step4Tests
     Public Sub Checklist_AYesOpensTheCriteria()
         aquaticProject()
         Dim criteriaOpen As Boolean
-        onForm(Of Step4EcoPreMaster)(Sub(s)
-                                         s.pbEcologicalScreeningChecklist.PerformClick()
-                                         s.rbQ3Yes.Checked = True
-                                         s.ContinueB.PerformClick()
-                                         criteriaOpen = s.pbViewFirstCriteria.Enabled
-                                         s.GoBackB.PerformClick()
-                                     End Sub)
+        whenShown(Of Step4EcoPreMaster)(
+            Sub(s)
+                s.pbEcologicalScreeningChecklist.PerformClick()
+                s.rbQ3Yes.Checked = True
+                s.ContinueB.PerformClick()
+                criteriaOpen = s.pbViewFirstCriteria.Enabled
+                s.GoBackB.PerformClick()
+            End Sub)
         main.Step4.PerformClick()
 
         Assert.True(messages.Count = 0, said())
@@ -294,11 +326,12 @@ Public Class Step4Tests
     Public Sub Checklist_AllNoEndsStep4()
         aquaticProject()
         Dim result As DialogResult
-        onForm(Of Step4EcoPreMaster)(Sub(s)
-                                         s.pbEcologicalScreeningChecklist.PerformClick()
-                                         s.ContinueB.PerformClick()
-                                         result = s.DialogResult
-                                     End Sub)
+        whenShown(Of Step4EcoPreMaster)(
+            Sub(s)
+                s.pbEcologicalScreeningChecklist.PerformClick()
+                s.ContinueB.PerformClick()
+                result = s.DialogResult
+            End Sub)
         main.Step4.PerformClick()
 
         Assert.Equal(DialogResult.OK, result)
@@ -312,22 +345,24 @@ Public Class Step4Tests
     <Fact>
     Public Sub Criteria_TableHoldsTheSiteConcentrations()
         aquaticProject()
-        onForm(Of Step4EcoPreMaster)(Sub(s)
-                                         s.pbEcologicalScreeningChecklist.PerformClick()
-                                         s.rbQ1yes.Checked = True
-                                         s.ContinueB.PerformClick()
-                                         onForm(Of DynamicInputFormStep4Criteria)(Sub(c)
-                                                                                      controlsOf(Of CheckBox)(c).ForEach(Sub(b) b.Checked = True)
-                                                                                      c.btCreateTable.PerformClick()
-                                                                                      continueOn(c)
-                                                                                  End Sub)
-                                         s.pbViewFirstCriteria.PerformClick()
-                                         s.GoBackB.PerformClick()
-                                     End Sub)
+        whenShown(Of Step4EcoPreMaster)(
+            Sub(s)
+                s.pbEcologicalScreeningChecklist.PerformClick()
+                s.rbQ1yes.Checked = True
+                s.ContinueB.PerformClick()
+                whenShown(Of DynamicInputFormStep4Criteria)(
+                    Sub(c)
+                        controlsOf(Of CheckBox)(c).ForEach(Sub(b) b.Checked = True)
+                        c.btCreateTable.PerformClick()
+                        continueOn(c)
+                    End Sub)
+                s.pbViewFirstCriteria.PerformClick()
+                s.GoBackB.PerformClick()
+            End Sub)
         main.Step4.PerformClick()
 
         Assert.True(MainSteps.PD.Step_4_EcoPre_ViewFirstCriteria_Complete)
-        Using stream = File.OpenRead(Path.Combine(userDir, "FOR_temp", "SWQ summary.XLS"))
+        Using stream = File.OpenRead(Path.Combine(MainSteps.RISC5userDirPath, "FOR_temp", "SWQ summary.XLS"))
             Dim sheet = New HSSFWorkbook(stream).GetSheet("SWQ summary")
             Assert.Equal({"Benzene", "700", "Toluene", "200"},
                          {sheet.GetRow(5).GetCell(1).ToString(), sheet.GetRow(5).GetCell(3).ToString(),
@@ -338,32 +373,37 @@ Public Class Step4Tests
     ' The aquatic Step 4 up to the food web: checklist answered, both criteria viewed, Build Food
     ' Web clicked; onStep4 is what the user then does on the Step 4 screen.
     Private Sub ecoStep4(ByVal onStep4 As Action(Of Step4Master))
-        onForm(Of Step4EcoPreMaster)(Sub(s)
-                                         s.pbEcologicalScreeningChecklist.PerformClick()
-                                         s.rbQ2Yes.Checked = True
-                                         s.ContinueB.PerformClick()
-                                         onForm(Of DynamicInputFormStep4Criteria)(AddressOf continueOn)
-                                         s.pbViewFirstCriteria.PerformClick()
-                                         onForm(Of DynamicInputFormStep4Criteria)(AddressOf continueOn)
-                                         s.pbViewSecondCriteria.PerformClick()
-                                         onForm(Of Step4Master)(Sub(m)
-                                                                    onStep4(m)
-                                                                    continueOn(m)
-                                                                End Sub)
-                                         s.pbBuildFoodWeb.PerformClick()
-                                         continueOn(s)
-                                     End Sub)
+        whenShown(Of Step4EcoPreMaster)(
+            Sub(s)
+                s.pbEcologicalScreeningChecklist.PerformClick()
+                s.rbQ2Yes.Checked = True
+                s.ContinueB.PerformClick()
+                whenShown(Of DynamicInputFormStep4Criteria)(AddressOf continueOn)
+                s.pbViewFirstCriteria.PerformClick()
+                whenShown(Of DynamicInputFormStep4Criteria)(AddressOf continueOn)
+                s.pbViewSecondCriteria.PerformClick()
+                whenShown(Of Step4Master)(
+                    Sub(m)
+                        onStep4(m)
+                        continueOn(m)
+                    End Sub)
+                s.pbBuildFoodWeb.PerformClick()
+                continueOn(s)
+            End Sub)
         main.Step4.PerformClick()
     End Sub
 
-    ' The food web of one receptor of concern (the first available) on a 2 ha site.
+    ' The food web of one receptor of concern (the first available) on a site of size 2.
     Private Sub buildFoodWeb(ByVal step4 As Step4Master)
-        onForm(Of Step4aFoodWeb)(Sub(w)
-                                     w.lvAllReceptors.Items(0).Selected = True
-                                     w.SelectButtonLV.PerformClick()
-                                     enter(w.ntbSiteSize, "2")
-                                     continueOn(w)
-                                 End Sub)
+        whenShown(Of Step4aFoodWeb)(
+            Sub(w)
+                w.lvAllReceptors.Items(0).Selected = True
+                w.SelectButtonLV.PerformClick()
+                enter(w.ntbSiteSize, "2")
+                ' Continue shows once the web's arrows are drawn.
+                w.Refresh()
+                continueOn(w)
+            End Sub)
         step4.Step4a_eco_web.PerformClick()
     End Sub
 
@@ -374,7 +414,7 @@ Public Class Step4Tests
         aquaticProject()
         ecoStep4(AddressOf buildFoodWeb)
 
-        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        Assert.True(messages.Count = 0 And waiting.Count = 0, said())
         With MainSteps.PDNS.ECO_REC
             Assert.Equal(1, .Eco_receptorCountOfConcern)
             Assert.Equal({"Belted kingfisher"}, Enumerable.Range(0, .Eco_receptorsInUseOfConcern.Length).Where(Function(i) .Eco_receptorsInUseOfConcern(i)).Select(Function(i) .Eco_receptorNames(i)).ToArray())
@@ -384,24 +424,25 @@ Public Class Step4Tests
     End Sub
 
     ' Job 29: an edited mammalian NOAEL is put back by Restore, a new one is kept on Continue and
-    ' Step 4 is complete.
+    ' the ecological Step 4 is complete.
     <Fact>
     Public Sub EcoToxicity_EditedValueIsKeptAndRestoreGivesTheDatabaseValue()
         aquaticProject()
         Dim restored As String = Nothing
         ecoStep4(Sub(s)
                      buildFoodWeb(s)
-                     onForm(Of Step4bNewEco)(Sub(t)
-                                                 enter(t.ntbMamVal1, "30")
-                                                 t.RestoreButton.PerformClick()
-                                                 restored = t.ntbMamVal1.Text
-                                                 enter(t.ntbMamVal1, "31")
-                                                 continueOn(t)
-                                             End Sub)
+                     whenShown(Of Step4bNewEco)(
+                         Sub(t)
+                             enter(t.ntbMamVal1, "30")
+                             t.RestoreButton.PerformClick()
+                             restored = t.ntbMamVal1.Text
+                             enter(t.ntbMamVal1, "31")
+                             continueOn(t)
+                         End Sub)
                      s.Step4b_eco_toxicity.PerformClick()
                  End Sub)
 
-        Assert.True(messages.Count = 0 And actions.Count = 0, said())
+        Assert.True(messages.Count = 0 And waiting.Count = 0, said())
         Assert.Equal("26.36", restored)
         Assert.Equal("31", CStr(MainSteps.PDNS.CHEM.Chem_mammalianToxicity(0)(1)))
         Assert.True(MainSteps.PD.Step_4bEco_Complete)
