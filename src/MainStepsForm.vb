@@ -14,10 +14,14 @@ Public Class MainStepsForm
 #Region "Header"
 
     ''' <summary>
-    ''' The description typed in the header of any form is the project's description.
+    ''' The description typed in the header of any form is the project's description; the main
+    ''' window's header (my_tbProjectDesc), hidden behind a step form, shows it too.
     ''' </summary>
     Private Sub tbProjectDesc_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbProjectDesc.TextChanged
         PD.ProjectDesc = tbProjectDesc.Text
+        If my_tbProjectDesc IsNot Nothing AndAlso my_tbProjectDesc IsNot tbProjectDesc Then
+            my_tbProjectDesc.Text = tbProjectDesc.Text
+        End If
     End Sub
 
 #End Region

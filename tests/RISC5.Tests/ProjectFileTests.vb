@@ -7,6 +7,9 @@ Public Class ProjectFileTests
     ' out, with the shipped workbooks copied in as updateInputsPathDirectory does; the workbooks
     ' are then loaded as MainSteps_Load loads them.
     Friend Shared Function startWithDatabases(ByVal userDir As String) As MainSteps
+        ' A fresh start: nothing left from an earlier test in the program's shared project data.
+        MainSteps.PD = New MainSteps.ProjectData
+        MainSteps.PDNS = New MainSteps.ProjectData_NonSer
         MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
         MainSteps.RISC5userDirPath = userDir
         MainSteps.InputsPath = Path.Combine(userDir, "InputFiles")

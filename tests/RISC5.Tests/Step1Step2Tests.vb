@@ -3,8 +3,8 @@ Imports NPOI.HSSF.UserModel
 Imports RISC5
 
 ' Steps 1 and 2 as a user goes through them: the step forms on the shipped databases, their
-' buttons clicked. Every message box that opens is recorded and closed; the chemical editor a
-' button opens modally is handed to onEditor.
+' buttons clicked. Every message box that opens is recorded and closed; a dialog a button opens
+' modally is handed, once, to the action onDialog holds for its type.
 Public Class Step1Step2Tests
     Implements IDisposable
 
@@ -13,7 +13,7 @@ Public Class Step1Step2Tests
     Private ReadOnly messages As New List(Of String)
     Private ReadOnly watcher As New Timer With {.Interval = 100}
     Private main As MainSteps
-    Private onEditor As Action(Of CombinedEditor)
+    Private ReadOnly onDialog As New Dictionary(Of Type, Action(Of Form))
 
     Public Sub New()
         AddHandler watcher.Tick, AddressOf watch
@@ -33,10 +33,10 @@ Public Class Step1Step2Tests
             If f.GetType().Name.Contains("MessageBox") Then
                 messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.Close()
-            ElseIf TypeOf f Is CombinedEditor AndAlso onEditor IsNot Nothing Then
-                ' Run after this tick, so that the ticks close the boxes the editor opens.
-                Dim act = onEditor
-                onEditor = Nothing
+            ElseIf onDialog.ContainsKey(f.GetType()) Then
+                ' Run after this tick, so that the ticks close the boxes the dialog opens.
+                Dim act = onDialog(f.GetType())
+                onDialog.Remove(f.GetType())
                 f.BeginInvoke(act, f)
             End If
         Next
@@ -151,28 +151,23 @@ Public Class Step1Step2Tests
     Public Sub EditedChemicalValueIsKeptInTheProject()
         Dim step1 = openStep1()
         choose(step1, 0)
-        onEditor = Sub(editor)
-                       Dim molecularWeight = valueBox(editor, 1)
-                       molecularWeight.Focus()
-                       molecularWeight.Text = "80.5"
-                       editor.ContinueB.PerformClick()
-                   End Sub
-        File.AppendAllText("/tmp/h15dbg.txt", "A0 " & String.Join(" | ", messages) & vbLf)
+        onDialog(GetType(CombinedEditor)) = Sub(f)
+                                                Dim editor = DirectCast(f, CombinedEditor)
+                                                Dim molecularWeight = valueBox(editor, 1)
+                                                molecularWeight.Focus()
+                                                molecularWeight.Text = "80.5"
+                                                editor.ContinueB.PerformClick()
+                                            End Sub
         step1.EditChemicalData.PerformClick()
         step1.ContinueB.PerformClick()
-        File.AppendAllText("/tmp/h15dbg.txt", "A " & String.Join(" | ", messages) & vbLf)
         Assert.Equal("80.5", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 1)(0))
 
         Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Edited.PRJ")
-        File.AppendAllText("/tmp/h15dbg.txt", "B0 " & String.Join(" | ", messages) & vbLf)
         Assert.True(main.write_prj_bin_file(prj))
-        File.AppendAllText("/tmp/h15dbg.txt", "B " & String.Join(" | ", messages) & vbLf)
-        File.AppendAllText("/tmp/h15dbg.txt", "C0 " & String.Join(" | ", messages) & vbLf)
         main.FILE_NEW.PerformClick()
-        File.AppendAllText("/tmp/h15dbg.txt", "C " & String.Join(" | ", messages) & vbLf)
-        File.AppendAllText("/tmp/h15dbg.txt", "D0 " & String.Join(" | ", messages) & vbLf)
+        ' Open offers to compare the edited data with the database's: No, then Continue.
+        onDialog(GetType(PostFileOpen)) = Sub(offer) DirectCast(offer, PostFileOpen).ContinueB.PerformClick()
         main.read_prj_bin_file(prj)
-        File.AppendAllText("/tmp/h15dbg.txt", "D " & String.Join(" | ", messages) & vbLf)
 
         Assert.True(messages.Count = 0, String.Join(" | ", messages))
         Assert.Equal({"Benzene"}, chemicalsInUse())
@@ -186,13 +181,14 @@ Public Class Step1Step2Tests
         Dim step1 = openStep1()
         choose(step1, 0)
         Dim openAfterRefusal As Boolean
-        onEditor = Sub(editor)
-                       valueBox(editor, 2).Text = "abc"
-                       editor.ContinueB.PerformClick()
-                       openAfterRefusal = editor.Visible
-                       editor.RestoreButton.PerformClick()
-                       editor.ContinueB.PerformClick()
-                   End Sub
+        onDialog(GetType(CombinedEditor)) = Sub(f)
+                                                Dim editor = DirectCast(f, CombinedEditor)
+                                                valueBox(editor, 2).Text = "abc"
+                                                editor.ContinueB.PerformClick()
+                                                openAfterRefusal = editor.Visible
+                                                editor.RestoreButton.PerformClick()
+                                                editor.ContinueB.PerformClick()
+                                            End Sub
         step1.EditChemicalData.PerformClick()
 
         Assert.True(openAfterRefusal)
@@ -215,6 +211,30 @@ Public Class Step1Step2Tests
             Assert.Equal("Benzene", sheet.GetRow(5).GetCell(0).StringCellValue)
             Assert.Equal("Toluene", sheet.GetRow(6).GetCell(0).StringCellValue)
             Assert.Null(sheet.GetRow(7))
+        End Using
+        step1.Close()
+    End Sub
+
+    ' The editor's print button writes the summary workbook with the values being edited, before
+    ' they are kept.
+    <Fact>
+    Public Sub EditorSummaryTableShowsTheValueBeingEdited()
+        Dim step1 = openStep1()
+        choose(step1, 0)
+        onDialog(GetType(CombinedEditor)) = Sub(f)
+                                                Dim editor = DirectCast(f, CombinedEditor)
+                                                valueBox(editor, 1).Text = "80.5"
+                                                editor.PrintButton.PerformClick()
+                                                editor.ContinueB.PerformClick()
+                                            End Sub
+        step1.EditChemicalData.PerformClick()
+
+        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Using stream = File.OpenRead(Path.Combine(userDir, "FOR_temp", "Chemical summary.XLS"))
+            Dim sheet = New HSSFWorkbook(stream).GetSheetAt(0)
+            Dim column = sheet.GetRow(2).Cells.Single(Function(c) c.StringCellValue = "Molecular weight").ColumnIndex
+            Assert.Equal("Benzene", sheet.GetRow(5).GetCell(0).StringCellValue)
+            Assert.Equal("80.5", sheet.GetRow(5).GetCell(column).ToString())
         End Using
         step1.Close()
     End Sub

@@ -56,8 +56,18 @@ Public Class Step3Tests
                     Dim act = waiting(index).Value
                     waiting.RemoveAt(index)
                     handled.Add(f)
-                    ' Run from the form's message loop, so a form the action opens is watched too.
-                    f.BeginInvoke(act, f)
+                    ' Run from the form's message loop, so a form the action opens is watched too. A
+                    ' form still open after its action, or after an action that failed, is closed,
+                    ' so a test that goes wrong ends with its failure.
+                    Dim shown = f
+                    f.BeginInvoke(New MethodInvoker(Sub()
+                                                        Try
+                                                            act(shown)
+                                                        Catch ex As Exception
+                                                            messages.Add(shown.GetType.Name & ": " & ex.Message)
+                                                        End Try
+                                                        If shown.Visible Then shown.Close()
+                                                    End Sub))
                 End If
             End If
         Next
@@ -83,10 +93,11 @@ Public Class Step3Tests
         step2.cbGWIngestion.Checked = True
     End Sub
 
-    ' A group button of Step 3a opens the group's form; its first parameter gets value.
+    ' A group button of Step 3a opens the group's form; its first parameter, one with no soil type
+    ' default, gets value.
     Private Sub enterGroup(ByVal button As Button, ByVal value As String)
         whenShown(Of DynamicInputFormStep3a)(Sub(form)
-                                                 enter(named(form.PanelBase, "tb_0_0"), value)
+                                                 enter(named(form.PanelBase, "Middle_ 0_0"), value)
                                                  form.ContinueB.PerformClick()
                                              End Sub)
         button.PerformClick()
