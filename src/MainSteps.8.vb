@@ -602,7 +602,8 @@ Partial Public Class MainSteps
 
     ''' <summary>
     ''' Maps each chosen model to its column in the 'Map for Step 3a' sheet by a case-insensitive
-    ''' name match. It then records each data row that holds a group title for that column. Returns
+    ''' name match. It then records each data row that holds a group title for that column, and marks
+    ''' the group's parameters that the cell lists as used now (updateGroupFTDefns). Returns
     ''' False when any model name is not found, leaving the arrays partly filled. With no models the
     ''' arrays are empty and it returns True.
     ''' </summary>
