@@ -190,6 +190,8 @@ Public Class RiskCalcInputTests
         For run As Integer = 6 To 25
             Assert.InRange(Double.Parse(lines(run).Split(ControlChars.Tab)(2), Globalization.CultureInfo.InvariantCulture) / perUnitIntake, 1.99999, 4.00001)
         Next
+        ' The form left the engine's work folder current.
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
         Directory.Delete(user, True)
     End Sub
 
