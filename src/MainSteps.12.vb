@@ -20,9 +20,6 @@ Partial Public Class MainSteps
         Dim loaded As Boolean = False
         Dim fs As FileStream
         Dim fromFile As ProjectData
-        ' WriteOutAllThePDinternalFilesToDisk changes the current directory; it is set back so
-        ' that paths resolved against it, as under Mono, still lead where they did.
-        Dim currentDirectory As String = CurDir()
         Try
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
@@ -73,7 +70,6 @@ Partial Public Class MainSteps
         Catch ex As Exception
             GlobalCatchMessage("", "MainSteps", "read_prj_bin_file", ex.Message)
         Finally
-            ChDir(currentDirectory)
             System.Windows.Forms.Cursor.Current = Cursors.Default
         End Try
 

@@ -50,7 +50,7 @@ Partial Public Class MainSteps
                     PDNS.CHEM.Chem_inUse(i) = False
                     PDNS.CHEM.Chem_inUse_UseDefaults(i) = True
                 Next
-                PDNS.CHEM.Chem_selectedActiveCount = PDNS.CHEM.Chem_dataRowsCount
+                PDNS.CHEM.Chem_selectedActiveCount = 0
                 PDNS.CHEM.Chem_needToSetInUseFlags = False
             End If
 

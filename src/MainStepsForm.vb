@@ -58,10 +58,6 @@ Public Class MainStepsForm
         myFile_Save(False)
     End Sub
 
-    Protected Overridable Sub MainSaveAs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MainSaveAs.Click
-        myFile_SaveAs(False)
-    End Sub
-
 #End Region
 
 #Region "File menu"
@@ -82,7 +78,10 @@ Public Class MainStepsForm
         myFile_Save(False)
     End Sub
 
-    Protected Overridable Sub FILE_SAVE_AS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FILE_SAVE_AS.Click
+    ''' <summary>
+    ''' The Save As button runs this as well, so a step form's own Save As runs for both.
+    ''' </summary>
+    Protected Overridable Sub FILE_SAVE_AS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FILE_SAVE_AS.Click, MainSaveAs.Click
         myFile_SaveAs(False)
     End Sub
 
@@ -328,10 +327,6 @@ Public Class MainStepsForm
             SaveFileDialog1.InitialDirectory = ProjectPath
             SaveFileDialog1.FileName = PD.CurrentShortFileName
             If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Function
-
-            ' Stored so the next open or save dialog starts in this folder, as MyFile_Open does.
-            ProjectPath = Path.GetDirectoryName(SaveFileDialog1.FileName)
-            WriteRegistryKey("RISC5", "ProjectPath", "Value", ProjectPath)
 
             If Not write_prj_bin_file(SaveFileDialog1.FileName) Then Exit Function
             myFile_SaveAs = True

@@ -191,6 +191,9 @@ Partial Class PostFileOpen
         'PostFileOpen
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(7, 15)
+        ' OnLoad is overridden without calling Form.OnLoad, which is where Windows scales the form;
+        ' Mono scales before OnLoad, enlarging it past the Finished button, unless this is None.
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(1016, 741)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Panel1)

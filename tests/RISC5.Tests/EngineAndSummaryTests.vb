@@ -3,14 +3,24 @@ Imports RISC5
 Imports Excel = Microsoft.Office.Interop.Excel
 
 Public Class EngineAndSummaryTests
+    Implements IDisposable
 
-    Private userDir As String
+    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
     Private ReadOnly messages As New List(Of String)
+    Private ReadOnly watcher As New Timer With {.Interval = 100}
+    Private userDir As String
 
-    ' The shipped workbooks are loaded as start-up and Step 1 load them (see ShippedDataTests);
+    ' The program changes the current directory (Step 3d to its work folder): it is put back.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        watcher.Dispose()
+        Directory.SetCurrentDirectory(currentDirectory)
+        If userDir IsNot Nothing Then Directory.Delete(userDir, True)
+    End Sub
+
+    ' The shipped workbooks are loaded as start-up and Step 1 load them (see ShippedDataTests):
     ' the user folder is a temp folder with the FOR_temp work folders. The readers report failures
     ' in message boxes, so every box that opens is recorded and closed.
-    Private Function LoadShippedData() As Timer
+    Private Sub LoadShippedData()
         Dim shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
         userDir = Path.Combine(Path.GetTempPath(), "risc5engine" & Guid.NewGuid().ToString("N"))
         Dim inputs As String = Path.Combine(userDir, "InputFiles")
@@ -30,7 +40,6 @@ Public Class EngineAndSummaryTests
         MainSteps.fortranOutFwdStep5Dir = userDir & "\FOR_temp\Fwd\Step5"
         MainSteps.fortranOutBkwStep5Dir = userDir & "\FOR_temp\Bkw\Step5"
 
-        Dim watcher As New Timer With {.Interval = 100}
         AddHandler watcher.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -47,8 +56,7 @@ Public Class EngineAndSummaryTests
         End Using
         MainSteps.PDNS.CHEM.needToRead_Chem_DB_names = True
         Assert.True(getChemDataBoundsPRJ())
-        Return watcher
-    End Function
+    End Sub
 
     ' Runs the engine stand-in as the program does: no arguments, in its work folder.
     Private Shared Function RunGwft(ByVal dir As String) As String
@@ -101,51 +109,44 @@ Public Class EngineAndSummaryTests
     ' ReadGRFfileData and Step 4's readMaxConc. Rule: Cmax = Csource / DF.
     <Fact>
     Public Sub GwftRunFromStep3dIsReadBack()
-        Dim watcher As Timer = LoadShippedData()
-        Dim cwd As String = Directory.GetCurrentDirectory()
-        Try
-            MakeRiverProject()
-            MainSteps.PD.ModelNames = New String() {"River"}
-            MainSteps.ExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
-            MainSteps.TopLevelPath = MainSteps.ExePath
-            Dim dir As String = Path.Combine(userDir, "FOR_temp", "Fwd", "Step3")
-            Using form As New Step3dGWFT
-                form.Show()
-                CType(form.Controls.Find("StartSimulation", True)(0), Button).PerformClick()
-                Assert.Contains("Completed successfully", CType(form.Controls.Find("ProgressLB", True)(0), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)))
-            End Using
-            Assert.True(MainSteps.PD.Step_3d_complete)
+        LoadShippedData()
+        MakeRiverProject()
+        MainSteps.PD.ModelNames = New String() {"River"}
+        MainSteps.ExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
+        MainSteps.TopLevelPath = MainSteps.ExePath
+        Dim dir As String = Path.Combine(userDir, "FOR_temp", "Fwd", "Step3")
+        Using form As New Step3dGWFT
+            form.Show()
+            CType(form.Controls.Find("StartSimulation", True)(0), Button).PerformClick()
+            Assert.Contains("Completed successfully", CType(form.Controls.Find("ProgressLB", True)(0), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)))
+        End Using
+        Assert.True(MainSteps.PD.Step_3d_complete)
 
-            Dim grf As New MainSteps.GRFfileData, title As String = "", units As String = ""
-            Assert.True(ReadGRFfileData(grf, Path.Combine(dir, "SW.GRF"), title, units, " "c))
-            Assert.Equal(2, grf.NumDataSets)
-            Assert.Equal(10, grf.NumDataPointsPerSet)
-            Assert.Equal("Toluene", grf.GRFfileDataArray(1).Chemical)
-            Assert.Equal(20 / 101.5, grf.GRFfileDataArray(1).Ymax, 5)
-            Assert.True(grf.GRFfileDataArray(1).Yvalues(0) < grf.GRFfileDataArray(1).Yvalues(9))
+        Dim grf As New MainSteps.GRFfileData, title As String = "", units As String = ""
+        Assert.True(ReadGRFfileData(grf, Path.Combine(dir, "SW.GRF"), title, units, " "c))
+        Assert.Equal(2, grf.NumDataSets)
+        Assert.Equal(10, grf.NumDataPointsPerSet)
+        Assert.Equal("Toluene", grf.GRFfileDataArray(1).Chemical)
+        Assert.Equal(20 / 101.5, grf.GRFfileDataArray(1).Ymax, 5)
+        Assert.True(grf.GRFfileDataArray(1).Yvalues(0) < grf.GRFfileDataArray(1).Yvalues(9))
 
-            Dim maxConc(,) As String = Nothing
-            Using step4 As New Step4EcoPreMaster
-                Dim readMaxConc As MethodInfo = GetType(Step4EcoPreMaster).GetMethod("readMaxConc", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Dim args() As Object = {"SW", maxConc}
-                Assert.True(CBool(readMaxConc.Invoke(step4, args)))
-                maxConc = CType(args(1), String(,))
-            End Using
-            Assert.Equal("'Benzene'", maxConc(0, 0))
-            Assert.Equal(10 / 101.5, Val(maxConc(1, 0)), 5)
-            Assert.Contains("Completed successfully", File.ReadAllText(Path.Combine(dir, "logfileStep3D.log")))
+        Dim maxConc(,) As String = Nothing
+        Using step4 As New Step4EcoPreMaster
+            Dim readMaxConc As MethodInfo = GetType(Step4EcoPreMaster).GetMethod("readMaxConc", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim args() As Object = {"SW", maxConc}
+            Assert.True(CBool(readMaxConc.Invoke(step4, args)))
+            maxConc = CType(args(1), String(,))
+        End Using
+        Assert.Equal("'Benzene'", maxConc(0, 0))
+        Assert.Equal(10 / 101.5, Val(maxConc(1, 0)), 5)
+        Assert.Contains("Completed successfully", File.ReadAllText(Path.Combine(dir, "logfileStep3D.log")))
 
-            ' another flow gives other concentrations
-            MainSteps.PD.GroupFTDefns(10).SoilTypeValuesStr(0, 0) = "300"
-            Assert.True(CreateGWFTINfile(MainSteps.fortranOutFwdStep3Dir & "\GWFT.IN", 0))
-            Assert.Equal("Completed successfully", RunGwft(dir))
-            Assert.Equal("'Benzene'," & (10 / 301.5).ToString("G6", Globalization.CultureInfo.InvariantCulture),
-                         File.ReadAllLines(Path.Combine(dir, "SW_max_conc.txt"))(1))
-        Finally
-            watcher.Stop()
-            Directory.SetCurrentDirectory(cwd)
-            Try : Directory.Delete(userDir, True) : Catch : End Try
-        End Try
+        ' another flow gives other concentrations
+        MainSteps.PD.GroupFTDefns(10).SoilTypeValuesStr(0, 0) = "300"
+        Assert.True(CreateGWFTINfile(MainSteps.fortranOutFwdStep3Dir & "\GWFT.IN", 0))
+        Assert.Equal("Completed successfully", RunGwft(dir))
+        Assert.Equal("'Benzene'," & (10 / 301.5).ToString("G6", Globalization.CultureInfo.InvariantCulture),
+                     File.ReadAllLines(Path.Combine(dir, "SW_max_conc.txt"))(1))
         Assert.True(messages.Count = 0, String.Join(" | ", messages))
     End Sub
 
@@ -153,22 +154,17 @@ Public Class EngineAndSummaryTests
     ' source concentrations (target x DF) that readBackcalculationDataFile takes into Step 3.
     <Fact>
     Public Sub GwftBackCalculationGivesTheSourceForTheTargets()
-        Dim watcher As Timer = LoadShippedData()
-        Try
-            MakeRiverProject()
-            Dim dir As String = Path.Combine(userDir, "FOR_temp", "Bkw", "Step5")
-            File.WriteAllLines(Path.Combine(dir, "backcalc.dat"), {"Clean-up levels", "0.01", "0.5"})
-            Dim fin As String = MainSteps.fortranOutBkwStep5Dir & "\GWFT.IN"
-            Assert.True(CreateGWFTINfile(fin, 1))
-            Assert.True(saveFortranPath("GWFT", fin))
-            Assert.Equal("Completed successfully", RunGwft(dir))
-            Assert.True(readBackcalculationDataFile())
-            Assert.Equal(0.01 * 101.5, Val(MainSteps.PD.Concentrations_Source_TPH_BackCalcStr(0, 0)), 6)
-            Assert.Equal(0.5 * 101.5, Val(MainSteps.PD.Concentrations_Source_TPH_BackCalcStr(0, 1)), 6)
-        Finally
-            watcher.Stop()
-            Try : Directory.Delete(userDir, True) : Catch : End Try
-        End Try
+        LoadShippedData()
+        MakeRiverProject()
+        Dim dir As String = Path.Combine(userDir, "FOR_temp", "Bkw", "Step5")
+        File.WriteAllLines(Path.Combine(dir, "backcalc.dat"), {"Clean-up levels", "0.01", "0.5"})
+        Dim fin As String = MainSteps.fortranOutBkwStep5Dir & "\GWFT.IN"
+        Assert.True(CreateGWFTINfile(fin, 1))
+        Assert.True(saveFortranPath("GWFT", fin))
+        Assert.Equal("Completed successfully", RunGwft(dir))
+        Assert.True(readBackcalculationDataFile())
+        Assert.Equal(0.01 * 101.5, Val(MainSteps.PD.Concentrations_Source_TPH_BackCalcStr(0, 0)), 6)
+        Assert.Equal(0.5 * 101.5, Val(MainSteps.PD.Concentrations_Source_TPH_BackCalcStr(0, 1)), 6)
         Assert.True(messages.Count = 0, String.Join(" | ", messages))
     End Sub
 
@@ -187,36 +183,31 @@ Public Class EngineAndSummaryTests
     ' row per chosen chemical with its database values.
     <Fact>
     Public Sub Step1SummaryTableHasOneRowPerChosenChemical()
-        Dim watcher As Timer = LoadShippedData()
-        Try
-            With MainSteps.PDNS.CHEM
-                .Chem_inUse = New Boolean(.Chem_dataRowsCount) {}
-                .Chem_inUse_UseDefaults = New Boolean(.Chem_dataRowsCount) {}
-            End With
-            Using mainForm As New MainSteps, step1 As New Step1
-                step1.MainStepsPtr = mainForm
-                Dim left = CType(step1.Controls.Find("ChooseChemLVleft", True)(0), ListView)
-                For c As Integer = 0 To 2
-                    left.Items.Add(New ListViewItem({MainSteps.PDNS.CHEM.Chem_names(c), MainSteps.PDNS.CHEM.Chem_CASnumbers(c)}))
-                Next
-                step1.Show()
-                left.Items(0).Selected = True
-                left.Items(2).Selected = True
-                CType(step1.Controls.Find("SelectButtonLV", True)(0), Button).PerformClick()
-                CType(step1.Controls.Find("bSummaryTable", True)(0), Button).PerformClick()
-            End Using
+        LoadShippedData()
+        With MainSteps.PDNS.CHEM
+            .Chem_inUse = New Boolean(.Chem_dataRowsCount) {}
+            .Chem_inUse_UseDefaults = New Boolean(.Chem_dataRowsCount) {}
+        End With
+        Using mainForm As New MainSteps, step1 As New Step1
+            step1.MainStepsPtr = mainForm
+            Dim left = CType(step1.Controls.Find("ChooseChemLVleft", True)(0), ListView)
+            For c As Integer = 0 To 2
+                left.Items.Add(New ListViewItem({MainSteps.PDNS.CHEM.Chem_names(c), MainSteps.PDNS.CHEM.Chem_CASnumbers(c)}))
+            Next
+            step1.Show()
+            left.Items(0).Selected = True
+            left.Items(2).Selected = True
+            CType(step1.Controls.Find("SelectButtonLV", True)(0), Button).PerformClick()
+            CType(step1.Controls.Find("bSummaryTable", True)(0), Button).PerformClick()
+        End Using
 
-            Dim book As Excel.Workbook = New Excel.Application().Workbooks.Open(userDir & "\FOR_temp\Chemical summary.XLS")
-            Dim sheet As Excel.Worksheet = CType(book.Worksheets(1), Excel.Worksheet)
-            Assert.Equal("Molecular weight", CStr(sheet.Cells(3, 5).Value))
-            Assert.Equal("Benzene", CStr(sheet.Cells(6, 1).Value))
-            Assert.Equal("Trichloroethylene", CStr(sheet.Cells(7, 1).Value))
-            Assert.Equal(CStr(MainSteps.PDNS.CHEM.Chem_dataPacketsStr(2, 1)(0)), CStr(sheet.Cells(7, 5).Value))
-            Assert.Null(sheet.Cells(8, 1).Value)
-        Finally
-            watcher.Stop()
-            Try : Directory.Delete(userDir, True) : Catch : End Try
-        End Try
+        Dim book As Excel.Workbook = New Excel.Application().Workbooks.Open(userDir & "\FOR_temp\Chemical summary.XLS")
+        Dim sheet As Excel.Worksheet = CType(book.Worksheets(1), Excel.Worksheet)
+        Assert.Equal("Molecular weight", CStr(sheet.Cells(3, 5).Value))
+        Assert.Equal("Benzene", CStr(sheet.Cells(6, 1).Value))
+        Assert.Equal("Trichloroethylene", CStr(sheet.Cells(7, 1).Value))
+        Assert.Equal(CStr(MainSteps.PDNS.CHEM.Chem_dataPacketsStr(2, 1)(0)), CStr(sheet.Cells(7, 5).Value))
+        Assert.Null(sheet.Cells(8, 1).Value)
         Assert.True(messages.Count = 0, String.Join(" | ", messages))
     End Sub
 

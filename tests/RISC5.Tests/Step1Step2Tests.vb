@@ -53,7 +53,7 @@ Public Class Step1Step2Tests
             If .Chem_needToSetInUseFlags Then
                 ReDim .Chem_inUse(.Chem_dataRowsCount)
                 ReDim .Chem_inUse_UseDefaults(.Chem_dataRowsCount)
-                .Chem_selectedActiveCount = .Chem_dataRowsCount
+                .Chem_selectedActiveCount = 0
                 .Chem_needToSetInUseFlags = False
             End If
         End With

@@ -9,7 +9,6 @@ Public Class Step3Tests
     Implements IDisposable
 
     Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.Step3Tests." & Guid.NewGuid.ToString("N"))
-    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
     Private ReadOnly messages As New List(Of String)
     Private ReadOnly handled As New HashSet(Of Form)
     Private ReadOnly waiting As New List(Of KeyValuePair(Of Type, Action(Of Form)))
@@ -41,7 +40,8 @@ Public Class Step3Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         watcher.Dispose()
         main.Dispose()
-        Directory.SetCurrentDirectory(currentDirectory)
+        ' The program may have left the current directory in a work folder of userDir.
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
         Directory.Delete(userDir, True)
     End Sub
 
