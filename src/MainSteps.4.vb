@@ -583,7 +583,7 @@ Partial Public Class MainSteps
             ' For a 40-character path, it starts at character 23. A trailing backslash makes the
             ' test fail, so nothing is deleted. A path shorter than 18 characters gives Mid a
             ' start below 1, which throws into the outer Catch.
-            If Mid(Directory.GetCurrentDirectory, Directory.GetCurrentDirectory.Length - 17).ToUpper = "FOR_temp\Fwd\Step3".ToUpper Then
+            If Mid(Directory.GetCurrentDirectory, Directory.GetCurrentDirectory.Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Fwd\Step3".ToUpper Then
                 ProgramLocation = 15
                 Try
                     ' Kill throws when no file matches. Each delete has its own empty Catch so
@@ -624,7 +624,7 @@ Partial Public Class MainSteps
             End If
 
             ChDir(fortranOutFwdStep5Dir)
-            If Mid(Directory.GetCurrentDirectory, Directory.GetCurrentDirectory.Length - 17).ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
+            If Mid(Directory.GetCurrentDirectory, Directory.GetCurrentDirectory.Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
                 ' Locations 15 to 20 repeat the Step3 values, so an error location in that range
                 ' does not tell which forward folder failed. The backward folder uses 151 to 201.
                 ProgramLocation = 15
@@ -672,7 +672,7 @@ Partial Public Class MainSteps
             ' *************************************************************************************************
 
             ChDir(fortranOutBkwStep5Dir)
-            If Mid(Directory.GetCurrentDirectory, Directory.GetCurrentDirectory.Length - 17).ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
+            If Mid(Directory.GetCurrentDirectory, Directory.GetCurrentDirectory.Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
                 ProgramLocation = 151
                 Try
                     Kill("*.dat")

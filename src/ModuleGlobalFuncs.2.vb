@@ -325,7 +325,7 @@ readAllSWQcriteriaData_Exit:
             ' exactly the length of each dirName (e.g. "FOR_temp\Fwd\Step3"). The wildcard deletes
             ' below run only when ChDir really landed in the expected directory, compared without
             ' regard to case.
-            If Mid(IO.Directory.GetCurrentDirectory(), IO.Directory.GetCurrentDirectory().Length - 17).ToUpper = dirName.ToUpper Then
+            If Mid(IO.Directory.GetCurrentDirectory(), IO.Directory.GetCurrentDirectory().Length - 17).Replace("/", "\").ToUpper = dirName.ToUpper Then
                 ' Each delete is guarded on its own because Kill raises when no file matches, and
                 ' one empty pattern must not stop the others.
                 Try : Kill("*.dat") : Catch ex As Exception : End Try ' dat files should not be present

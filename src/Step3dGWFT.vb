@@ -226,7 +226,7 @@ Public Class Step3dGWFT
             ' The last 18 characters of the current folder must match the expected folder name
             ' (e.g. "FOR_temp\Fwd\Step5" is 18 characters), so the wildcard deletes below run only
             ' if ChDir really landed there.
-            If Mid(CurDir(), CurDir().Length() - 17).ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
+            If Mid(CurDir(), CurDir().Length() - 17).Replace("/", "\").ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
                 ' Each Kill has its own Try because Kill throws when no file matches the pattern;
                 ' one empty pattern must not stop the remaining deletes.
                 Try : Kill(fortranOutFwdStep5Dir & "\" & "*.dat") : Catch : End Try
@@ -249,7 +249,7 @@ Public Class Step3dGWFT
 
             ChDir(fortranOutBkwStep5Dir)
 
-            If Mid(CurDir(), CurDir().Length() - 17).ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
+            If Mid(CurDir(), CurDir().Length() - 17).Replace("/", "\").ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
                 Try : Kill(fortranOutBkwStep5Dir & "\" & "*.dat") : Catch : End Try
                 Try : Kill(fortranOutBkwStep5Dir & "\" & "*.out") : Catch : End Try
                 Try : Kill(fortranOutBkwStep5Dir & "\" & "*.msg") : Catch : End Try
@@ -267,7 +267,7 @@ Public Class Step3dGWFT
 
             ChDir(fortranOutFwdStep3Dir)
             'get rid of previous run files
-            If Mid(CurDir(), CurDir().Length() - 17).ToUpper = "FOR_temp\Fwd\Step3".ToUpper Then
+            If Mid(CurDir(), CurDir().Length() - 17).Replace("/", "\").ToUpper = "FOR_temp\Fwd\Step3".ToUpper Then
                 Try : Kill(fortranOutFwdStep3Dir & "\" & "*.out") : Catch : End Try
                 Try : Kill(fortranOutFwdStep3Dir & "\" & "*.msg") : Catch : End Try
                 Try : Kill(fortranOutFwdStep3Dir & "\" & "*.in") : Catch : End Try

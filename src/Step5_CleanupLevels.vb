@@ -571,7 +571,7 @@ Partial Public Class Step5_CleanupLevels
             ' of "FOR_temp\Fwd\Step5". For a 40-character path, Mid(path, 23) returns characters
             ' 23 to 40. The wildcard deletions below act on the current directory, so they run
             ' only when that directory ends with this folder.
-            If Mid(System.IO.Directory.GetCurrentDirectory, System.IO.Directory.GetCurrentDirectory.Length - 17).ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
+            If Mid(System.IO.Directory.GetCurrentDirectory, System.IO.Directory.GetCurrentDirectory.Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
                 Try
                     Kill(RiskCalcV5_msg_FileName)
                 Catch ex As Exception
@@ -618,7 +618,7 @@ Partial Public Class Step5_CleanupLevels
 
             ' Same last-18-character check for the backward folder. "FOR_temp\Bkw\Step5" is also
             ' 18 characters, so the same offset works.
-            If Mid(System.IO.Directory.GetCurrentDirectory, System.IO.Directory.GetCurrentDirectory.Length - 17).ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
+            If Mid(System.IO.Directory.GetCurrentDirectory, System.IO.Directory.GetCurrentDirectory.Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
                 Try
                     Kill(fortranOutFwdStep5Dir + "\RiskCalc.msg")
                 Catch ex As Exception
@@ -1010,7 +1010,7 @@ Partial Public Class Step5_CleanupLevels
 
             ' OutDirectory must stay 18 characters long, or this suffix check never matches and
             ' the old message file is left in place.
-            If Mid(System.IO.Directory.GetCurrentDirectory, System.IO.Directory.GetCurrentDirectory.Length - 17).ToUpper = OutDirectory.ToUpper Then
+            If Mid(System.IO.Directory.GetCurrentDirectory, System.IO.Directory.GetCurrentDirectory.Length - 17).Replace("/", "\").ToUpper = OutDirectory.ToUpper Then
                 Try
                     Kill(fileNameMsg)
                 Catch ex As Exception

@@ -165,7 +165,7 @@ Public Class Step5_Risk
             ' "FOR_temp\Fwd\Step5". For a 40-character path it takes characters 23 to 40. The
             ' wildcard deletes below run only when the current folder ends with that name,
             ' compared without regard to case.
-            If Mid(System.IO.Directory.GetCurrentDirectory(), System.IO.Directory.GetCurrentDirectory().Length - 17).ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
+            If Mid(System.IO.Directory.GetCurrentDirectory(), System.IO.Directory.GetCurrentDirectory().Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Fwd\Step5".ToUpper Then
                 ' Each delete has its own empty Catch so a file that is missing or in use does not
                 ' stop the remaining deletes.
                 Try
@@ -211,7 +211,7 @@ Public Class Step5_Risk
             End If
 
             ChDir(MainSteps.fortranOutBkwStep5Dir)
-            If Mid(System.IO.Directory.GetCurrentDirectory(), System.IO.Directory.GetCurrentDirectory().Length - 17).ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
+            If Mid(System.IO.Directory.GetCurrentDirectory(), System.IO.Directory.GetCurrentDirectory().Length - 17).Replace("/", "\").ToUpper = "FOR_temp\Bkw\Step5".ToUpper Then
                 Try
                     ' The Bkw cleanup also removes the status file in the Fwd folder, by full
                     ' path.
