@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports RISC5
 Imports Excel = Microsoft.Office.Interop.Excel
 
@@ -8,55 +7,10 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ' answered with OK, as a user keeping the edits does, and recorded; each form a test waits for is
 ' handed to its action when it shows. After Return the program has read its workbooks again.
 Public Class DatabaseEditorTests
-    Implements IDisposable
-
-    Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.DatabaseEditorTests." & Guid.NewGuid.ToString("N"))
-    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
-    Private ReadOnly messages As New List(Of String)
-    Private ReadOnly handled As New HashSet(Of Form)
-    Private ReadOnly waiting As New List(Of KeyValuePair(Of Type, Action(Of Form)))
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private ReadOnly main As MainSteps
+    Inherits TestSupport
 
     Public Sub New()
-        AddHandler watcher.Tick, AddressOf watch
-        watcher.Start()
-        main = ProjectFileTests.startWithDatabases(userDir)
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        MainSteps.MainActivated = False
-        whenShown(Of GetOrVerifyLicKey)(Sub(licence) licence.btUseFreeTime.PerformClick())
-        main.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        main.Dispose()
-        Directory.SetCurrentDirectory(currentDirectory)
-        Directory.Delete(userDir, True)
-    End Sub
-
-    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse handled.Contains(f) Then Continue For
-            If f.GetType().Name.Contains("MessageBox") Then
-                handled.Add(f)
-                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-            Else
-                Dim index = waiting.FindIndex(Function(w) w.Key Is f.GetType())
-                If index >= 0 Then
-                    Dim act = waiting(index).Value
-                    waiting.RemoveAt(index)
-                    handled.Add(f)
-                    f.BeginInvoke(act, f)
-                End If
-            End If
-        Next
-    End Sub
-
-    ' The next form of type T that shows is handed to act.
-    Private Sub whenShown(Of T As Form)(ByVal act As Action(Of T))
-        waiting.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(DirectCast(f, T))))
+        startProgram()
     End Sub
 
     ' Edit/View Databases, the database button, then the editor's actions; an editor that closes
@@ -115,7 +69,7 @@ Public Class DatabaseEditorTests
                          editor.RemoveItemButton.PerformClick()
                      End Sub)
 
-        Assert.True(saved(), String.Join(" | ", messages))
+        Assert.True(saved(), said())
         Assert.Equal(3, type)
         Assert.True(getChemDataBoundsPRJ())
         With MainSteps.PDNS
@@ -140,7 +94,7 @@ Public Class DatabaseEditorTests
                          editor.RemoveItemButton.PerformClick()
                      End Sub)
 
-        Assert.True(saved(), String.Join(" | ", messages))
+        Assert.True(saved(), said())
         Assert.Equal(4, type)
         With MainSteps.PDNS
             Assert.True(LoadEcoReceptor_DBdata(.XLS_Eco_ReceptorDB, .ECO_REC, "None"))
@@ -167,7 +121,7 @@ Public Class DatabaseEditorTests
                          editor.Returnb.PerformClick()
                      End Sub)
 
-        Assert.True(saved(), String.Join(" | ", messages))
+        Assert.True(saved(), said())
         Assert.Equal(5, type)
         Assert.True(ReadEXCELsheets(True, True, True, False, False, False))
         With MainSteps.PD.RDBMC(0)
@@ -190,7 +144,7 @@ Public Class DatabaseEditorTests
                          editor.Returnb.PerformClick()
                      End Sub)
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         Assert.Equal("Uniform", shown)
         Assert.True(ReadEXCELsheets(True, True, True, False, False, False))
         With MainSteps.PD.RDBMC(1)
@@ -214,7 +168,7 @@ Public Class DatabaseEditorTests
                          editor.RemoveItemButton.PerformClick()
                      End Sub)
 
-        Assert.True(saved(), String.Join(" | ", messages))
+        Assert.True(saved(), said())
         Assert.Equal(7, type)
         Assert.True(GetTheSoilDBdata(MainSteps.PDNS.DB, MainSteps.PD.SOILDB))
         With MainSteps.PD.SOILDB

@@ -1,60 +1,13 @@
 Imports System.Reflection
 Imports RISC5
-Imports Excel = Microsoft.Office.Interop.Excel
 
 Public Class EngineAndSummaryTests
-    Implements IDisposable
+    Inherits TestSupport
 
-    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
-    Private ReadOnly messages As New List(Of String)
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private userDir As String
-
-    ' The program changes the current directory (Step 3d to its work folder): it is put back.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        Directory.SetCurrentDirectory(currentDirectory)
-        If userDir IsNot Nothing Then Directory.Delete(userDir, True)
-    End Sub
-
-    ' The shipped workbooks are loaded as start-up and Step 1 load them (see ShippedDataTests):
-    ' the user folder is a temp folder with the FOR_temp work folders. The readers report failures
-    ' in message boxes, so every box that opens is recorded and closed.
+    ' The shipped workbooks are loaded as start-up and Step 1 load them (see ShippedDataTests),
+    ' with the user folder and its FOR_temp work folders in userDir.
     Private Sub LoadShippedData()
-        Dim shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
-        userDir = Path.Combine(Path.GetTempPath(), "risc5engine" & Guid.NewGuid().ToString("N"))
-        Dim inputs As String = Path.Combine(userDir, "InputFiles")
-        Directory.CreateDirectory(inputs)
-        For Each name As String In {"ECO Receptor Calculations.XLS", "Human receptor database.XLS", "RISC Chemical DB.XLS", "Soil properties database.XLS"}
-            File.Copy(Path.Combine(shipped, "InputFiles", name), Path.Combine(inputs, name))
-        Next
-        For Each d As String In {"Fwd/Step3", "Fwd/Step5", "Bkw/Step5"}
-            Directory.CreateDirectory(Path.Combine(userDir, "FOR_temp", d))
-        Next
-        MainSteps.PD = New MainSteps.ProjectData
-        MainSteps.PDNS = New MainSteps.ProjectData_NonSer
-        MainSteps.UIrisc5Path = shipped
-        MainSteps.InputsPath = inputs
-        MainSteps.RISC5userDirPath = userDir
-        MainSteps.fortranOutFwdStep3Dir = userDir & "\FOR_temp\Fwd\Step3"
-        MainSteps.fortranOutFwdStep5Dir = userDir & "\FOR_temp\Fwd\Step5"
-        MainSteps.fortranOutBkwStep5Dir = userDir & "\FOR_temp\Bkw\Step5"
-
-        AddHandler watcher.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If f.GetType().Name.Contains("MessageBox") Then
-                        Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                        messages.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
-                        f.Close()
-                    End If
-                Next
-            End Sub
-        watcher.Start()
-        Using form As New MainSteps
-            Assert.True(form.SetInitialStates(True, "Loading"), String.Join(" | ", messages))
-        End Using
-        MainSteps.PDNS.CHEM.needToRead_Chem_DB_names = True
+        startWithDatabases().Dispose()
         Assert.True(getChemDataBoundsPRJ())
     End Sub
 
@@ -147,7 +100,7 @@ Public Class EngineAndSummaryTests
         Assert.Equal("Completed successfully", RunGwft(dir))
         Assert.Equal("'Benzene'," & (10 / 301.5).ToString("G6", Globalization.CultureInfo.InvariantCulture),
                      File.ReadAllLines(Path.Combine(dir, "SW_max_conc.txt"))(1))
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
     End Sub
 
     ' The backward pass of a clean-up: the targets the clean-up pass left in backcalc.dat become
@@ -165,50 +118,15 @@ Public Class EngineAndSummaryTests
         Assert.True(readBackcalculationDataFile())
         Assert.Equal(0.01 * 101.5, Val(MainSteps.PD.Concentrations_Source_TPH_BackCalcStr(0, 0)), 6)
         Assert.Equal(0.5 * 101.5, Val(MainSteps.PD.Concentrations_Source_TPH_BackCalcStr(0, 1)), 6)
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
     End Sub
 
     ' An input the stand-in cannot read ends in the failure status with the reason.
     <Fact>
     Public Sub GwftReportsAnUnreadableInput()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "risc5gwft" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "GWFT.IN"), "0,   0=no, 1=yes ( perform back calculation )" & vbLf)
-        Assert.Equal("GWFT did NOT complete successfully", RunGwft(dir))
-        Assert.Contains("ends early", File.ReadAllLines(Path.Combine(dir, "GWFT_msg.dat"))(1))
-        Directory.Delete(dir, True)
-    End Sub
-
-    ' Step 1: pick two chemicals, Select, Create Summary Table. The workbook in FOR_temp has one
-    ' row per chosen chemical with its database values.
-    <Fact>
-    Public Sub Step1SummaryTableHasOneRowPerChosenChemical()
-        LoadShippedData()
-        With MainSteps.PDNS.CHEM
-            .Chem_inUse = New Boolean(.Chem_dataRowsCount) {}
-            .Chem_inUse_UseDefaults = New Boolean(.Chem_dataRowsCount) {}
-        End With
-        Using mainForm As New MainSteps, step1 As New Step1
-            step1.MainStepsPtr = mainForm
-            Dim left = CType(step1.Controls.Find("ChooseChemLVleft", True)(0), ListView)
-            For c As Integer = 0 To 2
-                left.Items.Add(New ListViewItem({MainSteps.PDNS.CHEM.Chem_names(c), MainSteps.PDNS.CHEM.Chem_CASnumbers(c)}))
-            Next
-            step1.Show()
-            left.Items(0).Selected = True
-            left.Items(2).Selected = True
-            CType(step1.Controls.Find("SelectButtonLV", True)(0), Button).PerformClick()
-            CType(step1.Controls.Find("bSummaryTable", True)(0), Button).PerformClick()
-        End Using
-
-        Dim book As Excel.Workbook = New Excel.Application().Workbooks.Open(userDir & "\FOR_temp\Chemical summary.XLS")
-        Dim sheet As Excel.Worksheet = CType(book.Worksheets(1), Excel.Worksheet)
-        Assert.Equal("Molecular weight", CStr(sheet.Cells(3, 5).Value))
-        Assert.Equal("Benzene", CStr(sheet.Cells(6, 1).Value))
-        Assert.Equal("Trichloroethylene", CStr(sheet.Cells(7, 1).Value))
-        Assert.Equal(CStr(MainSteps.PDNS.CHEM.Chem_dataPacketsStr(2, 1)(0)), CStr(sheet.Cells(7, 5).Value))
-        Assert.Null(sheet.Cells(8, 1).Value)
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        File.WriteAllText(Path.Combine(userDir, "GWFT.IN"), "0,   0=no, 1=yes ( perform back calculation )" & vbLf)
+        Assert.Equal("GWFT did NOT complete successfully", RunGwft(userDir))
+        Assert.Contains("ends early", File.ReadAllLines(Path.Combine(userDir, "GWFT_msg.dat"))(1))
     End Sub
 
 End Class

@@ -4,15 +4,12 @@ Imports NPOI.HSSF.UserModel
 ' The program's own database readers and its database writer, on a workbook the test makes,
 ' through the Excel stand-in (stubs/Excel).
 Public Class ExcelStandInTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "risc5-excel-" & Guid.NewGuid().ToString("N"))
+    Inherits TestSupport
 
     ' An "Eco Receptor DB" sheet laid out as the readers expect: the header directory in B1:C7
     ' (label, then the range it names) and two receptors in B21:D22, one value left empty. The
     ' sheet is the second of two, so the readers must pick it by name.
     Public Sub New()
-        Directory.CreateDirectory(dir)
         Dim book As New HSSFWorkbook
         book.CreateSheet("Notes")
         Dim sheet = book.CreateSheet("Eco Receptor DB")
@@ -29,17 +26,13 @@ Public Class ExcelStandInTests
             Dim cell = row.CreateCell(cells(i, 1) - 1)
             If TypeOf cells(i, 2) Is String Then cell.SetCellValue(CStr(cells(i, 2))) Else cell.SetCellValue(CDbl(cells(i, 2)))
         Next
-        Using stream As New FileStream(Path.Combine(dir, "ECO Receptor Calculations.XLS"), FileMode.Create)
+        Using stream As New FileStream(Path.Combine(userDir, "ECO Receptor Calculations.XLS"), FileMode.Create)
             book.Write(stream)
         End Using
         ' As the program names it: backslashes, another letter case, and no extension.
-        project_fullPath_Eco_Receptor_database = dir.Replace("/", "\") & "\Eco Receptor Calculations"
+        project_fullPath_Eco_Receptor_database = userDir.Replace("/", "\") & "\Eco Receptor Calculations"
         MainSteps.PDNS = Nothing
         MainSteps.PD = Nothing
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(dir, True)
     End Sub
 
     ' Reads the sheet as start-up does: bind Excel, open the workbook, find the Data and
@@ -82,9 +75,7 @@ Public Class ExcelStandInTests
         MainSteps.PD.ECOtbPRJ.Eco_dataPacketsStr = values
         MainSteps.PDNS.ECOtbVerification.ecoMismatchesPRJ = New ArrayList From {"Heron"}
 
-        Dim added As Boolean
-        WithMessageBoxesClosed(Sub() added = addUserUniqueEcosToExcelDatabase({0}, 1))
-        Assert.True(added)
+        Assert.True(addUserUniqueEcosToExcelDatabase({0}, 1))
 
         MainSteps.PDNS.XLS_Eco_ReceptorDB = Nothing
         Assert.True(ReadEcoSheet())
@@ -97,26 +88,8 @@ Public Class ExcelStandInTests
     ' A workbook that is not there: the open fails and the reader reports it instead of reading.
     <Fact>
     Public Sub MissingWorkbookIsReported()
-        project_fullPath_Eco_Receptor_database = Path.Combine(dir, "No such workbook.XLS")
-        Dim read As Boolean = True
-        WithMessageBoxesClosed(Sub() read = ReadEcoSheet())
-        Assert.False(read)
-    End Sub
-
-    ' Closes each message box the program shows on this thread while action runs: there is no
-    ' one to press OK.
-    Private Shared Sub WithMessageBoxesClosed(action As Action)
-        Using closer As New Timer With {.Interval = 100}
-            AddHandler closer.Tick, Sub()
-                                        Dim open(Application.OpenForms.Count - 1) As Form
-                                        DirectCast(Application.OpenForms, ICollection).CopyTo(open, 0)
-                                        For Each f As Form In open
-                                            If Not f.InvokeRequired AndAlso f.GetType().Name.Contains("MessageBox") Then f.Close()
-                                        Next
-                                    End Sub
-            closer.Start()
-            action()
-        End Using
+        project_fullPath_Eco_Receptor_database = Path.Combine(userDir, "No such workbook.XLS")
+        Assert.False(ReadEcoSheet())
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 Imports RISC5
 
 Public Class FormResourcesTests
+    Inherits TestSupport
 
     ' Each form is made as the program makes it; its constructor reads RISC5.<form>.resources
     ' (ApplyResources, GetObject, GetString) and throws if they are not embedded. The named

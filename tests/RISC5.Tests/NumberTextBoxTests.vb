@@ -1,34 +1,21 @@
 Public Class NumberTextBoxTests
+    Inherits TestSupport
 
     ' Shows the box on a form beside a button, types text into it as a user would and moves the
     ' focus to the button, as clicking a form's button does. Gives the message the box showed
     ' ("" for none); refused tells whether the focus stayed in the box.
     Private Function typeAndLeave(ByVal box As numberTextBox.numberTextBox, ByVal text As String, ByRef refused As Boolean) As String
-        Dim shown As String = ""
-        Using f As New Form, other As New Button, closer As New Timer
+        Dim before = messages.Count
+        Using f As New Form, other As New Button
             other.Top = 40
             f.Controls.Add(box)
             f.Controls.Add(other)
             f.Show()
-            box.Focus()
-            box.Text = text
-            ' Under Mono the message box is a form: the timer reads its text and closes it.
-            AddHandler closer.Tick, Sub()
-                                        Dim open(Application.OpenForms.Count - 1) As Form
-                                        DirectCast(Application.OpenForms, ICollection).CopyTo(open, 0)
-                                        For Each o As Form In open
-                                            If o IsNot f Then
-                                                shown = o.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(o)
-                                                o.Close()
-                                            End If
-                                        Next
-                                    End Sub
-            closer.Interval = 100
-            closer.Start()
+            enter(box, text)
             other.Focus()
             refused = f.ActiveControl Is box
         End Using
-        Return shown
+        Return String.Concat(messages.Skip(before))
     End Function
 
     <Fact>

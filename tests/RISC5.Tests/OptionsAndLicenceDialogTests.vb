@@ -1,10 +1,9 @@
 Imports System.Collections.Generic
 Imports System.Globalization
-Imports System.Reflection
 Imports RISC5
 
 Public Class OptionsAndLicenceDialogTests
-    Implements IDisposable
+    Inherits TestSupport
 
     ' The values the dialogs write under HKEY_CURRENT_USER\Software\RISC5, as "key\value name".
     ' Each test puts them back as they were; a missing one reads, and goes back, as "", which the
@@ -12,7 +11,6 @@ Public Class OptionsAndLicenceDialogTests
     Private Shared ReadOnly written As String() = {"UseCommaInNumber\FirstKey", "SetEXCELcultureOverride\FirstKey",
         "DLLorEXEfirst\Value", "RegID\Value", "LicKey\Value", "ThirdKey\Value", "FourthKey\Value"}
     Private ReadOnly before As New Dictionary(Of String, String)
-    Private ReadOnly messages As New List(Of String)
 
     Public Sub New()
         For Each name In written
@@ -20,10 +18,11 @@ Public Class OptionsAndLicenceDialogTests
         Next
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each kept In before
             WriteRegistryKey("RISC5", kept.Key.Split("\"c)(0), kept.Key.Split("\"c)(1), kept.Value)
         Next
+        MyBase.Dispose()
     End Sub
 
     Private Shared Function registry(ByVal name As String) As String
@@ -32,43 +31,18 @@ Public Class OptionsAndLicenceDialogTests
         Return value
     End Function
 
-    ' While the program shows its modal dialogs, answer runs once on the dialog of type T when it
-    ' opens, and every message box (a form under Mono) is closed, its text kept in messages. The
-    ' answer is posted to the dialog rather than run in the tick: under Mono no tick comes while
-    ' one runs, so a message box that the answer opens would never close.
-    Private Function answering(Of T As Form)(ByVal answer As Action(Of T)) As Timer
-        Dim answered As Boolean = False
-        Dim watcher As New Timer With {.Interval = 100}
-        AddHandler watcher.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
-                        messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                        f.Close()
-                    ElseIf TypeOf f Is T AndAlso Not answered Then
-                        answered = True
-                        Dim dialog As T = DirectCast(CObj(f), T)
-                        f.BeginInvoke(New MethodInvoker(Sub() answer(dialog)))
-                    End If
-                Next
-            End Sub
-        watcher.Start()
-        Return watcher
-    End Function
-
     ' Help > Accept New License Key: a typed key is checked and refused; the dialog stays open
     ' with no result and nothing is stored as the key.
     <Fact>
     Public Sub TypedLicenseKeyIsRefused()
         Dim stayedOpen As Boolean
-        Using main As New MainStepsForm,
-              watcher = answering(Of GetOrVerifyLicKey)(
-                  Sub(d)
-                      d.tbLicKey.Text = "ABCD-1234-EFGH-5678"
-                      d.btRegister.PerformClick()
-                      stayedOpen = d.Visible AndAlso d.DialogResult <> DialogResult.OK
-                      d.btCancel.PerformClick()
-                  End Sub)
+        whenShown(Of GetOrVerifyLicKey)(Sub(d)
+                                            d.tbLicKey.Text = "ABCD-1234-EFGH-5678"
+                                            d.btRegister.PerformClick()
+                                            stayedOpen = d.Visible AndAlso d.DialogResult <> DialogResult.OK
+                                            d.btCancel.PerformClick()
+                                        End Sub)
+        Using main As New MainStepsForm
             main.AcceptNewLicenseKeyToolStripMenuItem.PerformClick()
         End Using
         Assert.True(stayedOpen)
@@ -80,20 +54,18 @@ Public Class OptionsAndLicenceDialogTests
     <Fact>
     Public Sub LicenseKeyRequestIsHandedToTheMailProgram()
         Dim shownID As String = Nothing, finished As Boolean, requestMade As Boolean
-        Using licence As New GetOrVerifyLicKey With {.GetRegistrationIDfromRegistry = True},
-              toLicence = answering(Of GetOrVerifyLicKey)(
-                  Sub(d)
-                      d.btGetLicenseKey.PerformClick()
-                      requestMade = Not d.btGetLicenseKey.Enabled
-                      d.btCancel.PerformClick()
-                  End Sub),
-              toEmail = answering(Of EmailForLicenseKey)(
-                  Sub(d)
-                      shownID = d.tbRegId.Text
-                      d.btEmail.PerformClick()
-                      finished = Not d.btEmail.Enabled And d.btLater.Text = "Finished"
-                      d.btLater.PerformClick()
-                  End Sub)
+        whenShown(Of GetOrVerifyLicKey)(Sub(d)
+                                            d.btGetLicenseKey.PerformClick()
+                                            requestMade = Not d.btGetLicenseKey.Enabled
+                                            d.btCancel.PerformClick()
+                                        End Sub)
+        whenShown(Of EmailForLicenseKey)(Sub(d)
+                                             shownID = d.tbRegId.Text
+                                             d.btEmail.PerformClick()
+                                             finished = Not d.btEmail.Enabled And d.btLater.Text = "Finished"
+                                             d.btLater.PerformClick()
+                                         End Sub)
+        Using licence As New GetOrVerifyLicKey With {.GetRegistrationIDfromRegistry = True}
             licence.ShowDialog()
         End Using
         Assert.Equal(registry("RegID\Value"), shownID)
@@ -108,11 +80,11 @@ Public Class OptionsAndLicenceDialogTests
     <Fact>
     Public Sub CommaDecimalMarkIsKeptAndTakenByNumberBoxes()
         Try
-            Using main As New MainSteps,
-                  watcher = answering(Of SelectNumberFormat)(Sub(d)
-                                                                 d.rbCommaNumber.Checked = True
-                                                                 d.btOK.PerformClick()
-                                                             End Sub)
+            whenShown(Of SelectNumberFormat)(Sub(d)
+                                                 d.rbCommaNumber.Checked = True
+                                                 d.btOK.PerformClick()
+                                             End Sub)
+            Using main As New MainSteps
                 main.SelectNumberFormatToolStripMenuItem.PerformClick()
             End Using
             Assert.Equal("TRUE", registry("UseCommaInNumber\FirstKey"))
@@ -133,15 +105,15 @@ Public Class OptionsAndLicenceDialogTests
     ' writes under a comma culture then has period decimals.
     <Fact>
     Public Sub CultureOverrideIsKeptAndWritesEnUSNumbers()
-        Dim file As String = Path.GetTempFileName()
+        Dim file As String = Path.Combine(userDir, "raw.dat")
         Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         MainSteps.EXCELcultureOverrideOn = "False"
         Try
-            Using main As New MainSteps,
-                  watcher = answering(Of SetEXCELCultureOverride)(Sub(d)
-                                                                      d.rbSetOverrideOn.Checked = True
-                                                                      d.btOK.PerformClick()
-                                                                  End Sub)
+            whenShown(Of SetEXCELCultureOverride)(Sub(d)
+                                                      d.rbSetOverrideOn.Checked = True
+                                                      d.btOK.PerformClick()
+                                                  End Sub)
+            Using main As New MainSteps
                 main.SetEXCELCultureOverrideToolStripMenuItem.PerformClick()
             End Using
             Assert.Equal("True", registry("SetEXCELcultureOverride\FirstKey"))
@@ -151,7 +123,6 @@ Public Class OptionsAndLicenceDialogTests
             Assert.Contains("1.500000E+000", IO.File.ReadAllText(file))
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
-            IO.File.Delete(file)
         End Try
     End Sub
 
@@ -160,11 +131,11 @@ Public Class OptionsAndLicenceDialogTests
     Public Sub DLLorEXEAndDebugChoicesAreKept()
         Dim dllOrExe As String = MainSteps.DLLorEXEfirst, fortranCode As String = MainSteps.GWFTfortranCode
         Try
-            Using main As New MainSteps,
-                  watcher = answering(Of DLLorEXEfirst)(Sub(d)
-                                                            d.rbEXEfirst.Checked = True
-                                                            d.btOK.PerformClick()
-                                                        End Sub)
+            whenShown(Of DLLorEXEfirst)(Sub(d)
+                                            d.rbEXEfirst.Checked = True
+                                            d.btOK.PerformClick()
+                                        End Sub)
+            Using main As New MainSteps
                 main.SelectDLLOrEXEToolStripMenuItem.PerformClick()
                 Assert.Equal("EXEfirst", registry("DLLorEXEfirst\Value"))
 
@@ -184,11 +155,11 @@ Public Class OptionsAndLicenceDialogTests
     <Fact>
     Public Sub ManualAndUserSupportAreHandedOver()
         MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
-        Using main As New MainStepsForm,
-              watcher = answering(Of EmailToUserSupport)(Sub(d)
-                                                             d.cbIncludePRJfile.Checked = False
-                                                             d.btContinue.PerformClick()
-                                                         End Sub)
+        whenShown(Of EmailToUserSupport)(Sub(d)
+                                             d.cbIncludePRJfile.Checked = False
+                                             d.btContinue.PerformClick()
+                                         End Sub)
+        Using main As New MainStepsForm
             main.ManualToolStripMenuItem.PerformClick()
             Assert.Equal(MainSteps.UIrisc5Path & "\Help\Risc95.hlp", MainSteps.myProcess.StartInfo.FileName)
             Assert.True(IO.File.Exists(MainSteps.myProcess.StartInfo.FileName))

@@ -1,93 +1,7 @@
-Imports System.Reflection
 Imports RISC5
 
 Public Class ProjectFileTests
-    Implements IDisposable
-
-    Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.ProjectFileTests." & Guid.NewGuid.ToString("N"))
-    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
-    ' Every message box that opens is recorded and answered with the button named in answer; the
-    ' next form of a type given to whenShown is handed to its action when it shows.
-    Private ReadOnly messages As New List(Of String)
-    Private answer As String = "OK"
-    Private ReadOnly handled As New HashSet(Of Form)
-    Private ReadOnly waiting As New Dictionary(Of Type, Action(Of Form))
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-
-    Public Sub New()
-        AddHandler watcher.Tick, AddressOf watch
-        watcher.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        Directory.SetCurrentDirectory(currentDirectory)
-        If Directory.Exists(userDir) Then Directory.Delete(userDir, True)
-    End Sub
-
-    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
-        Dim act As Action(Of Form) = Nothing
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse handled.Contains(f) Then Continue For
-            If f.GetType().Name.Contains("MessageBox") Then
-                handled.Add(f)
-                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                Dim button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = answer)
-                If button Is Nothing Then f.Close() Else button.PerformClick()
-            ElseIf waiting.TryGetValue(f.GetType(), act) Then
-                waiting.Remove(f.GetType())
-                handled.Add(f)
-                f.BeginInvoke(act, f)
-            End If
-        Next
-    End Sub
-
-    Private Sub whenShown(Of T As Form)(ByVal act As Action(Of T))
-        waiting(GetType(T)) = Sub(f) act(DirectCast(f, T))
-    End Sub
-
-    ' The program as a new user starts it: MainSteps_Load run from the output folder, with its user
-    ' folder in userDir, and the licence dialog answered with Use Free Time.
-    Private Function startProgram() As MainSteps
-        Directory.CreateDirectory(userDir)
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        MainSteps.RISC5userDirPath = userDir
-        MainSteps.MainActivated = False
-        whenShown(Of GetOrVerifyLicKey)(Sub(licence) licence.btUseFreeTime.PerformClick())
-        Dim main As New MainSteps
-        main.Show()
-        Return main
-    End Function
-
-    ' The user folders of the program laid out in userDir as createInitialDirectories lays them
-    ' out, with the shipped workbooks copied in as updateInputsPathDirectory does; the workbooks
-    ' are then loaded as MainSteps_Load loads them.
-    Friend Shared Function startWithDatabases(ByVal userDir As String) As MainSteps
-        ' A fresh start: nothing left from an earlier test in the program's shared project data.
-        MainSteps.PD = New MainSteps.ProjectData
-        MainSteps.PDNS = New MainSteps.ProjectData_NonSer
-        MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
-        MainSteps.RISC5userDirPath = userDir
-        MainSteps.InputsPath = Path.Combine(userDir, "InputFiles")
-        MainSteps.InputsPathFromPRJfile = Path.Combine(userDir, "InputFiles_FromPRJfile")
-        MainSteps.fortranOutFwdStep3Dir = Path.Combine(userDir, "FOR_temp", "Fwd", "Step3")
-        MainSteps.fortranOutFwdStep5Dir = Path.Combine(userDir, "FOR_temp", "Fwd", "Step5")
-        MainSteps.fortranOutBkwStep5Dir = Path.Combine(userDir, "FOR_temp", "Bkw", "Step5")
-        ModuleGlobalVariables.ProjectPath = Path.Combine(userDir, "ProjectDir")
-        For Each folder In {MainSteps.InputsPath, MainSteps.fortranOutFwdStep3Dir, MainSteps.fortranOutFwdStep5Dir,
-                            MainSteps.fortranOutBkwStep5Dir, ModuleGlobalVariables.ProjectPath}
-            Directory.CreateDirectory(folder)
-        Next
-        For Each workbook In {"ECO Receptor Calculations.XLS", "Human receptor database.XLS", "RISC Chemical DB.XLS", "Soil properties database.XLS"}
-            File.Copy(Path.Combine(MainSteps.UIrisc5Path, "InputFiles", workbook), Path.Combine(MainSteps.InputsPath, workbook))
-        Next
-
-        Dim main As New MainSteps
-        Assert.True(main.SetInitialStates(True, "  Loading RISC5 Software"))
-        MainSteps.PDNS.CHEM.needToRead_Chem_DB_names = True
-        MainSteps.PDNS.CHEM.needToRead_Chem_DB = True
-        Return main
-    End Function
+    Inherits TestSupport
 
     ' Step 1 as GoToStep1 and Step1 commit it: the first two chemicals in use.
     Private Shared Function chooseTwoChemicals() As String()
@@ -111,7 +25,7 @@ Public Class ProjectFileTests
     <Fact>
     Public Sub StartReachesTheMainWindowThroughFreeTime()
         Using main = startProgram()
-            Assert.True(main.Visible, String.Join(" | ", messages))
+            Assert.True(main.Visible, said())
             Assert.Empty(messages)
             Assert.True(File.Exists(Path.Combine(userDir, "InputFiles", "RISC Chemical DB.XLS")))
             Assert.Equal("Benzene", MainSteps.PDNS.XLS_ChemicalDB(21, 2))
@@ -140,7 +54,7 @@ Public Class ProjectFileTests
     ' engine results of the day.
     <Fact>
     Public Sub SavedProjectOpensAgainAsItWas()
-        Using main = startWithDatabases(userDir)
+        Using main = startWithDatabases()
             Dim chosen = chooseTwoChemicals()
             MainSteps.PD.Step_1_complete = True
             main.tbProjectDesc.Text = "Former fuel depot"
@@ -148,7 +62,7 @@ Public Class ProjectFileTests
             File.WriteAllText(result, "step 3 result")
 
             Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Fuel depot.PRJ")
-            Assert.True(main.write_prj_bin_file(prj), String.Join(" | ", messages))
+            Assert.True(main.write_prj_bin_file(prj), said())
             Assert.Equal("Fuel depot.PRJ", main.tbCurrentShortFileName.Text)
 
             ' File > New, then the saved file is opened.
@@ -158,7 +72,7 @@ Public Class ProjectFileTests
             File.Delete(result)
             main.read_prj_bin_file(prj)
 
-            Assert.True(messages.Count = 0, String.Join(" | ", messages))
+            Assert.True(messages.Count = 0, said())
             Assert.Equal("Former fuel depot", main.tbProjectDesc.Text)
             Assert.Equal("Fuel depot.PRJ", main.tbCurrentShortFileName.Text)
             Assert.True(MainSteps.PD.Step_1_complete)
@@ -175,7 +89,7 @@ Public Class ProjectFileTests
     ' opened; Yes and View Differences list that chemical, and Finished closes the offer.
     <Fact>
     Public Sub ChangedDatabaseValueIsOfferedAfterOpen()
-        Using main = startWithDatabases(userDir)
+        Using main = startWithDatabases()
             chooseTwoChemicals()
             Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Fuel depot.PRJ")
             Assert.True(main.write_prj_bin_file(prj))
@@ -232,11 +146,11 @@ Public Class ProjectFileTests
     ' (cancelled here).
     <Fact>
     Public Sub SaveAsButtonRunsTheStepFormsSaveAs()
-        Using main = startWithDatabases(userDir)
+        Using main = startWithDatabases()
             chooseTwoChemicals()
             Dim stepForm As New Step1 With {.MainStepsPtr = main}
             stepForm.Show()
-            waiting(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)) = Sub(dialog) dialog.Close()
+            waiting.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(CommonDialog).GetNestedType("DialogForm", Reflection.BindingFlags.NonPublic), Sub(dialog) dialog.Close()))
 
             stepForm.MainSaveAs.PerformClick()
 

@@ -1,6 +1,7 @@
 Imports RISC5
 
 Public Class RiskCalcInputTests
+    Inherits TestSupport
 
     ' A small human project: Arsenic and Benzene in use (Toluene not), soil ingestion (route 1) and
     ' indoor air inhalation (route 11), two receptor rows, direct soil and indoor air concentrations.
@@ -69,12 +70,6 @@ Public Class RiskCalcInputTests
         MainSteps.PD.RDC.DCchemConcentrationsStr(4, 2) = "0.5"
     End Sub
 
-    Friend Shared Function TempFolder() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "risc5-risk-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
-
     ' Runs the engine stand-in the way the program does: no arguments, started in its work folder.
     Private Shared Sub RunRiskCalc(ByVal dir As String)
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "riskCalcV5.exe")
@@ -97,11 +92,10 @@ Public Class RiskCalcInputTests
     <Fact>
     Public Sub RiskRunWritesTheProjectAndTheEngineComputesFromIt()
         MakeProject()
-        Dim dir As String = TempFolder()
         Dim progress As New ListBox
-        Assert.True(BuildFortranInputFile("Risk", "One", Path.Combine(dir, "RiskCalcV5.in"), progress, New Button, New Button,
+        Assert.True(BuildFortranInputFile("Risk", "One", Path.Combine(userDir, "RiskCalcV5.in"), progress, New Button, New Button,
                                           False, False, 0, False, 0, "Risk", "Risk", "Forward"))
-        Dim text As String = File.ReadAllText(Path.Combine(dir, "RiskCalcV5.in"))
+        Dim text As String = File.ReadAllText(Path.Combine(userDir, "RiskCalcV5.in"))
         For Each expected As String In {"'Arsenic', '7440-38-2'", "'Benzene', '71-43-2'", "1.5,      'SFO'", "0.0078,      'URF'",
                                         "-1,      'RfC'", "'Soil ingestion'", "'Indoor air inhalation'", " 3,   'EF'", " .75,   'IR'",
                                         "10,   'Arsenic'", "0.5,   'Benzene'"}
@@ -110,42 +104,13 @@ Public Class RiskCalcInputTests
         Assert.DoesNotContain("Toluene", text)
         Assert.Equal(1, progress.Items.Count)
 
-        RunRiskCalc(dir)
+        RunRiskCalc(userDir)
         ' risk = concentration x summed intake factor x slope factor; HQ = C x IF / RfD
-        Assert.Equal(10 * 3.75 * 1.5, RiskOf(dir, "Arsenic", "1"), 6)
-        Assert.Equal(0.1 * 3.75 * 4.3, RiskOf(dir, "Arsenic", "11"), 6)
-        Assert.Equal(20 * 3.75 / 0.004, RiskOf(dir, "Benzene", "1", 7), 3)
+        Assert.Equal(10 * 3.75 * 1.5, RiskOf(userDir, "Arsenic", "1"), 6)
+        Assert.Equal(0.1 * 3.75 * 4.3, RiskOf(userDir, "Arsenic", "11"), 6)
+        Assert.Equal(20 * 3.75 / 0.004, RiskOf(userDir, "Benzene", "1", 7), 3)
         ' RfC is ND for Arsenic: no hazard from inhalation
-        Assert.Equal(0.0, RiskOf(dir, "Arsenic", "11", 7))
-        Directory.Delete(dir, True)
-    End Sub
-
-    ' Clean-up without models: pass One writes the clean-up levels to backcalc.dat, the program
-    ' reads them back, and the final BackCalc pass meets the target risk.
-    <Fact>
-    Public Sub CleanupLevelsComeBackThroughBackcalcDat()
-        MakeProject()
-        MainSteps.PD.Step5IndCBstate = New Boolean() {False, False}
-        MainSteps.PD.Step5IndTBvaluesStr = New String(,) {{"", ""}, {"1e-5", "1e-4"}, {"1", "2"}}
-        Dim dir As String = TempFolder()
-        MainSteps.fortranOutBkwStep5Dir = dir
-        Dim fileNameIn As String = dir & "\RiskCalcV5.in"
-
-        Assert.True(BuildFortranInputFile("Clean-up", "One", fileNameIn, New ListBox, New Button, New Button,
-                                          False, False, 0, False, 1, "Individual", "None", "Forward"))
-        Assert.Contains("'F',-1,1e-5,1,   'Arsenic'", File.ReadAllText(Path.Combine(dir, "RiskCalcV5.in")))
-        RunRiskCalc(dir)
-        Assert.True(readBackcalculationDataFile())
-        ' Soil: min(1e-5 / (3.75 x 1.5), 1 / (3.75 / 0.0003)); indoor air: 1e-5 / (3.75 x 4.3)
-        Assert.Equal(1.0E-5 / (3.75 * 1.5), Val(MainSteps.PD.RDC.DCchemConcentrations_BackCalcStr(0, 0)), 10)
-        Assert.Equal(1.0E-5 / (3.75 * 4.3), Val(MainSteps.PD.RDC.DCchemConcentrations_BackCalcStr(1, 0)), 10)
-
-        Assert.True(BuildFortranInputFile("Risk", "Three", fileNameIn, New ListBox, New Button, New Button,
-                                          False, False, 0, False, 1, "Individual", "None", "BackCalc"))
-        RunRiskCalc(dir)
-        Assert.Equal(1.0E-5, RiskOf(dir, "Arsenic", "1"), 9)
-        Assert.Equal(1.0E-4, RiskOf(dir, "Benzene", "1"), 8)
-        Directory.Delete(dir, True)
+        Assert.Equal(0.0, RiskOf(userDir, "Arsenic", "11", 7))
     End Sub
 
     ' Monte Carlo risk run through Step 5's own Start Simulation: the form writes the input, starts
@@ -163,15 +128,14 @@ Public Class RiskCalcInputTests
         MainSteps.PD.tbMCruns = "20"
         MainSteps.PD.tbMCkey = "7"
         MainSteps.PD.rbMCselectKeyChecked = True
-        Dim user As String = TempFolder()
-        Dim fwd As String = Path.Combine(user, "FOR_temp", "Fwd", "Step5")
+        Dim fwd As String = Path.Combine(userDir, "FOR_temp", "Fwd", "Step5")
         Directory.CreateDirectory(fwd)
-        Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Fwd", "Step3"))
-        Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Bkw", "Step5"))
-        MainSteps.RISC5userDirPath = user
-        MainSteps.fortranOutFwdStep3Dir = user & "\FOR_temp\Fwd\Step3"
-        MainSteps.fortranOutFwdStep5Dir = user & "\FOR_temp\Fwd\Step5"
-        MainSteps.fortranOutBkwStep5Dir = user & "\FOR_temp\Bkw\Step5"
+        Directory.CreateDirectory(Path.Combine(userDir, "FOR_temp", "Fwd", "Step3"))
+        Directory.CreateDirectory(Path.Combine(userDir, "FOR_temp", "Bkw", "Step5"))
+        MainSteps.RISC5userDirPath = userDir
+        MainSteps.fortranOutFwdStep3Dir = userDir & "\FOR_temp\Fwd\Step3"
+        MainSteps.fortranOutFwdStep5Dir = userDir & "\FOR_temp\Fwd\Step5"
+        MainSteps.fortranOutBkwStep5Dir = userDir & "\FOR_temp\Bkw\Step5"
         MainSteps.TopLevelPathRiskcalcV5Exe = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
 
         ' A main window that is not shown has its Risk/Clean-up choice hidden: Monte Carlo mode.
@@ -190,9 +154,6 @@ Public Class RiskCalcInputTests
         For run As Integer = 6 To 25
             Assert.InRange(Double.Parse(lines(run).Split(ControlChars.Tab)(2), Globalization.CultureInfo.InvariantCulture) / perUnitIntake, 1.99999, 4.00001)
         Next
-        ' The form left the engine's work folder current.
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        Directory.Delete(user, True)
     End Sub
 
 End Class

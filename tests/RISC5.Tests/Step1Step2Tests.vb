@@ -1,45 +1,14 @@
-Imports System.Reflection
 Imports NPOI.HSSF.UserModel
 Imports RISC5
 
 ' Steps 1 and 2 as a user goes through them: the step forms on the shipped databases, their
-' buttons clicked. Every message box that opens is recorded and closed; a dialog a button opens
-' modally is handed, once, to the action onDialog holds for its type.
+' buttons clicked. Every message box that opens is recorded and answered; a dialog a button opens
+' modally is handed to the action whenShown gives for it.
 Public Class Step1Step2Tests
-    Implements IDisposable
-
-    Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.Step1Step2Tests." & Guid.NewGuid.ToString("N"))
-    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
-    Private ReadOnly messages As New List(Of String)
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private main As MainSteps
-    Private ReadOnly onDialog As New Dictionary(Of Type, Action(Of Form))
+    Inherits TestSupport
 
     Public Sub New()
-        AddHandler watcher.Tick, AddressOf watch
-        watcher.Start()
-        main = ProjectFileTests.startWithDatabases(userDir)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        main.Dispose()
-        Directory.SetCurrentDirectory(currentDirectory)
-        Directory.Delete(userDir, True)
-    End Sub
-
-    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name.Contains("MessageBox") Then
-                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Close()
-            ElseIf onDialog.ContainsKey(f.GetType()) Then
-                ' Run after this tick, so that the ticks close the boxes the dialog opens.
-                Dim act = onDialog(f.GetType())
-                onDialog.Remove(f.GetType())
-                f.BeginInvoke(act, f)
-            End If
-        Next
+        startWithDatabases()
     End Sub
 
     ' Step 1 as GoToStep1 opens it: the database chemicals in the left list, in sheet order.
@@ -100,7 +69,7 @@ Public Class Step1Step2Tests
         choose(step1, 0, 2)
         step1.ContinueB.PerformClick()
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         Assert.Equal({"Benzene", "Trichloroethylene"}, chemicalsInUse())
         Assert.True(MainSteps.PD.Step_1_complete)
         Assert.True(stepEnabled(Function(m) m.Step2))
@@ -117,7 +86,6 @@ Public Class Step1Step2Tests
 
         Assert.Equal({"Chemical count maximum of 50 reached."}, messages.ToArray())
         Assert.Equal(50, step1.ChooseChemLVright.Items.Count)
-        step1.Close()
     End Sub
 
     ' A chemical added to a completed Step 1 makes the later results stale: Step 3's models, Step
@@ -151,13 +119,10 @@ Public Class Step1Step2Tests
     Public Sub EditedChemicalValueIsKeptInTheProject()
         Dim step1 = openStep1()
         choose(step1, 0)
-        onDialog(GetType(CombinedEditor)) = Sub(f)
-                                                Dim editor = DirectCast(f, CombinedEditor)
-                                                Dim molecularWeight = valueBox(editor, 1)
-                                                molecularWeight.Focus()
-                                                molecularWeight.Text = "80.5"
-                                                editor.ContinueB.PerformClick()
-                                            End Sub
+        whenShown(Of CombinedEditor)(Sub(editor)
+                                         enter(valueBox(editor, 1), "80.5")
+                                         editor.ContinueB.PerformClick()
+                                     End Sub)
         step1.EditChemicalData.PerformClick()
         step1.ContinueB.PerformClick()
         Assert.Equal("80.5", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 1)(0))
@@ -166,10 +131,10 @@ Public Class Step1Step2Tests
         Assert.True(main.write_prj_bin_file(prj))
         main.FILE_NEW.PerformClick()
         ' Open offers to compare the edited data with the database's: No, then Continue.
-        onDialog(GetType(PostFileOpen)) = Sub(offer) DirectCast(offer, PostFileOpen).ContinueB.PerformClick()
+        whenShown(Of PostFileOpen)(Sub(offer) offer.ContinueB.PerformClick())
         main.read_prj_bin_file(prj)
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         Assert.Equal({"Benzene"}, chemicalsInUse())
         Assert.Equal("80.5", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 1)(0))
     End Sub
@@ -181,20 +146,18 @@ Public Class Step1Step2Tests
         Dim step1 = openStep1()
         choose(step1, 0)
         Dim openAfterRefusal As Boolean
-        onDialog(GetType(CombinedEditor)) = Sub(f)
-                                                Dim editor = DirectCast(f, CombinedEditor)
-                                                valueBox(editor, 2).Text = "abc"
-                                                editor.ContinueB.PerformClick()
-                                                openAfterRefusal = editor.Visible
-                                                editor.RestoreButton.PerformClick()
-                                                editor.ContinueB.PerformClick()
-                                            End Sub
+        whenShown(Of CombinedEditor)(Sub(editor)
+                                         valueBox(editor, 2).Text = "abc"
+                                         editor.ContinueB.PerformClick()
+                                         openAfterRefusal = editor.Visible
+                                         editor.RestoreButton.PerformClick()
+                                         editor.ContinueB.PerformClick()
+                                     End Sub)
         step1.EditChemicalData.PerformClick()
 
         Assert.True(openAfterRefusal)
         Assert.StartsWith("The Chemical 'Benzene' has invalid data" & vbLf & " for the 'Solubility' parameter", messages(0))
         Assert.Equal("1790", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 2)(0))
-        step1.Close()
     End Sub
 
     ' Job 11: Step 1's Summary Table writes the chemical summary workbook with a row for each
@@ -205,14 +168,13 @@ Public Class Step1Step2Tests
         choose(step1, 0, 1)
         step1.bSummaryTable.PerformClick()
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         Using stream = File.OpenRead(Path.Combine(userDir, "FOR_temp", "Chemical summary.XLS"))
             Dim sheet = New HSSFWorkbook(stream).GetSheetAt(0)
             Assert.Equal("Benzene", sheet.GetRow(5).GetCell(0).StringCellValue)
             Assert.Equal("Toluene", sheet.GetRow(6).GetCell(0).StringCellValue)
             Assert.Null(sheet.GetRow(7))
         End Using
-        step1.Close()
     End Sub
 
     ' The editor's print button writes the summary workbook with the values being edited, before
@@ -221,22 +183,20 @@ Public Class Step1Step2Tests
     Public Sub EditorSummaryTableShowsTheValueBeingEdited()
         Dim step1 = openStep1()
         choose(step1, 0)
-        onDialog(GetType(CombinedEditor)) = Sub(f)
-                                                Dim editor = DirectCast(f, CombinedEditor)
-                                                valueBox(editor, 1).Text = "80.5"
-                                                editor.PrintButton.PerformClick()
-                                                editor.ContinueB.PerformClick()
-                                            End Sub
+        whenShown(Of CombinedEditor)(Sub(editor)
+                                         valueBox(editor, 1).Text = "80.5"
+                                         editor.PrintButton.PerformClick()
+                                         editor.ContinueB.PerformClick()
+                                     End Sub)
         step1.EditChemicalData.PerformClick()
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         Using stream = File.OpenRead(Path.Combine(userDir, "FOR_temp", "Chemical summary.XLS"))
             Dim sheet = New HSSFWorkbook(stream).GetSheetAt(0)
             Dim column = sheet.GetRow(2).Cells.Single(Function(c) c.StringCellValue = "Molecular weight").ColumnIndex
             Assert.Equal("Benzene", sheet.GetRow(5).GetCell(0).StringCellValue)
             Assert.Equal("80.5", sheet.GetRow(5).GetCell(column).ToString())
         End Using
-        step1.Close()
     End Sub
 
     ' Job 12: a modelled groundwater scenario, off-site at a well downgradient: Continue sets the
@@ -246,13 +206,10 @@ Public Class Step1Step2Tests
     Public Sub Step2_ModelledGroundwaterScenarioOpensStep3()
         MainSteps.PD.Step_1_complete = True
         Dim step2 = openStep2()
-        step2.rbGWSource.PerformClick()
-        step2.rbModeled.PerformClick()
-        step2.rbOffsite.PerformClick()
-        step2.cbGWIngestion.Checked = True
+        modelledGroundwater(step2)
         step2.ContinueB.PerformClick()
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         With MainSteps.PD
             Assert.True(.Step_2_complete)
             Assert.Equal({"Dissolved", "AT123D", "Well"}, .ModelNames.Take(.noModelNames).ToArray())
@@ -268,10 +225,7 @@ Public Class Step1Step2Tests
     Public Sub Step2_SpecifiedConcentrationsReplaceTheModelsAndClearTheLaterSteps()
         MainSteps.PD.Step_1_complete = True
         Dim step2 = openStep2()
-        step2.rbGWSource.PerformClick()
-        step2.rbModeled.PerformClick()
-        step2.rbOffsite.PerformClick()
-        step2.cbGWIngestion.Checked = True
+        modelledGroundwater(step2)
         step2.ContinueB.PerformClick()
         MainSteps.PD.Step_4c_complete = True
         MainSteps.PD.Step_5_complete = True
@@ -280,7 +234,7 @@ Public Class Step1Step2Tests
         step2.rbDirect.PerformClick()
         step2.ContinueB.PerformClick()
 
-        Assert.True(messages.Count = 0, String.Join(" | ", messages))
+        Assert.True(messages.Count = 0, said())
         With MainSteps.PD
             Assert.True(.Step_2_complete)
             Assert.Equal(0, .noModelNames)

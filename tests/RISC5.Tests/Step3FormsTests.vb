@@ -1,6 +1,7 @@
 Imports RISC5
 
 Public Class Step3FormsTests
+    Inherits TestSupport
 
     ' The database editors add an item only after an OK from AddNewSelectionToDB; with no name
     ' (or only spaces) given, OK must not close the dialog.

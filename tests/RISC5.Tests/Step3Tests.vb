@@ -1,81 +1,15 @@
-Imports System.Reflection
 Imports RISC5
 
-' Step 3 as a user goes through it: Benzene and Toluene chosen in Step 1 and a scenario in Step 2
-' through the main window's step buttons, then Step 3's forms. The step forms open modally; each
-' one a test waits for is handed to its action when it shows, and every message box that opens is
-' recorded and closed.
+' Step 3 as a user goes through it: the program started, Benzene and Toluene chosen in Step 1 and
+' a scenario in Step 2 through the main window's step buttons, then Step 3's forms. The step forms
+' open modally; each one a test waits for is handed to its action when it shows, and every message
+' box that opens is recorded and answered.
 Public Class Step3Tests
-    Implements IDisposable
-
-    Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.Step3Tests." & Guid.NewGuid.ToString("N"))
-    Private ReadOnly messages As New List(Of String)
-    Private ReadOnly handled As New HashSet(Of Form)
-    Private ReadOnly waiting As New List(Of KeyValuePair(Of Type, Action(Of Form)))
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private ReadOnly main As MainSteps
+    Inherits TestSupport
 
     Public Sub New()
-        AddHandler watcher.Tick, AddressOf watch
-        watcher.Start()
-        ' A first start of the program, with its user folder in userDir. It takes its other
-        ' folders from the current directory: the test's output folder, where UIrisc5 and the
-        ' engines sit as beside RISC5.exe.
-        MainSteps.RISC5userDirPath = userDir
-        MainSteps.MainActivated = False
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        ' The start-up a user goes through: the licence dialog, answered with Use Free Time.
-        whenShown(Of GetOrVerifyLicKey)(Sub(licence) licence.btUseFreeTime.PerformClick())
-        main = New MainSteps
-        main.Show()
-        whenShown(Of Step1)(Sub(step1)
-                                step1.ChooseChemLVleft.Items(0).Selected = True
-                                step1.ChooseChemLVleft.Items(1).Selected = True
-                                step1.SelectButtonLV.PerformClick()
-                                step1.ContinueB.PerformClick()
-                            End Sub)
-        main.Step1.PerformClick()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        main.Dispose()
-        ' The program may have left the current directory in a work folder of userDir.
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        Directory.Delete(userDir, True)
-    End Sub
-
-    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name.Contains("MessageBox") Then
-                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Close()
-            ElseIf f.Visible AndAlso Not handled.Contains(f) Then
-                Dim index = waiting.FindIndex(Function(w) w.Key Is f.GetType())
-                If index >= 0 Then
-                    Dim act = waiting(index).Value
-                    waiting.RemoveAt(index)
-                    handled.Add(f)
-                    ' Run from the form's message loop, so a form the action opens is watched too. A
-                    ' form still open after its action, or after an action that failed, is closed,
-                    ' so a test that goes wrong ends with its failure.
-                    Dim shown = f
-                    f.BeginInvoke(New MethodInvoker(Sub()
-                                                        Try
-                                                            act(shown)
-                                                        Catch ex As Exception
-                                                            messages.Add(shown.GetType.Name & ": " & ex.Message)
-                                                        End Try
-                                                        If shown.Visible Then shown.Close()
-                                                    End Sub))
-                End If
-            End If
-        Next
-    End Sub
-
-    ' The next form of type T that shows is handed to act.
-    Private Sub whenShown(Of T As Form)(ByVal act As Action(Of T))
-        waiting.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(DirectCast(f, T))))
+        startProgram()
+        chooseBenzeneAndToluene()
     End Sub
 
     Private Sub scenario(ByVal choose As Action(Of Step2))
@@ -84,13 +18,6 @@ Public Class Step3Tests
                                 step2.ContinueB.PerformClick()
                             End Sub)
         main.Step2.PerformClick()
-    End Sub
-
-    Private Sub modelledGroundwater(ByVal step2 As Step2)
-        step2.rbGWSource.PerformClick()
-        step2.rbModeled.PerformClick()
-        step2.rbOffsite.PerformClick()
-        step2.cbGWIngestion.Checked = True
     End Sub
 
     ' A group button of Step 3a opens the group's form; its first parameter, one with no soil type
@@ -103,6 +30,21 @@ Public Class Step3Tests
         button.PerformClick()
     End Sub
 
+    ' Measured groundwater concentrations, 0.25 and 1.75, entered in Step 3.
+    Private Sub measuredGroundwater()
+        scenario(Sub(step2)
+                     step2.rbGWSource.PerformClick()
+                     step2.rbDirect.PerformClick()
+                 End Sub)
+        whenShown(Of DynamicInputFormStep3DC)(Sub(form)
+                                                  Dim entry = boxes(form.panelDC)
+                                                  enter(entry(0), "0.25")
+                                                  enter(entry(1), "1.75")
+                                                  form.ContinueB.PerformClick()
+                                              End Sub)
+        main.Step3.PerformClick()
+    End Sub
+
     Private Shared Function named(ByVal panel As Control, ByVal accessibleName As String) As numberTextBox.numberTextBox
         Return panel.Controls.OfType(Of numberTextBox.numberTextBox).Single(Function(b) b.AccessibleName = accessibleName)
     End Function
@@ -110,15 +52,6 @@ Public Class Step3Tests
     ' The number boxes a Step 3 form built at run time, top to bottom.
     Private Shared Function boxes(ByVal panel As Control) As List(Of numberTextBox.numberTextBox)
         Return panel.Controls.OfType(Of numberTextBox.numberTextBox).Where(Function(b) b.Visible).OrderBy(Function(b) b.Top).ToList()
-    End Function
-
-    Private Shared Sub enter(ByVal box As numberTextBox.numberTextBox, ByVal text As String)
-        box.Focus()
-        box.Text = text
-    End Sub
-
-    Private Function said() As String
-        Return String.Join(" | ", messages)
     End Function
 
     ' Job 13: the choice of method is switched off (showDetOrMCSelection), so Step 3 records
@@ -146,17 +79,7 @@ Public Class Step3Tests
     ' and Step 3 shows them again.
     <Fact>
     Public Sub MeasuredConcentrationsAreKept()
-        scenario(Sub(step2)
-                     step2.rbGWSource.PerformClick()
-                     step2.rbDirect.PerformClick()
-                 End Sub)
-        whenShown(Of DynamicInputFormStep3DC)(Sub(form)
-                                                  Dim entry = boxes(form.panelDC)
-                                                  enter(entry(0), "0.25")
-                                                  enter(entry(1), "1.75")
-                                                  form.ContinueB.PerformClick()
-                                              End Sub)
-        main.Step3.PerformClick()
+        measuredGroundwater()
         Dim shown As String() = Nothing
         whenShown(Of DynamicInputFormStep3DC)(Sub(form)
                                                   shown = boxes(form.panelDC).Select(Function(b) b.Text).ToArray()
@@ -247,17 +170,7 @@ Public Class Step3Tests
     ' them from backcalc.dat as the risk engine writes it (a header line, then a line per chemical).
     <Fact>
     Public Sub BackCalculatedConcentrationsComeFromBackcalcDat()
-        scenario(Sub(step2)
-                     step2.rbGWSource.PerformClick()
-                     step2.rbDirect.PerformClick()
-                 End Sub)
-        whenShown(Of DynamicInputFormStep3DC)(Sub(form)
-                                                  Dim entry = boxes(form.panelDC)
-                                                  enter(entry(0), "0.25")
-                                                  enter(entry(1), "1.75")
-                                                  form.ContinueB.PerformClick()
-                                              End Sub)
-        main.Step3.PerformClick()
+        measuredGroundwater()
         ' What a finished clean-up run leaves (Step5_CleanupLevels).
         MainSteps.PD.BackCalcComplete = True
         MainSteps.PD.ShowBackCalculationDataRequest = True

@@ -1,65 +1,15 @@
-Imports System.Reflection
 Imports NPOI.HSSF.UserModel
 Imports RISC5
 
 ' Step 4 as a user goes through it: the program started as a user starts it (the licence dialog
 ' answered with Use Free Time), Steps 1 to 3 done from the main window on their own forms, then
 ' the Step 4 buttons clicked. The step forms open modally; each one a test waits for is handed to
-' its action when it shows, and every message box that opens is recorded and closed.
+' its action when it shows, and every message box that opens is recorded and answered.
 Public Class Step4Tests
-    Implements IDisposable
-
-    Private ReadOnly userDir As String = Path.Combine(Path.GetTempPath(), "RISC5.Step4Tests." & Guid.NewGuid.ToString("N"))
-    Private ReadOnly currentDirectory As String = Directory.GetCurrentDirectory()
-    Private ReadOnly messages As New List(Of String)
-    Private ReadOnly handled As New HashSet(Of Form)
-    Private ReadOnly waiting As New List(Of KeyValuePair(Of Type, Action(Of Form)))
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private ReadOnly main As MainSteps
+    Inherits TestSupport
 
     Public Sub New()
-        AddHandler watcher.Tick, AddressOf watch
-        watcher.Start()
-        main = ProjectFileTests.startWithDatabases(userDir)
-        ' The program takes its folders from the current directory: the test's output folder,
-        ' where UIrisc5 and the engines sit as beside RISC5.exe.
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        ' Each test starts the program afresh, as a user does; the start-up runs once a process
-        ' unless this flag is down.
-        MainSteps.MainActivated = False
-        whenShown(Of GetOrVerifyLicKey)(Sub(licence) licence.btUseFreeTime.PerformClick())
-        main.Show()
-        MainSteps.TopLevelPath = Directory.GetCurrentDirectory()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        main.Dispose()
-        Directory.SetCurrentDirectory(currentDirectory)
-        Directory.Delete(userDir, True)
-    End Sub
-
-    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name.Contains("MessageBox") Then
-                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Close()
-            ElseIf f.Visible AndAlso Not handled.Contains(f) Then
-                Dim index = waiting.FindIndex(Function(w) w.Key Is f.GetType())
-                If index >= 0 Then
-                    Dim act = waiting(index).Value
-                    waiting.RemoveAt(index)
-                    handled.Add(f)
-                    ' Run from the form's message loop, so a form the action opens is watched too.
-                    f.BeginInvoke(act, f)
-                End If
-            End If
-        Next
-    End Sub
-
-    ' The next form of type T that shows is handed to act.
-    Private Sub whenShown(Of T As Form)(ByVal act As Action(Of T))
-        waiting.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(DirectCast(f, T))))
+        startProgram()
     End Sub
 
     ' Clicks Continue; a form that does not close is noted and closed, so a refusal fails the
@@ -82,26 +32,10 @@ Public Class Step4Tests
         Return found.Where(Function(c) c.Visible).OrderBy(Function(c) c.Top).ToList()
     End Function
 
-    Private Shared Sub enter(ByVal box As Control, ByVal value As String)
-        box.Focus()
-        box.Text = value
-    End Sub
-
-    Private Function said() As String
-        Return String.Join(" | ", messages)
-    End Function
-
     ' Steps 1 to 3 from the main window: Benzene and Toluene chosen, the scenario set on the
     ' Step 2 form, and the measured concentrations of each medium entered in Step 3.
     Private Sub doSteps1To3(ByVal scenario As Action(Of Step2), ByVal ParamArray concentrations()() As String)
-        whenShown(Of Step1)(
-            Sub(s)
-                s.ChooseChemLVleft.Items(0).Selected = True
-                s.ChooseChemLVleft.Items(1).Selected = True
-                s.SelectButtonLV.PerformClick()
-                continueOn(s)
-            End Sub)
-        main.Step1.PerformClick()
+        chooseBenzeneAndToluene()
         whenShown(Of Step2)(
             Sub(s)
                 scenario(s)

@@ -1,45 +1,21 @@
-Imports System.Reflection
 Imports RISC5
 
 ' Step 5 clean-up levels and Step 6 results on RiskCalcInputTests' small human project (Arsenic and
 ' Benzene in use, direct soil and indoor air concentrations, no models). The forms are opened as
-' GoToStep5 opens them; every message box that opens is recorded and closed.
+' GoToStep5 opens them; every message box that opens is recorded and answered.
 Public Class Step5Step6Tests
-    Implements IDisposable
-
-    Private ReadOnly user As String = RiskCalcInputTests.TempFolder()
-    Private ReadOnly messages As New List(Of String)
-    Private ReadOnly watcher As New Timer With {.Interval = 100}
-    Private ReadOnly main As New MainSteps
+    Inherits TestSupport
 
     Public Sub New()
-        AddHandler watcher.Tick, AddressOf watch
-        watcher.Start()
+        main = New MainSteps
         RiskCalcInputTests.MakeProject()
         ' The user folders as createInitialDirectories lays them out; the engine beside the program.
-        MainSteps.RISC5userDirPath = user
+        MainSteps.RISC5userDirPath = userDir
         MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
-        MainSteps.fortranOutFwdStep3Dir = Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Fwd", "Step3")).FullName
-        MainSteps.fortranOutFwdStep5Dir = Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Fwd", "Step5")).FullName
-        MainSteps.fortranOutBkwStep5Dir = Directory.CreateDirectory(Path.Combine(user, "FOR_temp", "Bkw", "Step5")).FullName
+        MainSteps.fortranOutFwdStep3Dir = Directory.CreateDirectory(Path.Combine(userDir, "FOR_temp", "Fwd", "Step3")).FullName
+        MainSteps.fortranOutFwdStep5Dir = Directory.CreateDirectory(Path.Combine(userDir, "FOR_temp", "Fwd", "Step5")).FullName
+        MainSteps.fortranOutBkwStep5Dir = Directory.CreateDirectory(Path.Combine(userDir, "FOR_temp", "Bkw", "Step5")).FullName
         MainSteps.TopLevelPathRiskcalcV5Exe = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        watcher.Dispose()
-        main.Dispose()
-        ' The forms change to the work folders; leave the user folder before deleting it.
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        Directory.Delete(user, True)
-    End Sub
-
-    Private Sub watch(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name.Contains("MessageBox") Then
-                messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Close()
-            End If
-        Next
     End Sub
 
     ' The clean-up form as GoToStep5 opens it for "Calculate Clean-up Levels".
