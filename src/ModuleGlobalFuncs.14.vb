@@ -67,6 +67,8 @@ Partial Module ModuleGlobalFuncs
         Dim c_package_variable_str As Integer
 
         Dim span As SheetReadProgress = New SheetReadProgress
+        ' The sheet layout read for this sheet (the file's Imports MainSteps.PDNS cannot import it).
+        Dim DB As MainSteps.DBchemEcoData = PDNS.DB
 
         '=============================================================================================================.
         n = 0
@@ -91,61 +93,61 @@ Partial Module ModuleGlobalFuncs
             '           Variable flags and names
             '           Data packets
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_row = PDNS.DB.Sheet_title_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_row = PDNS.DB.Sheet_title_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_col = PDNS.DB.Sheet_title_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_col = PDNS.DB.Sheet_title_last_col               ' one more than names must appear
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_row = DB.Sheet_title_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_row = DB.Sheet_title_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_first_col = DB.Sheet_title_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_last_col = DB.Sheet_title_last_col               ' one more than names must appear
 
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_label_row = PDNS.DB.Sheet_parameters_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_row = PDNS.DB.Sheet_parameters_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_row = PDNS.DB.Sheet_parameters_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col = PDNS.DB.Sheet_parameters_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col = PDNS.DB.Sheet_parameters_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col_Alpha = PDNS.DB.Sheet_parameters_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col_Alpha = PDNS.DB.Sheet_parameters_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_label_row = DB.Sheet_parameters_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_row = DB.Sheet_parameters_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_row = DB.Sheet_parameters_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col = DB.Sheet_parameters_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col = DB.Sheet_parameters_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_first_col_Alpha = DB.Sheet_parameters_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_parameters_last_col_Alpha = DB.Sheet_parameters_last_col_Alpha
 
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_label_row = PDNS.DB.Sheet_keys_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_row = PDNS.DB.Sheet_keys_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_row = PDNS.DB.Sheet_keys_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col = PDNS.DB.Sheet_keys_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col = PDNS.DB.Sheet_keys_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col_Alpha = PDNS.DB.Sheet_keys_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col_Alpha = PDNS.DB.Sheet_keys_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_label_row = DB.Sheet_keys_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_row = DB.Sheet_keys_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_row = DB.Sheet_keys_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col = DB.Sheet_keys_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col = DB.Sheet_keys_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_first_col_Alpha = DB.Sheet_keys_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_keys_last_col_Alpha = DB.Sheet_keys_last_col_Alpha
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_row = PDNS.DB.Sheet_units_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_row = PDNS.DB.Sheet_units_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_col = PDNS.DB.Sheet_units_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_col = PDNS.DB.Sheet_units_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_row = DB.Sheet_units_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_row = DB.Sheet_units_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_col = DB.Sheet_units_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_last_col = DB.Sheet_units_last_col
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_label_row = PDNS.DB.Sheet_data_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_row = PDNS.DB.Sheet_data_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_row = PDNS.DB.Sheet_data_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col = PDNS.DB.Sheet_data_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col = PDNS.DB.Sheet_data_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col_Alpha = PDNS.DB.Sheet_data_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col_Alpha = PDNS.DB.Sheet_data_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_label_row = DB.Sheet_data_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_row = DB.Sheet_data_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_row = DB.Sheet_data_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col = DB.Sheet_data_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col = DB.Sheet_data_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_col_Alpha = DB.Sheet_data_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_last_col_Alpha = DB.Sheet_data_last_col_Alpha
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_label_row = PDNS.DB.Sheet_footnotes_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_row = PDNS.DB.Sheet_footnotes_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_row = PDNS.DB.Sheet_footnotes_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col = PDNS.DB.Sheet_footnotes_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col = PDNS.DB.Sheet_footnotes_last_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col_Alpha = PDNS.DB.Sheet_footnotes_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col_Alpha = PDNS.DB.Sheet_footnotes_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_label_row = DB.Sheet_footnotes_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_row = DB.Sheet_footnotes_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_row = DB.Sheet_footnotes_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col = DB.Sheet_footnotes_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col = DB.Sheet_footnotes_last_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_first_col_Alpha = DB.Sheet_footnotes_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_footnotes_last_col_Alpha = DB.Sheet_footnotes_last_col_Alpha
 
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_label_row = PDNS.DB.Sheet_variables_label_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_row = PDNS.DB.Sheet_variables_first_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_row = PDNS.DB.Sheet_variables_last_row
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col = PDNS.DB.Sheet_variables_first_col
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col = PDNS.DB.Sheet_variables_last_col               ' one more than names must appear
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_label_row = DB.Sheet_variables_label_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_row = DB.Sheet_variables_first_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_row = DB.Sheet_variables_last_row
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col = DB.Sheet_variables_first_col
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col = DB.Sheet_variables_last_col               ' one more than names must appear
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_database = PDNS.DB.Sheet_title_database
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_title_database = DB.Sheet_title_database
 
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col_Alpha = PDNS.DB.Sheet_variables_first_col_Alpha
-            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col_Alpha = PDNS.DB.Sheet_variables_last_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_first_col_Alpha = DB.Sheet_variables_first_col_Alpha
+            PD.RDBMC(argRDBorRDBMC).RecDBandMC_variables_last_col_Alpha = DB.Sheet_variables_last_col_Alpha
 
             ' This is reset so the count below does not add onto an earlier load into the same
             ' slot. The per-packet arrays get this many slots, and c_package_variable_str indexes

@@ -71,11 +71,11 @@ Module Program
         outDir = Directory.GetCurrentDirectory()
         Try
             logLines.Add("GWFT stand-in (the Fortran program gwft_64_Dialog.exe is not available here)")
-            Dim inputPath As String = FindInputFile(outDir)
+            Dim inputPath As String = FindInputFile(outDir, InputName, "FORinPathGWFT.txt")
             If inputPath Is Nothing Then Throw New Exception("Input file " & InputName & " not found")
             outDir = Path.GetDirectoryName(inputPath)
             logLines.Add("Input file: " & inputPath)
-            WriteMsg("Simulation not yet complete", Nothing)
+            WriteMsg(outDir, MsgName, "Simulation not yet complete", Nothing)
             ReadInput(inputPath)
 
             Dim df As Double = 1 + transportSum
@@ -100,91 +100,20 @@ Module Program
 
             logLines.Add("Completed successfully")
             File.WriteAllLines(Path.Combine(outDir, "logfileStep3D.log"), logLines.ToArray())
-            WriteMsg("Completed successfully", Nothing)
+            WriteMsg(outDir, MsgName, "Completed successfully", Nothing)
             Return 0
         Catch ex As Exception
             logLines.Add("GWFT did NOT complete successfully: " & ex.Message)
             Try
                 File.WriteAllLines(Path.Combine(outDir, "logfileStep3D.log"), logLines.ToArray())
-                WriteMsg("GWFT did NOT complete successfully", ex.Message)
+                WriteMsg(outDir, MsgName, "GWFT did NOT complete successfully", ex.Message)
             Catch
             End Try
             Return 1
         End Try
     End Function
 
-    Private Sub WriteMsg(ByVal line1 As String, ByVal line2 As String)
-        Using sw As New StreamWriter(Path.Combine(outDir, MsgName), False)
-            sw.WriteLine(line1)
-            If line2 IsNot Nothing Then sw.WriteLine(line2)
-        End Using
-    End Sub
-
-    Private Function LocalPath(ByVal p As String) As String
-        If Path.DirectorySeparatorChar <> "\"c Then p = p.Replace("\"c, Path.DirectorySeparatorChar)
-        Return p
-    End Function
-
-    Private Function FindInputFile(ByVal workDir As String) As String
-        Const pathFile As String = "FORinPathGWFT.txt"
-        Dim d As New DirectoryInfo(workDir)
-        Do While d IsNot Nothing
-            If d.Name.ToUpper = "FOR_TEMP" AndAlso d.Parent IsNot Nothing Then
-                Dim p As String = InputFromPathFile(Path.Combine(d.Parent.FullName, pathFile))
-                If p IsNot Nothing Then Return p
-                Exit Do
-            End If
-            d = d.Parent
-        Loop
-        If File.Exists(Path.Combine(workDir, InputName)) Then Return Path.Combine(workDir, InputName)
-        If Path.DirectorySeparatorChar = "\"c Then Return InputFromPathFile("C:\RISC5userDir\" & pathFile)
-        Return InputFromPathFile(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "RISC5userDir", pathFile))
-    End Function
-
-    Private Function InputFromPathFile(ByVal pathFile As String) As String
-        If Not File.Exists(pathFile) Then Return Nothing
-        Dim lines() As String = File.ReadAllLines(pathFile)
-        If lines.Length = 0 Then Return Nothing
-        Dim p As String = LocalPath(Trim(lines(0)))
-        If File.Exists(p) Then Return Path.GetFullPath(p)
-        Return Nothing
-    End Function
-
     '--- reading -------------------------------------------------------------------------------------
-
-    ''' <summary>Splits a list-directed line into its fields; quoted fields lose their quotes.</summary>
-    Private Function Fields(ByVal line As String) As List(Of String)
-        Dim result As New List(Of String)
-        Dim i As Integer = 0
-        Do While i < line.Length
-            Dim c As Char = line(i)
-            If c = "'"c Then
-                Dim sb As New Text.StringBuilder
-                i += 1
-                Do While i < line.Length
-                    If line(i) = "'"c Then
-                        If i + 1 < line.Length AndAlso line(i + 1) = "'"c Then
-                            sb.Append("'"c) : i += 2
-                        Else
-                            i += 1 : Exit Do
-                        End If
-                    Else
-                        sb.Append(line(i)) : i += 1
-                    End If
-                Loop
-                result.Add(sb.ToString())
-            ElseIf c = ","c OrElse Char.IsWhiteSpace(c) Then
-                i += 1
-            Else
-                Dim start As Integer = i
-                Do While i < line.Length AndAlso line(i) <> ","c AndAlso Not Char.IsWhiteSpace(line(i))
-                    i += 1
-                Loop
-                result.Add(line.Substring(start, i - start))
-            End If
-        Loop
-        Return result
-    End Function
 
     Private Function IsNum(ByVal s As String, ByRef v As Double) As Boolean
         Return Double.TryParse(Trim(s), NumberStyles.Float, Inv, v)

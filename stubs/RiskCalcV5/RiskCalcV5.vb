@@ -5,9 +5,10 @@
 '
 ' Finding the input (RISC5 starts the program with no arguments in its work folder):
 '   1. FORinPathRISKcalcV5.txt in the user folder, the folder that holds FOR_temp above the work
-'      folder (C:\RISC5userDir on Windows); its first line is the full path of RiskCalcV5.in;
+'      folder (C:\RISC5userDir on Windows, <home>\RISC5userDir elsewhere); its first line is the
+'      full path of RiskCalcV5.in;
 '   2. RiskCalcV5.in in the current folder;
-'   3. C:\RISC5userDir\FORinPathRISKcalcV5.txt.
+'   3. FORinPathRISKcalcV5.txt in C:\RISC5userDir (Windows) or <home>/RISC5userDir.
 '   Backslashes in paths read from files become the platform's separator.
 '   All outputs go to the folder of the input file.
 '
@@ -127,11 +128,11 @@ Module RiskCalcV5
         outDir = workDir
         Try
             logLines.Add("RiskCalcV5 stand-in (the Fortran program riskCalcV5.exe is not available here)")
-            inputPath = FindInputFile(workDir)
+            inputPath = FindInputFile(workDir, "RiskCalcV5.in", "FORinPathRISKcalcV5.txt")
             If inputPath Is Nothing Then Throw New Exception("Input file RiskCalcV5.in not found")
             outDir = Path.GetDirectoryName(inputPath)
             logLines.Add("Input file: " & inputPath)
-            WriteMsg("Riskcalc NOT yet complete", Nothing)
+            WriteMsg(outDir, "RiskCalc.msg", "Riskcalc NOT yet complete", Nothing)
             ReadInput(inputPath)
             logLines.Add(String.Format("Run: {0}, pass {1}, concentrations {2}, {3}", riskOrCleanup, pass, concChoice, analysisName))
             logLines.Add(String.Format("Chemicals {0}, routes {1}, receptor parameters {2}, direct media {3}", chems.Count, routes.Count, receptors.Count, directTitles.Count))
@@ -145,92 +146,20 @@ Module RiskCalcV5
             End If
             logLines.Add("Completed successfully")
             File.WriteAllLines(Path.Combine(outDir, "logfileStep5.log"), logLines.ToArray())
-            WriteMsg("Completed successfully", If(monteCarlo AndAlso riskOrCleanup.ToUpper <> "CLEAN-UP", CStr(numRuns), Nothing))
+            WriteMsg(outDir, "RiskCalc.msg", "Completed successfully", If(monteCarlo AndAlso riskOrCleanup.ToUpper <> "CLEAN-UP", CStr(numRuns), Nothing))
             Return 0
         Catch ex As Exception
             logLines.Add("Riskcalc did not complete successfully: " & ex.Message)
             Try
                 File.WriteAllLines(Path.Combine(outDir, "logfileStep5.log"), logLines.ToArray())
-                WriteMsg("Riskcalc did not complete successfully", ex.Message)
+                WriteMsg(outDir, "RiskCalc.msg", "Riskcalc did not complete successfully", ex.Message)
             Catch
             End Try
             Return 1
         End Try
     End Function
 
-    Private Sub WriteMsg(ByVal line1 As String, ByVal line2 As String)
-        Using sw As New StreamWriter(Path.Combine(outDir, "RiskCalc.msg"), False)
-            sw.WriteLine(line1)
-            If line2 IsNot Nothing Then sw.WriteLine(line2)
-        End Using
-    End Sub
-
-    Private Function LocalPath(ByVal p As String) As String
-        If Path.DirectorySeparatorChar <> "\"c Then p = p.Replace("\"c, Path.DirectorySeparatorChar)
-        Return p
-    End Function
-
-    Private Function FindInputFile(ByVal workDir As String) As String
-        Const pathFile As String = "FORinPathRISKcalcV5.txt"
-        Dim d As DirectoryInfo = New DirectoryInfo(workDir)
-        Do While d IsNot Nothing
-            If d.Name.ToUpper = "FOR_TEMP" AndAlso d.Parent IsNot Nothing Then
-                Dim p As String = InputFromPathFile(Path.Combine(d.Parent.FullName, pathFile))
-                If p IsNot Nothing Then Return p
-                Exit Do
-            End If
-            d = d.Parent
-        Loop
-        If File.Exists(Path.Combine(workDir, "RiskCalcV5.in")) Then Return Path.Combine(workDir, "RiskCalcV5.in")
-        Return InputFromPathFile("C:\RISC5userDir\" & pathFile)
-    End Function
-
-    Private Function InputFromPathFile(ByVal pathFile As String) As String
-        If Not File.Exists(pathFile) Then Return Nothing
-        Dim lines() As String = File.ReadAllLines(pathFile)
-        If lines.Length = 0 Then Return Nothing
-        Dim p As String = LocalPath(Trim(lines(0)))
-        If File.Exists(p) Then Return Path.GetFullPath(p)
-        Return Nothing
-    End Function
-
     '--- reading -------------------------------------------------------------------------------------
-
-    ''' <summary>Splits a list-directed line into its fields; quoted fields lose their quotes.</summary>
-    Private Function Fields(ByVal line As String) As List(Of String)
-        Dim result As New List(Of String)
-        Dim i As Integer = 0
-        Do While i < line.Length
-            Dim c As Char = line(i)
-            If c = "'"c Then
-                Dim sb As New Text.StringBuilder
-                i += 1
-                Do While i < line.Length
-                    If line(i) = "'"c Then
-                        If i + 1 < line.Length AndAlso line(i + 1) = "'"c Then
-                            sb.Append("'"c) : i += 2
-                        ElseIf i + 1 >= line.Length OrElse line(i + 1) = ","c OrElse Char.IsWhiteSpace(line(i + 1)) Then
-                            i += 1 : Exit Do
-                        Else
-                            sb.Append("'"c) : i += 1
-                        End If
-                    Else
-                        sb.Append(line(i)) : i += 1
-                    End If
-                Loop
-                result.Add(sb.ToString())
-            ElseIf c = ","c OrElse Char.IsWhiteSpace(c) Then
-                i += 1
-            Else
-                Dim start As Integer = i
-                Do While i < line.Length AndAlso line(i) <> ","c AndAlso Not Char.IsWhiteSpace(line(i))
-                    i += 1
-                Loop
-                result.Add(line.Substring(start, i - start))
-            End If
-        Loop
-        Return result
-    End Function
 
     Private Function Num(ByVal s As String) As Double
         Dim v As Double
