@@ -378,6 +378,9 @@ Public Class MainStepsForm
             If Not SaveAllTheResultsDiskFilesToPD() Then Exit Function
             If UCase(PD.EXCELfilesIncluded) = "YES" Then
                 If Not SaveAllTheEXCELfilesToPD() Then Exit Function
+            Else
+                ' Workbooks packed by an earlier save are not carried into this one.
+                PD.theFiles(3) = Nothing
             End If
             getMyUserData(fileName, userDataValue, True)
 

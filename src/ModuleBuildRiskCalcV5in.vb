@@ -9,7 +9,8 @@ Module ModuleBuildRiskCalcV5in
     ''' a clean-up run. The file follows the GWFT.IN style: one value a line with its label, strings
     ''' in single quotes. Blocks in order: run settings, chemicals with their Step 4 chemical-specific
     ''' (toxicity) values, the exposure routes in use, the receptor parameters, the exposure point
-    ''' concentrations, and for a clean-up pass its targets. Returns False after a message when a
+    ''' concentrations, the plant uptake values (Step 4d), for an ecological project the food web
+    ''' (Step 4a and 4b ecological), and for a clean-up pass its targets. Returns False after a message when a
     ''' value is missing or the file cannot be written. GoBackB and ContinueB are left as they are;
     ''' the callers show them once the run has finished.
     ''' </summary>
@@ -153,6 +154,50 @@ Module ModuleBuildRiskCalcV5in
                 SW.WriteLine("'{0}',   'Fate and transport output folder'", fortranOutFwdStep3Dir & "\")
             End If
 
+            '--- plant uptake (Step 4d) -------------------------------------------------------------------
+            SW.WriteLine("'{0}',   'Plant uptake model used (T or F)'", If(PD.PlantUptakeModelUsed, "T", "F"))
+            If PD.PlantUptakeModelUsed Then
+                SW.WriteLine("{0},   'Number of plant uptake parameters'", PD.PU.Count)
+                For j = 0 To PD.PU.Count - 1
+                    SW.WriteLine("{0},   '{1}',   '{2}  ({3})'", Trim(fromNtb_toProgNum(PD.PU.InputValuesStr(j))), PD.PU.VariableName(j), PD.PU.Descriptions(j), PD.PU.Units(j))
+                Next j
+            End If
+
+            '--- ecological food web (Step 4a and 4b ecological) ------------------------------------------
+            ' The web, then each receptor of concern with every value Step 4a keeps for it (text
+            ' quoted), then each chemical's toxicity and uptake values from Step 4b.
+            If PD.Step2Choice = "Ecological" Then
+                SW.WriteLine("'{0}',   'Food web (Aquatic or Terrestrial)'", If(PD.aquaticFoodWeb, "Aquatic", "Terrestrial"))
+                SW.WriteLine("{0},   'Fraction organic carbon'", Str(PD.Foc))
+                SW.WriteLine("{0},   'Site size'", Str(PD.SiteSize))
+                SW.WriteLine("{0},   'Number of receptors of concern'", PDNS.ECO_REC.Eco_receptorCountOfConcern)
+                SW.WriteLine("{0},   'Number of values for each receptor'", PDNS.ECO_REC.Eco_data_packets_count)
+                For k = 0 To PDNS.ECO_REC.Eco_receptorCount - 1
+                    If PDNS.ECO_REC.Eco_receptorsInUseOfConcern(k) Then
+                        SW.WriteLine("'{0}',   'Receptor of concern'", Chem_namesDoubleApos(PDNS.ECO_REC.Eco_receptorNames(k)))
+                        For j = 0 To PDNS.ECO_REC.Eco_data_packets_count - 1
+                            concStr = Trim(PDNS.ECO_REC.Eco_dataPacketsStr(k, j)(0))
+                            If Not myIsNumeric(concStr) Then concStr = "'" & Chem_namesDoubleApos(concStr) & "'"
+                            SW.WriteLine("{0},   '{1}'", concStr, PDNS.ECO_REC.Eco_variableNames(j))
+                        Next j
+                    End If
+                Next k
+                SW.WriteLine("'***ECOLOGICAL TOXICITY AND UPTAKE -- 1 group for each chemical'")
+                For chem = 0 To PDNS.CHEM.Chem_totalCount - 1
+                    If PDNS.CHEM.Chem_inUse(chem) Then
+                        SW.WriteLine("'{0}', '{1}'", Chem_namesDoubleApos(PDNS.CHEM.Chem_names(chem)), PDNS.CHEM.Chem_CASnumbers(chem))
+                        SW.WriteLine("{0},   'Mammalian NOAEL'", ecoValue(PDNS.CHEM.Chem_mammalianToxicity(chem), 1))
+                        SW.WriteLine("{0},   'Mammalian LOAEL'", ecoValue(PDNS.CHEM.Chem_mammalianToxicity(chem), 3))
+                        SW.WriteLine("{0},   'Avian NOAEL'", ecoValue(PDNS.CHEM.Chem_avianToxicity(chem), 1))
+                        SW.WriteLine("{0},   'Avian LOAEL'", ecoValue(PDNS.CHEM.Chem_avianToxicity(chem), 3))
+                        ' The uptake lists in Step 4b's order.
+                        For j = 0 To 4
+                            SW.WriteLine("{0},   '{1} uptake factor'", ecoValue(PDNS.CHEM.Chem_uptakeToxicity(chem, j), 1), {"Small mammal", "Worm", "Benthic", "Fish", "Plant"}(j))
+                        Next j
+                    End If
+                Next chem
+            End If
+
             '--- clean-up targets ------------------------------------------------------------------------
             If RiskOrCleanup = "Clean-up" Then
                 SW.WriteLine("'{0}',   'Clean-up targets (Individual or Cumulative)'", analysisName)
@@ -201,6 +246,15 @@ Module ModuleBuildRiskCalcV5in
 errorSection:
 
 cleanUp:
+    End Function
+
+    ''' <summary>
+    ''' One value of a Step 4b ecological toxicity or uptake list; ND, NA, blank or a list that was
+    ''' never filled is -1, as for the chemical-specific values.
+    ''' </summary>
+    Private Function ecoValue(ByVal list As ArrayList, ByVal index As Integer) As String
+        If list Is Nothing OrElse Not myIsNumeric(Trim(CStr(list(index)))) Then Return "-1"
+        Return Trim(CStr(list(index)))
     End Function
 
     ''' <summary>

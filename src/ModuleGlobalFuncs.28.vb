@@ -227,6 +227,8 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
         ' The help file is looked for under UIrisc5Path in the Help folder.
         RISC5HLPFname = UIrisc5Path & "\Help\Risc95.hlp"
         myProcess.StartInfo.FileName = RISC5HLPFname
+        ' Off Windows the help file goes to xdg-open, the desktop's opener.
+        If IO.Path.DirectorySeparatorChar <> "\"c Then myProcess.StartInfo.FileName = "xdg-open" : myProcess.StartInfo.Arguments = """" & RISC5HLPFname.Replace("\"c, "/"c) & """"
         myProcess.Start()
     End Sub
 

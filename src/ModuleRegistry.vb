@@ -158,7 +158,8 @@ Module ModuleRegistry
         Dim mailto As String
         Try
             mailto = "mailto:" & toAddress & "?cc=" & ccAddress & "&subject=" & Replace(subject, " ", "%20") & "&body=" & Replace(body, " ", "%20")
-            Process.Start(mailto)
+            ' Off Windows the link goes to xdg-open, the desktop's opener.
+            If IO.Path.DirectorySeparatorChar = "\"c Then Process.Start(mailto) Else Process.Start("xdg-open", """" & mailto & """")
         Catch ex As Exception
             GlobalCatchMessage("", "ModuleRegistry", "OpenEmail", ex.Message)
         End Try

@@ -487,10 +487,11 @@ Public Class Step5_Risk
             Else
                 For detRowCount = 0 To MainSteps.PD.RecTb.RecTB_Det_RowCount - 1
                     ' With one numeric operand, + converts the string from Str to Double and adds,
-                    ' so the two user columns are written as one sum. For example, "2" and "3.5"
-                    ' give Str(5.5), which is " 5.5" with the leading space Str gives positive
-                    ' numbers.
-                    SW.WriteLine("{0},   '{1}',   '{2}',   '{3}'", Str(Val(MainSteps.PD.RecTb.RecTB_UserDataStr(0, detRowCount)) + Str(CDbl(Val(MainSteps.PD.RecTb.RecTB_UserDataStr(1, detRowCount))))), MainSteps.PD.RecTB.RecTB_Tag(detRowCount), MainSteps.PD.RecTB.RecTB_Descriptions(detRowCount), MainSteps.PD.RecTB.RecTB_Units(detRowCount))
+                    ' so with two receptors the two user columns are written as one sum. For
+                    ' example, "2" and "3.5" give Str(5.5), which is " 5.5" with the leading space
+                    ' Str gives positive numbers. With one receptor, column 2 holds defaults the
+                    ' user did not choose, so receptor 1's value is written alone.
+                    SW.WriteLine("{0},   '{1}',   '{2}',   '{3}'", Str(Val(MainSteps.PD.RecTb.RecTB_UserDataStr(0, detRowCount)) + Str(If(MainSteps.PD.rbReceptorCountOne, 0, CDbl(Val(MainSteps.PD.RecTb.RecTB_UserDataStr(1, detRowCount)))))), MainSteps.PD.RecTB.RecTB_Tag(detRowCount), MainSteps.PD.RecTB.RecTB_Descriptions(detRowCount), MainSteps.PD.RecTB.RecTB_Units(detRowCount))
                 Next
             End If
 

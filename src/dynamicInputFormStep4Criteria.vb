@@ -829,6 +829,8 @@ exitFunction:
                 ' spaces is passed as one argument.
                 Dim pathApp As String = """" & Trim(appPath) & Trim("""")
                 Dim pathFile As String = """" & Trim(AllChemSummaryFilePath) & Trim("""")
+                ' Off Windows the table goes to xdg-open, the desktop's opener.
+                If IO.Path.DirectorySeparatorChar <> "\"c Then pathApp = "xdg-open" : pathFile = pathFile.Replace("\"c, "/"c)
 
                 myProcess.StartInfo.FileName = pathApp
                 myProcess.StartInfo.Arguments = pathFile

@@ -27,6 +27,9 @@
 '     Soil_max_conc.txt for those media, or else the largest value of the chemical's data set in a
 '     .GRF file named for the medium (GW, IAir, OAir, SW, Sed, Soil or the medium's name) or, after
 '     those, one whose title line names the medium; otherwise 0.
+'   Vegetables (routes 3 and 10, when the input holds the plant uptake values): C is the medium's
+'     concentration times the plant factor PF = (Q_trans + v_dep x f_int x A_leaf) /
+'     (V_shoot x rho_shoot), a missing value taken as 0, and PF = 1 when that shoot mass is 0.
 '   Risk = C x IF x SF; hazard quotient HQ = C x IF / RfD; chemical and overall totals are sums.
 '   Risk per unit concentration of a medium = sum over the routes of that medium of IF x SF;
 '     hazard per unit concentration = sum of IF / RfD (Riskcoefv5.txt).
@@ -37,6 +40,16 @@
 '     chemicals. backcalc.dat holds one block per direct medium when no models are used, otherwise
 '     one block with each chemical's smallest level over the media the routes reach outside the
 '     direct media.
+'   Ecological projects (food web): for each receptor of concern and chemical, with Cw the
+'     surface water concentration and Cs the sediment (aquatic web) or soil (terrestrial web)
+'     concentration, each found as C above (0 when none):
+'     diet concentration = PLANT_IF x plant uptake x Cs + BENTH_IF x benthic uptake x Cs +
+'       WORM_IF x worm uptake x Cs + SMAM_IF x small mammal uptake x Cs + FISH_IF x fish uptake x Cw
+'       (birds have no uptake factor; a missing one counts 0);
+'     dose = (FIR x diet + DIR x Cw + SIR x Cs) x SEASONAL x min(1, site size / FOR_RANGE) / ECOBW;
+'     hazard quotients dose / NOAEL and dose / LOAEL, avian values when the receptor's
+'     Toxicity_type is Avian, mammalian otherwise (0 without a value); receptor totals are sums.
+'     The fraction organic carbon is reported only.
 '   Monte Carlo: Random seeded with the input's key (or a key from the clock when it is to be
 '     generated). Constant: column 1. Normal: mean column 1, standard deviation column 2.
 '     Log-normal: arithmetic mean column 1 and standard deviation column 2. Uniform: minimum column 3
@@ -122,6 +135,11 @@ Module RiskCalcV5
     Private concTargetChosen As New List(Of Boolean)
     Private targets As New List(Of Double())
     Private cumRisk(1), cumHazard(1) As Double
+    Private ecological, aquaticWeb As Boolean
+    Private plantFactor As Double = 1
+    Private foc, siteSize As Double
+    Private ecoMedia As New List(Of Integer)
+    Private ecoReceptors As New List(Of Dictionary(Of String, String))
 
     Function Main() As Integer
         Dim workDir As String = Directory.GetCurrentDirectory()
@@ -138,6 +156,8 @@ Module RiskCalcV5
             logLines.Add(String.Format("Chemicals {0}, routes {1}, receptor parameters {2}, direct media {3}", chems.Count, routes.Count, receptors.Count, directTitles.Count))
             If riskOrCleanup.ToUpper = "CLEAN-UP" Then
                 CleanupRun()
+            ElseIf ecological Then
+                FoodWebRun()
             ElseIf monteCarlo Then
                 DeterministicRisk()
                 MonteCarloRisk()
@@ -205,7 +225,7 @@ Module RiskCalcV5
         projectLine = nextLine()
         nextLine()                               ' project file
         nextLine()                               ' save date
-        first()                                  ' Human or Ecological
+        ecological = (first().ToUpper = "ECOLOGICAL")
         monteCarlo = IsTrue(first())
         numRuns = CInt(Num(first()))
         keyChosen = IsTrue(first())
@@ -251,6 +271,45 @@ Module RiskCalcV5
         Next
         modelsUsed = IsTrue(first())
         modelFolder = LocalPath(first())
+
+        If IsTrue(first()) Then                  ' plant uptake values
+            Dim plant As New Dictionary(Of String, Double)(StringComparer.OrdinalIgnoreCase)
+            Dim nPlant As Integer = CInt(Num(first()))
+            For k As Integer = 1 To nPlant
+                Dim f As List(Of String) = Fields(nextLine())
+                plant(f(1)) = Num(f(0))
+            Next
+            Dim value = Function(name As String) If(plant.ContainsKey(name), plant(name), 0)
+            Dim shootMass As Double = value("V_shoot") * value("rho_shoot")
+            If shootMass > 0 Then plantFactor = (value("Q_trans") + value("v_dep") * value("f_int") * value("A_leaf")) / shootMass
+            logLines.Add("Plant factor = " & Fmt(plantFactor))
+        End If
+
+        If ecological Then
+            aquaticWeb = (first().ToUpper = "AQUATIC")
+            foc = Num(first())
+            siteSize = Num(first())
+            ecoMedia.AddRange({2, If(aquaticWeb, 3, 0)})
+            Dim nReceptors As Integer = CInt(Num(first()))
+            Dim nValues As Integer = CInt(Num(first()))
+            For r As Integer = 1 To nReceptors
+                Dim receptor As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+                receptor("Name") = first()
+                For k As Integer = 1 To nValues
+                    Dim f As List(Of String) = Fields(nextLine())
+                    receptor(f(1)) = f(0)
+                Next
+                ecoReceptors.Add(receptor)
+            Next
+            nextLine()                           ' toxicity and uptake block header
+            For Each chem As Chemical In chems
+                first()                          ' chemical name
+                For k As Integer = 1 To 9
+                    Dim f As List(Of String) = Fields(nextLine())
+                    chem.Params(f(1)) = Num(f(0))
+                Next
+            Next
+        End If
 
         If riskOrCleanup.ToUpper = "CLEAN-UP" Then
             targetIndividual = (first().ToUpper = "INDIVIDUAL")
@@ -307,6 +366,12 @@ Module RiskCalcV5
         Dim rfd As Double = ReferenceDose(chem, route)
         If rfd > 0 Then Return 1 / rfd
         Return 0
+    End Function
+
+    ''' <summary>The plant factor for the vegetables routes, 1 for the others.</summary>
+    Private Function RouteFactor(ByVal route As Integer) As Double
+        If route = 3 OrElse route = 10 Then Return plantFactor
+        Return 1
     End Function
 
     Private Function Squeeze(ByVal s As String) As String
@@ -367,7 +432,7 @@ Module RiskCalcV5
                 Dim medium As Integer = m
                 If directConc.ContainsKey(m) Then
                     conc(c, m) = directConc(m)(c)
-                ElseIf routes.Exists(Function(r) RouteMedium(r) = medium) Then
+                ElseIf routes.Exists(Function(r) RouteMedium(r) = medium) OrElse ecoMedia.Contains(m) Then
                     Dim v As Double? = ModelConcentration(chems(c), m)
                     If v.HasValue Then
                         conc(c, m) = New Quantity
@@ -409,7 +474,7 @@ Module RiskCalcV5
             Dim chemRisk As Double = 0, chemHazard As Double = 0
             For Each r As Integer In routes
                 Dim m As Integer = RouteMedium(r)
-                Dim cv As Double = If(conc(c, m) Is Nothing, 0, conc(c, m).Mean())
+                Dim cv As Double = If(conc(c, m) Is Nothing, 0, conc(c, m).Mean()) * RouteFactor(r)
                 Dim risk As Double = cv * intake * SlopeFactor(chems(c), r)
                 Dim hazard As Double = cv * intake * HazardPerIntake(chems(c), r)
                 chemRisk += risk : chemHazard += hazard
@@ -424,13 +489,48 @@ Module RiskCalcV5
         logLines.Add("Total risk = " & Fmt(totalRisk) & ", total hazard index = " & Fmt(totalHazard))
     End Sub
 
+    Private Sub FoodWebRun()
+        Dim conc As Quantity(,) = Concentrations()
+        Dim solid As Integer = ecoMedia(1)
+        logLines.Add(String.Format("{0} food web, fraction organic carbon {1}, site size {2}, receptors of concern {3}",
+                                   If(aquaticWeb, "Aquatic", "Terrestrial"), Fmt(foc), Fmt(siteSize), ecoReceptors.Count))
+        Dim outLines As New List(Of String)
+        outLines.Add("RiskCalcV5 stand-in food web results")
+        outLines.Add(projectLine)
+        outLines.Add("Receptor" & vbTab & "Chemical" & vbTab & "Water" & vbTab & MediumNames(solid) & vbTab & "Diet" & vbTab & "Dose" & vbTab & "NOAEL" & vbTab & "LOAEL" & vbTab & "HQ NOAEL" & vbTab & "HQ LOAEL")
+        For Each receptor As Dictionary(Of String, String) In ecoReceptors
+            Dim value = Function(name As String) If(receptor.ContainsKey(name), Num(receptor(name)), 0)
+            Dim kind As String = If(receptor.ContainsKey("Toxicity_type") AndAlso receptor("Toxicity_type").ToUpper.StartsWith("AVIAN"), "Avian", "Mammalian")
+            Dim areaUse As Double = If(value("FOR_RANGE") > 0, Math.Min(1, siteSize / value("FOR_RANGE")), 1)
+            Dim totalNoael As Double = 0, totalLoael As Double = 0
+            For c As Integer = 0 To chems.Count - 1
+                Dim cw As Double = If(conc(c, 2) Is Nothing, 0, conc(c, 2).Mean())
+                Dim cs As Double = If(conc(c, solid) Is Nothing, 0, conc(c, solid).Mean())
+                Dim uptake = Function(item As String) Toxicity(chems(c), item & " uptake factor")
+                Dim diet As Double = (value("PLANT_IF") * uptake("Plant") + value("BENTH_IF") * uptake("Benthic") + value("WORM_IF") * uptake("Worm") +
+                                      value("SMAM_IF") * uptake("Small mammal")) * cs + value("FISH_IF") * uptake("Fish") * cw
+                Dim dose As Double = 0
+                If value("ECOBW") > 0 Then dose = (value("FIR") * diet + value("DIR") * cw + value("SIR") * cs) * value("SEASONAL") * areaUse / value("ECOBW")
+                Dim noael As Double = Toxicity(chems(c), kind & " NOAEL"), loael As Double = Toxicity(chems(c), kind & " LOAEL")
+                Dim hqNoael As Double = If(noael > 0, dose / noael, 0), hqLoael As Double = If(loael > 0, dose / loael, 0)
+                totalNoael += hqNoael : totalLoael += hqLoael
+                outLines.Add(String.Join(vbTab, receptor("Name"), chems(c).Name, Fmt(cw), Fmt(cs), Fmt(diet), Fmt(dose), Fmt(noael), Fmt(loael), Fmt(hqNoael), Fmt(hqLoael)))
+                logLines.Add(String.Format("{0}, {1}: dose {2} mg/kg-d, {3} NOAEL {4} hazard quotient {5}, LOAEL {6} hazard quotient {7}",
+                                           receptor("Name"), chems(c).Name, Fmt(dose), kind.ToLower, Fmt(noael), Fmt(hqNoael), Fmt(loael), Fmt(hqLoael)))
+            Next
+            outLines.Add(String.Join(vbTab, receptor("Name"), "Total", "", "", "", "", "", "", Fmt(totalNoael), Fmt(totalLoael)))
+            logLines.Add(String.Format("{0}: total hazard index {1} (NOAEL), {2} (LOAEL)", receptor("Name"), Fmt(totalNoael), Fmt(totalLoael)))
+        Next
+        File.WriteAllLines(Path.Combine(outDir, "RiskCalcV5.out"), outLines.ToArray())
+    End Sub
+
     Private Sub WriteCoefficients(ByVal intake As Double)
         Dim lines As New List(Of String)
         lines.Add("Risk and hazard quotient per unit concentration: chemical, route, medium, IF x SF, IF / RfD")
         For Each chem As Chemical In chems
             For Each r As Integer In routes
                 lines.Add(String.Format("'{0}',{1},'{2}',{3},{4}", chem.Name.Replace("'", "''"), r, MediumNames(RouteMedium(r)),
-                                        Fmt(intake * SlopeFactor(chem, r)), Fmt(intake * HazardPerIntake(chem, r))))
+                                        Fmt(intake * RouteFactor(r) * SlopeFactor(chem, r)), Fmt(intake * RouteFactor(r) * HazardPerIntake(chem, r))))
             Next
         Next
         File.WriteAllLines(Path.Combine(outDir, "Riskcoefv5.txt"), lines.ToArray())
@@ -452,8 +552,8 @@ Module RiskCalcV5
                     If conc(c, m) IsNot Nothing Then cv(m) = If(mcConc, conc(c, m).Draw(rng), conc(c, m).Mean())
                 Next
                 For Each r As Integer In routes
-                    chemRisk(c, run) += cv(RouteMedium(r)) * intake * SlopeFactor(chems(c), r)
-                    chemHazard(c, run) += cv(RouteMedium(r)) * intake * HazardPerIntake(chems(c), r)
+                    chemRisk(c, run) += cv(RouteMedium(r)) * RouteFactor(r) * intake * SlopeFactor(chems(c), r)
+                    chemHazard(c, run) += cv(RouteMedium(r)) * RouteFactor(r) * intake * HazardPerIntake(chems(c), r)
                 Next
                 runRisk(run) += chemRisk(c, run)
                 runHazard(run) += chemHazard(c, run)
@@ -523,8 +623,8 @@ Module RiskCalcV5
                 Dim riskPerConc As Double = 0, hazardPerConc As Double = 0
                 For Each r As Integer In routes
                     If RouteMedium(r) = m Then
-                        riskPerConc += intake * SlopeFactor(chems(c), r)
-                        hazardPerConc += intake * HazardPerIntake(chems(c), r)
+                        riskPerConc += intake * RouteFactor(r) * SlopeFactor(chems(c), r)
+                        hazardPerConc += intake * RouteFactor(r) * HazardPerIntake(chems(c), r)
                     End If
                 Next
                 level(c, m) = NoLimit

@@ -49,10 +49,11 @@ Public Class OptionsAndLicenceDialogTests
         Assert.NotEqual("ABCD-1234-EFGH-5678", registry("LicKey\Value"))
     End Sub
 
-    ' Get License Key: the request for this machine's Registration ID is built and handed to the
-    ' mail program; with none here, the only message is OpenEmail's.
+    ' Get License Key: the request for this machine's Registration ID is built and its mailto link
+    ' handed to the desktop's opener.
     <Fact>
     Public Sub LicenseKeyRequestIsHandedToTheMailProgram()
+        Dim record = recordXdgOpen()
         Dim shownID As String = Nothing, finished As Boolean, requestMade As Boolean
         whenShown(Of GetOrVerifyLicKey)(Sub(d)
                                             d.btGetLicenseKey.PerformClick()
@@ -72,7 +73,10 @@ Public Class OptionsAndLicenceDialogTests
         Assert.True(verifyRegistrationIDvalidity(shownID))
         Assert.True(finished)
         Assert.True(requestMade)
-        Assert.All(messages, Sub(m) Assert.Contains("'OpenEmail'", m))
+        Assert.Empty(messages)
+        Dim link = Assert.Single(handedOver(record))
+        Assert.StartsWith("mailto:", link)
+        Assert.Contains("Registration%20ID%20=%20" & shownID, link)
     End Sub
 
     ' Options > Select Number Format: the comma is kept in the registry, and a number box built
@@ -150,10 +154,11 @@ Public Class OptionsAndLicenceDialogTests
         End Try
     End Sub
 
-    ' Help > RISC5 Manual starts the shipped help file; Help > E-mail User Support, without the
-    ' project file, hands its mail to the mail program (only OpenEmail's message when there is none).
+    ' Help > RISC5 Manual hands the shipped help file to the desktop's opener; Help > E-mail User
+    ' Support, without the project file, its mailto link.
     <Fact>
     Public Sub ManualAndUserSupportAreHandedOver()
+        Dim record = recordXdgOpen()
         MainSteps.UIrisc5Path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5")
         whenShown(Of EmailToUserSupport)(Sub(d)
                                              d.cbIncludePRJfile.Checked = False
@@ -161,14 +166,15 @@ Public Class OptionsAndLicenceDialogTests
                                          End Sub)
         Using main As New MainStepsForm
             main.ManualToolStripMenuItem.PerformClick()
-            Assert.Equal(MainSteps.UIrisc5Path & "\Help\Risc95.hlp", MainSteps.myProcess.StartInfo.FileName)
-            Assert.True(IO.File.Exists(MainSteps.myProcess.StartInfo.FileName))
-            Application.DoEvents()
-            messages.Clear()
+            Dim manual = Assert.Single(handedOver(record))
+            Assert.Equal(Path.Combine(MainSteps.UIrisc5Path, "Help", "Risc95.hlp"), manual)
+            Assert.True(IO.File.Exists(manual))
+            File.Delete(record)
 
             main.EmailUserSupportToolStripMenuItem.PerformClick()
         End Using
-        Assert.All(messages, Sub(m) Assert.Contains("'OpenEmail'", m))
+        Assert.Empty(messages)
+        Assert.StartsWith("mailto:", Assert.Single(handedOver(record)))
     End Sub
 
 End Class

@@ -85,6 +85,37 @@ Public Class ProjectFileTests
         End Using
     End Sub
 
+    ' Help > E-mail User Support with the project file: the project is saved with its workbooks
+    ' under the name chosen in the save dialog, the mail link handed to the desktop's opener names
+    ' that file, and a later save holds the project alone again, as small as before.
+    <Fact>
+    Public Sub UserSupportMailNamesTheSavedProjectAndLaterSavesLeaveTheWorkbooksOut()
+        Dim record = recordXdgOpen()
+        Using main = startWithDatabases()
+            chooseTwoChemicals()
+            Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Fuel depot.PRJ")
+            Assert.True(main.write_prj_bin_file(prj))
+            Dim alone = New FileInfo(prj).Length
+            Dim support = Path.Combine(ModuleGlobalVariables.ProjectPath, "Support.PRJ")
+            whenShown(Of EmailToUserSupport)(Sub(d) d.btContinue.PerformClick())
+            waiting.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(CommonDialog).GetNestedType("DialogForm", Reflection.BindingFlags.NonPublic),
+                Sub(dialog)
+                    Dim part = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main.SaveFileDialog1)
+                    CType(part("fileNameComboBox"), ComboBox).Text = support
+                    CType(part("openSaveButton"), Button).PerformClick()
+                End Sub))
+
+            main.EmailUserSupportToolStripMenuItem.PerformClick()
+
+            Assert.True(messages.Count = 0 And waiting.Count = 0, said())
+            Assert.Contains("Project%20file%20to%20attach%20=%20" & support, Assert.Single(handedOver(record)))
+            Assert.True(New FileInfo(support).Length > alone)
+            Assert.True(main.write_prj_bin_file(prj))
+            ' Within the few bytes of the "No" now kept for the workbooks, which are tens of KB.
+            Assert.InRange(New FileInfo(prj).Length, alone, alone + 100)
+        End Using
+    End Sub
+
     ' Job 6: a project whose chemical value the database no longer holds offers the comparison when
     ' opened; Yes and View Differences list that chemical, and Finished closes the offer.
     <Fact>

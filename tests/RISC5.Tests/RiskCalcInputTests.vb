@@ -4,8 +4,8 @@ Public Class RiskCalcInputTests
     Inherits TestSupport
 
     ' A small human project: Arsenic and Benzene in use (Toluene not), soil ingestion (route 1) and
-    ' indoor air inhalation (route 11), two receptor rows, direct soil and indoor air concentrations.
-    ' Summed intake factor = (2 + 1) + (0.5 + 0.25) = 3.75.
+    ' indoor air inhalation (route 11), two receptor rows of two receptor columns, direct soil and
+    ' indoor air concentrations. With two receptors the columns are summed: (2 + 1) + (0.5 + 0.25).
     Friend Shared Sub MakeProject()
         MainSteps.PD = New MainSteps.ProjectData
         MainSteps.PDNS = New MainSteps.ProjectData_NonSer
@@ -89,15 +89,19 @@ Public Class RiskCalcInputTests
         Throw New Exception("no row for " & chem & " route " & route)
     End Function
 
+    ' With one receptor chosen the receptor lines carry receptor 1's values alone (intake factor
+    ' 2 + 0.5 = 2.5); with two they are the sums of both columns.
     <Fact>
     Public Sub RiskRunWritesTheProjectAndTheEngineComputesFromIt()
         MakeProject()
+        MainSteps.PD.rbReceptorCountOne = True
         Dim progress As New ListBox
-        Assert.True(BuildFortranInputFile("Risk", "One", Path.Combine(userDir, "RiskCalcV5.in"), progress, New Button, New Button,
+        Dim inFile As String = Path.Combine(userDir, "RiskCalcV5.in")
+        Assert.True(BuildFortranInputFile("Risk", "One", inFile, progress, New Button, New Button,
                                           False, False, 0, False, 0, "Risk", "Risk", "Forward"))
-        Dim text As String = File.ReadAllText(Path.Combine(userDir, "RiskCalcV5.in"))
+        Dim text As String = File.ReadAllText(inFile)
         For Each expected As String In {"'Arsenic', '7440-38-2'", "'Benzene', '71-43-2'", "1.5,      'SFO'", "0.0078,      'URF'",
-                                        "-1,      'RfC'", "'Soil ingestion'", "'Indoor air inhalation'", " 3,   'EF'", " .75,   'IR'",
+                                        "-1,      'RfC'", "'Soil ingestion'", "'Indoor air inhalation'", " 2,   'EF'", " .5,   'IR'",
                                         "10,   'Arsenic'", "0.5,   'Benzene'"}
             Assert.Contains(expected, text)
         Next
@@ -106,11 +110,19 @@ Public Class RiskCalcInputTests
 
         RunRiskCalc(userDir)
         ' risk = concentration x summed intake factor x slope factor; HQ = C x IF / RfD
-        Assert.Equal(10 * 3.75 * 1.5, RiskOf(userDir, "Arsenic", "1"), 6)
-        Assert.Equal(0.1 * 3.75 * 4.3, RiskOf(userDir, "Arsenic", "11"), 6)
-        Assert.Equal(20 * 3.75 / 0.004, RiskOf(userDir, "Benzene", "1", 7), 3)
+        Assert.Equal(10 * 2.5 * 1.5, RiskOf(userDir, "Arsenic", "1"), 6)
+        Assert.Equal(0.1 * 2.5 * 4.3, RiskOf(userDir, "Arsenic", "11"), 6)
+        Assert.Equal(20 * 2.5 / 0.004, RiskOf(userDir, "Benzene", "1", 7), 3)
         ' RfC is ND for Arsenic: no hazard from inhalation
         Assert.Equal(0.0, RiskOf(userDir, "Arsenic", "11", 7))
+
+        MainSteps.PD.rbReceptorCountOne = False
+        MainSteps.PD.rbReceptorCountTwo = True
+        Assert.True(BuildFortranInputFile("Risk", "One", inFile, progress, New Button, New Button,
+                                          False, False, 0, False, 0, "Risk", "Risk", "Forward"))
+        text = File.ReadAllText(inFile)
+        Assert.Contains(" 3,   'EF'", text)
+        Assert.Contains(" .75,   'IR'", text)
     End Sub
 
     ' Monte Carlo risk run through Step 5's own Start Simulation: the form writes the input, starts

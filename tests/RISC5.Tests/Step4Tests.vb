@@ -100,8 +100,8 @@ Public Class Step4Tests
     End Sub
 
     ' The whole human Step 4 of the soil project: routes, the first receptor's body weight set to
-    ' 70 kg, the toxicity values and the plant uptake values as they are.
-    Private Sub completeHumanStep4()
+    ' 70 kg, the toxicity values and the plant uptake values as they are (or as onStep4d sets them).
+    Private Sub completeHumanStep4(Optional ByVal onStep4d As Action(Of Step4d) = Nothing)
         whenShown(Of Step4Master)(
             Sub(s)
                 chooseSoilRoutes(s)
@@ -113,12 +113,33 @@ Public Class Step4Tests
                 s.Step4bHuman.PerformClick()
                 whenShown(Of CombinedEditor)(AddressOf continueOn)
                 s.Step4cHuman.PerformClick()
-                whenShown(Of Step4d)(AddressOf continueOn)
+                whenShown(Of Step4d)(If(onStep4d, AddressOf continueOn))
                 s.Step4dHuman.PerformClick()
                 continueOn(s)
             End Sub)
         main.Step4.PerformClick()
     End Sub
+
+    ' Step 5 from the main window: Start Simulation on the risk form, its progress list kept, then
+    ' Continue; the engine's results are returned by name of column from RiskCalcV5.out.
+    Private Function runStep5() As String()
+        Dim progress As String() = Nothing
+        whenShown(Of Step5_Risk)(
+            Sub(f)
+                f.StartSimulation.PerformClick()
+                progress = f.ProgressLB.Items.Cast(Of String).ToArray()
+                continueOn(f)
+            End Sub)
+        main.Step5.PerformClick()
+        Assert.True(messages.Count = 0 And waiting.Count = 0, said())
+        Assert.Contains("Risk calculations completed", progress)
+        Return progress
+    End Function
+
+    ' A row of RiskCalcV5.out that starts with the given fields, split at its tabs.
+    Private Shared Function resultRow(ByVal ParamArray start() As String) As String()
+        Return File.ReadAllLines(Path.Combine(MainSteps.fortranOutFwdStep5Dir, "RiskCalcV5.out")).Single(Function(l) l.StartsWith(String.Join(vbTab, start) & vbTab)).Split(ControlChars.Tab)
+    End Function
 
     ' Job 21: the routes checked on Step 4a are kept in PD.Routes by route number and Step 4a is
     ' complete; ingestion of vegetables brings in the plant uptake step 4d.
@@ -220,6 +241,24 @@ Public Class Step4Tests
         Assert.True(main.Step5.Enabled)
     End Sub
 
+    ' Step 5 with plant uptake: the leaf area typed in Step 4d reaches the engine, whose vegetables
+    ' route takes the soil concentration through the plant factor of the Step 4d values
+    ' (Q_trans + v_dep x f_int x A_leaf) / (V_shoot x rho_shoot); soil ingestion takes it as it is.
+    <Fact>
+    Public Sub Step5_LeafAreaOfStep4dReachesTheVegetablesRoute()
+        humanSoilProject()
+        completeHumanStep4(Sub(d)
+                               enter(controlsOf(Of numberTextBox.numberTextBox)(d)(0), "10")
+                               continueOn(d)
+                           End Sub)
+        runStep5()
+
+        Assert.Contains("10,   'A_leaf'", File.ReadAllText(Path.Combine(MainSteps.fortranOutFwdStep5Dir, "RiskCalcV5.in")))
+        Dim vegetables = Val(resultRow("Benzene", "3")(6)), soil = Val(resultRow("Benzene", "1")(6))
+        Assert.True(soil > 0)
+        Assert.Equal((0.001 + 86.4 * 0.3 * 10) / (0.002 * 800), vegetables / soil, 3)
+    End Sub
+
     ' Job 25: once Step 4 is done, Database > Copy Receptor Parameters to Excel builds the
     ' "Receptor Parameters" sheet without an error. (Excel would then ask whether to save the new
     ' book; the stand-in closes it unsaved.)
@@ -278,6 +317,7 @@ Public Class Step4Tests
     ' itself, which is not on this machine; that message box is closed like any other.
     <Fact>
     Public Sub Criteria_TableHoldsTheSiteConcentrations()
+        Dim record = recordXdgOpen()
         aquaticProject()
         whenShown(Of Step4EcoPreMaster)(
             Sub(s)
@@ -296,6 +336,9 @@ Public Class Step4Tests
         main.Step4.PerformClick()
 
         Assert.True(MainSteps.PD.Step_4_EcoPre_ViewFirstCriteria_Complete)
+        Assert.Empty(messages)
+        ' The table is handed to the desktop's opener.
+        Assert.Equal({Path.Combine(MainSteps.RISC5userDirPath, "FOR_temp", "SWQ summary.XLS")}, handedOver(record))
         Using stream = File.OpenRead(Path.Combine(MainSteps.RISC5userDirPath, "FOR_temp", "SWQ summary.XLS"))
             Dim sheet = New HSSFWorkbook(stream).GetSheet("SWQ summary")
             Assert.Equal({"Benzene", "700", "Toluene", "200"},
@@ -381,6 +424,29 @@ Public Class Step4Tests
         Assert.Equal("31", CStr(MainSteps.PDNS.CHEM.Chem_mammalianToxicity(0)(1)))
         Assert.True(MainSteps.PD.Step_4bEco_Complete)
         Assert.True(MainSteps.PD.Step_4Eco_Complete)
+    End Sub
+
+    ' Step 5 food web calculation: the receptor of concern with its diet and the avian NOAEL edited
+    ' in Step 4b reach the engine, and the Step 5 log shows the hazard quotient dose / NOAEL.
+    <Fact>
+    Public Sub Step5_FoodWebGivesTheReceptorsHazardQuotients()
+        aquaticProject()
+        ecoStep4(Sub(s)
+                     buildFoodWeb(s)
+                     whenShown(Of Step4bNewEco)(
+                         Sub(t)
+                             enter(t.ntbAviVal1, "2")
+                             continueOn(t)
+                         End Sub)
+                     s.Step4b_eco_toxicity.PerformClick()
+                 End Sub)
+        Dim progress = runStep5()
+
+        Dim benzene = resultRow("Belted kingfisher", "Benzene")
+        Assert.Equal("2", benzene(6))
+        Assert.True(Val(benzene(8)) > 0)
+        Assert.Equal(Val(benzene(5)) / 2, Val(benzene(8)), 4)
+        Assert.Contains(progress, Function(l) l.StartsWith("Belted kingfisher, Benzene: dose"))
     End Sub
 
 End Class

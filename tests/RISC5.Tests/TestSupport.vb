@@ -24,6 +24,7 @@ Public MustInherit Class TestSupport
     Private ReadOnly projectPath As String = ""
     Private ReadOnly handled As New HashSet(Of Form)
     Private ReadOnly watcher As New Timer With {.Interval = 100}
+    Private pathBefore As String
 
     Protected Sub New()
         If running IsNot Nothing Then running.Dispose()
@@ -53,6 +54,7 @@ Public MustInherit Class TestSupport
             Next
         Next
         Directory.SetCurrentDirectory(currentDirectory)
+        If pathBefore IsNot Nothing Then Environment.SetEnvironmentVariable("PATH", pathBefore)
         WriteRegistryKey("RISC5", "ProjectPath", "Value", projectPath)
         If Directory.Exists(userDir) Then Directory.Delete(userDir, True)
     End Sub
@@ -167,6 +169,27 @@ Public MustInherit Class TestSupport
         step2.rbOffsite.PerformClick()
         step2.cbGWIngestion.Checked = True
     End Sub
+
+    ' A stand-in for the desktop's opener xdg-open, first on the PATH for this test: it adds each
+    ' argument it gets as a line to the file returned.
+    Protected Function recordXdgOpen() As String
+        Dim bin As String = Directory.CreateDirectory(Path.Combine(userDir, "bin")).FullName
+        Dim record As String = Path.Combine(userDir, "xdg-open.txt")
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> '" & record & "'" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x '" & Path.Combine(bin, "xdg-open") & "'").WaitForExit()
+        pathBefore = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & Path.PathSeparator & pathBefore)
+        Return record
+    End Function
+
+    ' What the opener was handed, once it has run (it runs beside the program).
+    Protected Shared Function handedOver(ByVal record As String) As String()
+        For tries = 1 To 100
+            If File.Exists(record) Then Return File.ReadAllLines(record)
+            Threading.Thread.Sleep(100)
+        Next
+        Return New String() {}
+    End Function
 
     ' Types into a box as a user does, the focus in it first.
     Protected Shared Sub enter(ByVal box As Control, ByVal text As String)
