@@ -253,7 +253,10 @@ Public Class Step4Tests
                            End Sub)
         runStep5()
 
-        Assert.Contains("10,   'A_leaf'", File.ReadAllText(Path.Combine(MainSteps.fortranOutFwdStep5Dir, "RiskCalcV5.in")))
+        Dim input = File.ReadAllText(Path.Combine(MainSteps.fortranOutFwdStep5Dir, "RiskCalcV5.in"))
+        Assert.Contains("10,   'A_leaf'", input)
+        ' The one receptor's body weight as typed in Step 4b, not summed with a second one.
+        Assert.Contains(" 70,   'BW'", input)
         Dim vegetables = Val(resultRow("Benzene", "3")(6)), soil = Val(resultRow("Benzene", "1")(6))
         Assert.True(soil > 0)
         Assert.Equal((0.001 + 86.4 * 0.3 * 10) / (0.002 * 800), vegetables / soil, 3)
