@@ -41,4 +41,25 @@ Public Class FormResourcesTests
         End Using
     End Sub
 
+    ' The main window's Image Test button: ImageTest shows the check picture from its file and from
+    ' MainSteps' image list (the ImageStream of MainSteps.resx, keyed by file name), with no error.
+    <Fact>
+    Public Sub ImageTestShowsThePictureFromFileAndFromTheImageList()
+        Dim fromFile As Drawing.Bitmap = Nothing, fromResource As Drawing.Bitmap = Nothing
+        whenShown(Of ImageTest)(Sub(f)
+                                    fromFile = CType(f.btFromFile.Image, Drawing.Bitmap)
+                                    fromResource = CType(f.btFromResource.Image, Drawing.Bitmap)
+                                    f.Close()
+                                End Sub)
+        startProgram()
+        main.btImageTest.PerformClick()
+
+        Assert.Empty(messages)
+        Assert.NotNull(fromFile)
+        Assert.NotNull(fromResource)
+        Assert.Equal(fromFile.Size, fromResource.Size)
+        Dim middle = fromFile.Width \ 2
+        Assert.Equal(fromFile.GetPixel(middle, middle), fromResource.GetPixel(middle, middle))
+    End Sub
+
 End Class
