@@ -10,9 +10,9 @@ Module ModuleBuildRiskCalcV5in
     ''' in single quotes. Blocks in order: run settings, chemicals with their Step 4 chemical-specific
     ''' (toxicity) values, the exposure routes in use, the receptor parameters, the exposure point
     ''' concentrations, the plant uptake values (Step 4d), for an ecological project the food web
-    ''' (Step 4a and 4b ecological), and for a clean-up pass its targets. Returns False after a message when a
-    ''' value is missing or the file cannot be written. GoBackB and ContinueB are left as they are;
-    ''' the callers show them once the run has finished.
+    ''' (Step 4a and 4b ecological), and for a clean-up pass its targets. Returns False after a
+    ''' message when a value is missing or the file cannot be written. GoBackB and ContinueB are left
+    ''' as they are; the callers show them once the run has finished.
     ''' </summary>
     Public Function BuildFortranInputFile(ByVal RiskOrCleanup As String, ByVal passOneTwoThree As String, ByVal fileNameIn As String,
                                           ByVal ProgressLB As ListBox, ByVal GoBackB As Button, ByVal ContinueB As Button,
@@ -26,7 +26,7 @@ Module ModuleBuildRiskCalcV5in
         Dim riskForm As Step5_Risk = Nothing
         Dim riskFormMadeHere As Boolean = False
         Dim chem, j, k, route, slot, mediumIndex, row, nParams, nRoutes, nReceptorRows As Integer
-        Dim concStr As String
+        Dim concStr, valueStr As String
         ' Numbers are written with a period as the decimal separator when the en-US override is
         ' on, as for GWFT.IN; Finally puts the original culture back.
         Dim originalCultureInfo As CultureInfo = Thread.CurrentThread.CurrentCulture
@@ -176,9 +176,9 @@ Module ModuleBuildRiskCalcV5in
                     If PDNS.ECO_REC.Eco_receptorsInUseOfConcern(k) Then
                         SW.WriteLine("'{0}',   'Receptor of concern'", Chem_namesDoubleApos(PDNS.ECO_REC.Eco_receptorNames(k)))
                         For j = 0 To PDNS.ECO_REC.Eco_data_packets_count - 1
-                            concStr = Trim(PDNS.ECO_REC.Eco_dataPacketsStr(k, j)(0))
-                            If Not myIsNumeric(concStr) Then concStr = "'" & Chem_namesDoubleApos(concStr) & "'"
-                            SW.WriteLine("{0},   '{1}'", concStr, PDNS.ECO_REC.Eco_variableNames(j))
+                            valueStr = Trim(PDNS.ECO_REC.Eco_dataPacketsStr(k, j)(0))
+                            If Not myIsNumeric(valueStr) Then valueStr = "'" & Chem_namesDoubleApos(valueStr) & "'"
+                            SW.WriteLine("{0},   '{1}'", valueStr, PDNS.ECO_REC.Eco_variableNames(j))
                         Next j
                     End If
                 Next k

@@ -120,8 +120,8 @@ Public Class Step4Tests
         main.Step4.PerformClick()
     End Sub
 
-    ' Step 5 from the main window: Start Simulation on the risk form, its progress list kept, then
-    ' Continue; the engine's results are returned by name of column from RiskCalcV5.out.
+    ' Step 5 from the main window: Start Simulation on the risk form, then Continue; returns the
+    ' form's progress list, which shows the engine's log.
     Private Function runStep5() As String()
         Dim progress As String() = Nothing
         whenShown(Of Step5_Risk)(
