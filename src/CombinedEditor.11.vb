@@ -86,9 +86,9 @@ Partial Public Class CombinedEditor
             Else
 
 
-                If MoveDataPRJ(5, itemName, False, foundationLengthCm, foundationWidthCm, MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = False Then Exit Sub
+                If MoveDataPRJ(5, itemName, False, foundationLengthCm, foundationWidthCm, lvSelectionIndexPreviousIntoFullChemSet) = False Then Exit Sub
 
-                If MoveDataPRJ(1, itemName, False, foundationLengthCm, foundationWidthCm, MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = True Then
+                If MoveDataPRJ(1, itemName, False, foundationLengthCm, foundationWidthCm, lvSelectionIndexPreviousIntoFullChemSet) = True Then
                     lvSelectionIndexPrevious = lvSelectionIndex
                     lvSelectionIndexPreviousIntoFullChemSet = lvSelectionIndexIntoFullChemSet
                     lvSelectionIndexIntoFullChemSet = CInt(MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious))
@@ -223,7 +223,7 @@ Partial Public Class CombinedEditor
 
             For i = 0 To LVselections.Items.Count - 1
                 LVselections.Items(i).BackColor = Color.FromArgb(255, 255, 255)
-                LVselections.Items(i).ForeColor = Color.White
+                LVselections.Items(i).ForeColor = Color.Black
             Next
 
         Catch ex As Exception

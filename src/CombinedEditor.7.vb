@@ -21,7 +21,7 @@ Partial Public Class CombinedEditor
             linkDataFlag = False
             linkedTextbox.Text = ""
 
-            MoveDataPRJ(3, dummy1, False, dummy2, dummy3, PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious))
+            MoveDataPRJ(3, dummy1, False, dummy2, dummy3, lvSelectionIndexPreviousIntoFullChemSet)
             MsgBox("Restoration of 'Values' and 'References' from EXCEL file data complete.")
         Catch ex As Exception
             GlobalCatchMessage("", "CombinedEditor", "RestoreExcelButton_Click", ex.Message)

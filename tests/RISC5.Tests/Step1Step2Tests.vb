@@ -139,6 +139,25 @@ Public Class Step1Step2Tests
         Assert.Equal("80.5", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 1)(0))
     End Sub
 
+    ' A value edited for the chemical shown is kept under that chemical after a column sort that
+    ' moves it to the top row, when another chemical is chosen next.
+    <Fact>
+    Public Sub EditedValueStaysWithItsChemicalAfterASort()
+        Dim step1 = openStep1()
+        choose(step1, 0, 1)
+        whenShown(Of CombinedEditor)(Sub(editor)
+                                         editor.LVselections.Items(1).Selected = True
+                                         enter(valueBox(editor, 1), "95")
+                                         GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor.LVselections, {New ColumnClickEventArgs(0)})
+                                         editor.LVselections.Items(1).Selected = True
+                                         editor.ContinueB.PerformClick()
+                                     End Sub)
+        step1.EditChemicalData.PerformClick()
+
+        Assert.Equal("78.11", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 1)(0))
+        Assert.Equal("95", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(1, 1)(0))
+    End Sub
+
     ' The editor's Continue refuses a value that is not a number with the program's message and
     ' stays open; Restore gives back the database values, which Continue then keeps.
     <Fact>
