@@ -25,7 +25,7 @@ Partial Public Class CombinedEditor
                        False,
                        SecondaryDirectoryName,
                        SecondaryFileName,
-                       MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = False Then
+                       lvSelectionIndexPreviousIntoFullChemSet) = False Then
                 Exit Sub
             End If
 
@@ -35,7 +35,7 @@ Partial Public Class CombinedEditor
                        False,
                        SecondaryDirectoryName,
                        SecondaryFileName,
-                       MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = False Then
+                       lvSelectionIndexPreviousIntoFullChemSet) = False Then
                 MsgBox("Problem encountered accessing edited data")
                 Exit Sub
             End If
@@ -61,6 +61,7 @@ Partial Public Class CombinedEditor
             'save edited data loaded in textboxes into DB_XLS_ChemEco
             If MoveDataEditChemEco(sEXL, DB_XLS_ChemEco, 4, TextFileName, SecondaryDirectoryName, True, EXLclosingCommand, SecondaryPathFullName, indexDBchemEco) = False Then
                 MsgBox("Problem encountered accessing edited data")
+                Exit Sub
             End If
             If MoveDataEditChemEco(sEXL, DB_XLS_ChemEco, 5, TextFileName, SecondaryDirectoryName, True, EXLclosingCommand, SecondaryPathFullName, indexDBchemEco) = False Then
                 MsgBox("Problem encountered accessing edited data")
@@ -233,7 +234,7 @@ Partial Public Class CombinedEditor
                            False,
                            SecondaryDirectoryName,
                            SecondaryFileName,
-                           MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = False Then
+                           lvSelectionIndexPreviousIntoFullChemSet) = False Then
                 Exit Sub
             End If
             '
@@ -242,8 +243,9 @@ Partial Public Class CombinedEditor
                            False,
                            SecondaryDirectoryName,
                            SecondaryFileName,
-                           MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = False Then
+                           lvSelectionIndexPreviousIntoFullChemSet) = False Then
                 MsgBox("Problem encountered moving data to project")
+                Exit Sub
             Else
                 ' Only chemicals flagged in Chem_inUse are copied; buffer rows for the others are
                 ' ignored.
@@ -342,7 +344,7 @@ Partial Public Class CombinedEditor
                            False,
                            TempFileName1,
                            TempFileName2,
-                           MainSteps.PDNS.CHEM.Chem_selectedChemicals_mapIndexIntoChemicalData(lvSelectionIndexPrevious)) = False Then
+                           lvSelectionIndexPreviousIntoFullChemSet) = False Then
                 MsgBox("Problem encountered moving data to project")
                 Exit Sub
             End If
@@ -355,10 +357,10 @@ Partial Public Class CombinedEditor
                             ' the project, which discards every chemical's edits. Cancel keeps the
                             ' form open.
                             UserMakingEdits = True
-                            'can only get a second message if CurrentChemBufferData changed
-                            If CurrentChemBufferData(indexChem, 1, indexPackets) <> MainSteps.PDNS.CHEM.Chem_dataPacketsStr(indexChem, indexPackets)(1) Then
-                                UserMakingEdits = True
-                            End If
+                        End If
+                        'a changed reference text also counts as an edit
+                        If CurrentChemBufferData(indexChem, 1, indexPackets) <> MainSteps.PDNS.CHEM.Chem_dataPacketsStr(indexChem, indexPackets)(1) Then
+                            UserMakingEdits = True
                         End If
                         If UserMakingEdits = True Then
                             If MsgBox("ALL edits made to ALL chemical specific parameters will be discarded.  OK?", MsgBoxStyle.OkCancel, "Warning") = MsgBoxResult.Ok Then
@@ -376,10 +378,9 @@ Partial Public Class CombinedEditor
                         For indexDegradation = 0 To 4
                             If CurrentDegrBufferData(indexChem, 0, indexDegradation) <> MainSteps.PD.DegradationValueStr(indexDegradation, indexChem) Then
                                 UserMakingEdits = True
-                                'can only get a second message if CurrentDegrBufferData changed
-                                If CurrentDegrBufferData(indexChem, 1, indexDegradation) <> MainSteps.PD.DegradationReferenceStr(indexDegradation, indexChem) Then
-                                    UserMakingEdits = True
-                                End If
+                            End If
+                            If CurrentDegrBufferData(indexChem, 1, indexDegradation) <> MainSteps.PD.DegradationReferenceStr(indexDegradation, indexChem) Then
+                                UserMakingEdits = True
                             End If
                             If UserMakingEdits = True Then
                                 If MsgBox("ALL edits made to ALL chemical specific parameters will be discarded.  OK?", MsgBoxStyle.OkCancel, "Warning") = MsgBoxResult.Ok Then
