@@ -79,12 +79,22 @@ Public Class COpenCloseExcelDB
             System.GC.WaitForPendingFinalizers()
 
         Catch ex As Exception
-            If tEXL.EXLapp.ActiveSheet = Nothing Then
+            If Not ActiveSheetReachable(tEXL.EXLapp) Then
                 MsgBox("Problem accessing Excel file." & vbLf & vbLf & "Close and reopen Excel file", MsgBoxStyle.Critical, "Fatal error.")
             Else
                 MsgBox("Fatal error trying to close Excel file. " & vbLf & ex.Message)
             End If
         Finally
+            If tEXL.EXLsheet IsNot Nothing Then
+                NAR(tEXL.EXLsheet)
+                NAR(tEXL.EXLwkb)
+                NAR(tEXL.EXLwkbs)
+                NAR(tEXL.EXLapp)
+                tEXL.EXLsheet = Nothing
+                tEXL.EXLwkb = Nothing
+                tEXL.EXLwkbs = Nothing
+                tEXL.EXLapp = Nothing
+            End If
             ' Repeated collect and wait passes let finalized wrappers free any further wrappers
             ' they held.
             For i = 1 To 2
@@ -99,5 +109,13 @@ Public Class COpenCloseExcelDB
         End Try
 
     End Sub
+
+    Private Function ActiveSheetReachable(ByVal app As Excel.Application) As Boolean
+        Try
+            Return app IsNot Nothing AndAlso app.ActiveSheet IsNot Nothing
+        Catch
+            Return False
+        End Try
+    End Function
 
 End Class
