@@ -379,7 +379,7 @@ Partial Public Class CombinedEditor
                     OldIndex = indexCreatedElementRow
                     LV.LVselectionIndex = getIndexOfLVselection(LV.LVselectionCount)
                     LV.LVselectionIndexIntoDB_XLS = getIndexIntoDB_XLS(LVselections.Items(LV.LVselectionIndex).Text, DB_XLS)
-                    LV.LVselectedName = DB_XLS.Sheet_rowNames(LV.LVselectionIndex)
+                    LV.LVselectedName = DB_XLS.Sheet_rowNames(LV.LVselectionIndexIntoDB_XLS)
                     LV.LVselectionIndexPreviousIntoDB_XLS = 0
                 End If
 
