@@ -287,7 +287,7 @@ Partial Public Class CombinedEditor
 
                     PanelBase.Controls.Add(InputNumberValue)
 
-                    ToolTip.SetToolTip(InputValue, "Tooltip not available yet")
+                    ToolTip.SetToolTip(InputNumberValue, "Tooltip not available yet")
 
                     '//////////////////////////////////////////////////
                 Else
@@ -349,7 +349,7 @@ Partial Public Class CombinedEditor
 
                     AddHandler myComboBox.SelectedIndexChanged, New System.EventHandler(AddressOf DynamicCombobox_SelectedIndexChanged)
 
-                    ToolTip.SetToolTip(InputValue, "Tooltip not available yet")
+                    ToolTip.SetToolTip(myComboBox, "Tooltip not available yet")
                     ' End 300
 
                     '////////////////////////////////////////////////////////////////////////////////////////
@@ -389,7 +389,7 @@ Partial Public Class CombinedEditor
                         .Left = MeanLabelMC.Left - PanelBase.Left
                         .Width = MeanLabelMC.Width
                         .Top = sDeltaData + 24 * (index + DELTAcount)
-                        .Text = DB_XLS_DB_MC.Sheet_dataPacketsStr(index, lbSelectionsIndex)(1)
+                        .Text = fromProgNum_toNtb(DB_XLS_DB_MC.Sheet_dataPacketsStr(index, lbSelectionsIndex)(1))
                         .TextAlign = HorizontalAlignment.Right
                         .UseCommaInNumber = NR.UseCommaInNumber
                         .AccessibleName = "DynTBrfm_" & Trim(STR(index))
@@ -729,9 +729,11 @@ get_lost:
                 tbVisible3 = True
                 tbVisible4 = True
 
+            Else
+                Exit Function
             End If
 
-            ' The result stays False only when an exception is caught.
+            ' The result stays False when no name matches or an exception is caught.
             findDistribution = True
 
         Catch ex As Exception
