@@ -145,7 +145,7 @@ Partial Public Class CombinedEditor
 
                 PanelBase.Controls.Add(InputNumberValue)
 
-                ToolTip.SetToolTip(InputValue, "Tooltip not available yet")
+                ToolTip.SetToolTip(InputNumberValue, "Tooltip not available yet")
 
                 MinValue = New numberTextBox.numberTextBox
                 ToolTip = New ToolTip  ' this has to be there, without this line nothing works
@@ -154,7 +154,7 @@ Partial Public Class CombinedEditor
 
                     .Left = MinLabelSoil.Left - PanelBase.Left
 
-                    .Width = InputValue.Width
+                    .Width = InputNumberValue.Width
                     .Top = 24 * i
                     .Text = fromProgNum_toNtb(CStr(DB_XLS.Sheet_dataPacketsStr(i, lbSelectionsIndex)(1)))
                     .TextAlign = HorizontalAlignment.Right
@@ -175,7 +175,7 @@ Partial Public Class CombinedEditor
 
                     .Left = MaxLabelSoil.Left - PanelBase.Left
 
-                    .Width = InputValue.Width
+                    .Width = InputNumberValue.Width
                     .Top = 24 * i
                     .Text = fromProgNum_toNtb(CStr(DB_XLS.Sheet_dataPacketsStr(i, lbSelectionsIndex)(2)))
                     .TextAlign = HorizontalAlignment.Right
@@ -232,6 +232,7 @@ Partial Public Class CombinedEditor
             Call GlobalCatchMessage("", "CombineEditor", "buildDynamicTextboxesSoil", ex.Message)
 
         Finally
+            GFcloseMyWorkbook(Excel, False)
             If EXCELcultureOverrideOn = "True" Then
                 System.Threading.Thread.CurrentThread.CurrentCulture = restoreUserCultureInfo
             End If
