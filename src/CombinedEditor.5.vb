@@ -333,11 +333,10 @@ CycleLoopE1:
                                 'The value in DifferenceFP with differing 16th decimal digit could actually have intended differences in 14th digit.
                                 'So, need to test to something something arbitrarily small
                                 differenceFP = Math.Abs(Val(currentEXLsingleCell) - Val(editedTextBoxData))
-                                ' This is an absolute tolerance. For example, "0.1" in the cell
-                                ' against "0.100000001" in the box differs by 1E-09 and counts as
-                                ' equal. Very small values, such as 1E-10 against 5E-10, also
-                                ' count as equal.
-                                If differenceFP > 1.0E-08 Then
+                                ' This is a relative tolerance, scaled by the larger magnitude of
+                                ' the two values. Very small values, such as 1E-10 against 5E-10,
+                                ' count as different.
+                                If differenceFP > 1.0E-08 * Math.Max(Math.Abs(Val(currentEXLsingleCell)), Math.Abs(Val(editedTextBoxData))) Then
                                     Exit Function
                                 End If
                             Else

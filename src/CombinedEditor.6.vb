@@ -231,10 +231,9 @@ ByRef editedTextBoxData As String _
                                 dblCurrentEXLsingleCell = CDbl(Val(currentEXLsingleCell))
                                 dblEditedTextBoxData = CDbl(Val(editedTextBoxData))
                                 Dim dblComparison As Double = Math.Abs(dblCurrentEXLsingleCell - dblEditedTextBoxData)
-                                ' The tolerance is absolute, not relative. 0.1 against 0.100000001
-                                ' differ by 1e-9 and count as unchanged, and so do 3e-9 against
-                                ' 5e-9.
-                                If dblComparison > 0.00000001 Then
+                                ' The tolerance is relative, scaled by the larger magnitude of the
+                                ' two values, so 3e-9 against 5e-9 counts as a change.
+                                If dblComparison > 0.00000001 * Math.Max(Math.Abs(dblCurrentEXLsingleCell), Math.Abs(dblEditedTextBoxData)) Then
                                     'differences in values meet the resolutions, user changes made, no need to look at other variables
                                     Exit Function
                                 End If
@@ -433,9 +432,9 @@ ByVal lbSelectionsIndexArg As Integer _
                                     dblCurrentEXLsingleCell = CDbl(Val(currentEXLsingleCell))
                                     dblEditedTextBoxData = CDbl(Val(editedTextBoxData))
                                     Dim dblComparison As Double = Math.Abs(dblCurrentEXLsingleCell - dblEditedTextBoxData)
-                                    ' Same absolute 1e-8 tolerance as the chemical editor. Val
+                                    ' Same relative 1e-8 tolerance as the chemical editor. Val
                                     ' reads only a period as the decimal separator.
-                                    If dblComparison > 0.00000001 Then
+                                    If dblComparison > 0.00000001 * Math.Max(Math.Abs(dblCurrentEXLsingleCell), Math.Abs(dblEditedTextBoxData)) Then
                                         'differences in values meet the resolutions, user changes made, no need to look at other variables
                                         Exit Function
                                     End If
