@@ -162,7 +162,7 @@ Partial Public Class CombinedEditor
                         For col = 0 To number_data_columns - 1
                             If row = 0 Then
                                 'RE set column width of both Old and New Columns to current values IF first row
-                                old_last_col_Alpha = ConvertColToAlpha(myEXL, sheet_data_secondToLast_newCol + col - parameterC_firstBelowRowNum)
+                                old_last_col_Alpha = ConvertColToAlpha(myEXL, sheet_data_first_col + col)
                                 newCol_Alpha = ConvertColToAlpha(myEXL, sheet_data_secondToLast_newCol + col)
                                 columnwidth = myEXL.EXLapp.Columns(old_last_col_Alpha).columnwidth
                                 myEXL.EXLapp.Columns(newCol_Alpha).columnwidth = columnwidth
