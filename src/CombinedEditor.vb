@@ -444,13 +444,15 @@ Partial Public Class CombinedEditor
                             valueStr = CStr(PDNS.CHEM.Chem_dataPacketsStr(lvSelectionIndexIntoFullChemSet, packetIndex)(0))
                             refStr = CStr(PDNS.CHEM.Chem_dataPacketsStr(lvSelectionIndexIntoFullChemSet, packetIndex)(1))
                         Else
-                            valueStr = PD.DegradationValueStr(lvSelectionIndexIntoFullChemSet, packetIndex - chemEcoVariableNamesBound - 1)
-                            refStr = PD.DegradationReferenceStr(lvSelectionIndexIntoFullChemSet, packetIndex - chemEcoVariableNamesBound - 1)
+                            valueStr = PD.DegradationValueStr(kIndex - chemEcoVariableNamesBound - 1, lvSelectionIndexIntoFullChemSet)
+                            refStr = PD.DegradationReferenceStr(kIndex - chemEcoVariableNamesBound - 1, lvSelectionIndexIntoFullChemSet)
                         End If
                         ' URF and SFi are alternatives, as are RfC and RfDi. rbUseURF enables
                         ' exactly one of the first pair and rbUseRfC exactly one of the second;
                         ' all other parameters stay enabled.
-                        If PDNS.CHEM.Chem_variableNames(kIndex) = "URF" Then
+                        If kIndex > chemEcoVariableNamesBound Then
+                            enabledFlag = True
+                        ElseIf PDNS.CHEM.Chem_variableNames(kIndex) = "URF" Then
                             If PD.rbUseURF Then
                                 enabledFlag = True
                             Else
