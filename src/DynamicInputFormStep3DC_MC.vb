@@ -428,10 +428,10 @@ makeFillMCpanelEndWithErr:
                     'Update PD
                     MainSteps.PD.RDC_MC.DCtb_MC_DataTop(dataColumnIndex_0_to_4, rowIndex) = tTop
                     MainSteps.PD.RDC_MC.DCtb_MC_DataLeft(dataColumnIndex_0_to_4, rowIndex) = offsetX
-                    MainSteps.PD.RDC_MC.DCtb_MC_DataName(dataColumnIndex_0_to_4, rowIndex) = .AccessibleName
                     ' The name carries the row and column. The change handlers parse it back to
                     ' find the array cell to update, so it must be unique for each control.
                     .AccessibleName = makeMCname("cb_", rowIndex, dataColumnIndex_0_to_4)
+                    MainSteps.PD.RDC_MC.DCtb_MC_DataName(dataColumnIndex_0_to_4, rowIndex) = .AccessibleName
                     'Do not need Tooltips
                 End With
                 PanelScroll.Controls.Add(myComboBox)
@@ -497,8 +497,8 @@ makeFillMCpanelEndWithErr:
                     'Update PD
                     MainSteps.PD.RDC_MC.DCtb_MC_DataTop(dataColumnIndex_1_to_4, rowIndex) = tTop
                     MainSteps.PD.RDC_MC.DCtb_MC_DataLeft(dataColumnIndex_1_to_4, rowIndex) = offsetX
-                    MainSteps.PD.RDC_MC.DCtb_MC_DataName(dataColumnIndex_1_to_4, rowIndex) = .AccessibleName
                     .AccessibleName = makeMCname("tb_", rowIndex, dataColumnIndex_1_to_4)
+                    MainSteps.PD.RDC_MC.DCtb_MC_DataName(dataColumnIndex_1_to_4, rowIndex) = .AccessibleName
                     tDefaultValue = Trim(MainSteps.PD.RDC_MC.DCtb_MC_DefaultDataStr(DCindex0to5Arg, dataColumnIndex_1_to_4, rowIndex))
                     If (myTextBox.Text = "" And Not tDefaultValue = "") Or (Not myTextBox.Text = "" And tDefaultValue = "") Then
                         'The textBox and ConcentrationsGeneric(i, j) are not in agreement
@@ -571,7 +571,7 @@ makeFillMCpanelEndWithErr:
             '1. what DCindex0to9, row chemicalIndex0to9 - used to access arrays
             DCindex0to5Arg = MainSteps.PD.RDC.DCindexCurrentlySelected
             'Find the chemical name = sender.AccessibleName - this is a textbox name
-            Dim myTextBox As System.Windows.Forms.TextBox, tstr As String
+            Dim myTextBox As System.Windows.Forms.TextBox
             If Not ModuleGlobalFuncs.compareMCtextBoxNames(sender, myTextBox, PanelScroll) Then
                 MsgBox("Error comparing textbox names in 'DynamicTextbox_TextChanged function'. ")
                 Exit Sub
@@ -587,11 +587,9 @@ makeFillMCpanelEndWithErr:
             '  arrays - for now doing everything using the 
             '  DCtb_MC_UserDataStr() array-  so any data changes just go here until Apply or ApplyAll
             '  At Apply or ApplyAll everything gets updated.
-            tstr = MainSteps.PD.RDC_MC.DCtb_MC_DefaultDataStr(DCindex0to5Arg, tRowI, tColJ)
-            ' The entry is written when it differs numerically from the default or is not numeric,
-            ' blank included. An entry numerically equal to the default is not written. Val reads
-            ' a leading number and gives 0 for plain text.
-            If Not Val(tstr) = Val(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text)) Or myIsNumeric(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text)) = False Then
+            ' The entry is written whenever its text differs from the value already stored, blank
+            ' included, whether or not it equals the default.
+            If Not Trim(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text)) = MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5Arg, tRowI, tColJ) Then
                 MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5Arg, tRowI, tColJ) = Trim(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text))
             End If
         Catch ex As Exception
@@ -985,8 +983,9 @@ CheckConcentrationsEndWithError:
     End Function
 
     ''' <summary>
-    ''' The result starts True, so an exception counts as a change. Columns 1 to 4 are compared with
-    ''' the snapshot. Current non-numeric values are skipped, and texts with the same numeric value
+    ''' The result starts True, so an exception counts as a change. Columns 0 to 4 are compared with
+    ''' the snapshot. The distribution in column 0 counts as changed when its text differs. Other
+    ''' current non-numeric values are skipped, and texts with the same numeric value
     ''' count as unchanged, for example "1.0" and "1". failedTest names the first differing cell.
     ''' </summary>
     Private Function step3DCMCdataChanged(ByVal DCindex0to5 As Integer, ByRef failedTest As String) As Boolean
@@ -997,9 +996,9 @@ CheckConcentrationsEndWithError:
         Try
             'Initialize
             step3DCMCdataChanged = True
-            For i = 1 To 4
+            For i = 0 To 4
                 For j = 0 To MainSteps.PD.RDC_MC.DCtb_MC_RowCount - 1
-                    If Not myIsNumeric(MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5, i, j)) Then
+                    If Not myIsNumeric(MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5, i, j)) And (i > 0 Or MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5, i, j) = DCtb_MC_UserDataStr_Org(i, j)) Then
                     ElseIf Not MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5, i, j) = DCtb_MC_UserDataStr_Org(i, j) Then
                         If myIsNumeric(MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(DCindex0to5, i, j)) Then
                             If myIsNumeric(DCtb_MC_UserDataStr_Org(i, j)) Then

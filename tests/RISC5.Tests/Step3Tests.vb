@@ -166,6 +166,38 @@ Public Class Step3Tests
         Assert.True(MainSteps.PD.DCMCsourcesInUseCompleted(0))
     End Sub
 
+    ' A mean entered and then set back to zero, the value of its blank default, is kept as zero;
+    ' a change of distribution alone also counts as a change.
+    <Fact>
+    Public Sub MonteCarloMeanBackToZeroAndDistributionChangeAreKept()
+        scenario(Sub(step2)
+                     step2.rbGWSource.PerformClick()
+                     step2.rbDirect.PerformClick()
+                 End Sub)
+        MainSteps.PD.Step3HumanDCdeterministicChosen = False
+        MainSteps.PD.RDC.DCindexCurrentlySelected = MainSteps.PD.DCsourcesInUse(0)
+        MainSteps.PD.Step_5_complete = True
+        Dim entry As New Step3DC With {.DCindex0to1 = 0, .MainStepsPtr = main}
+        whenShown(Of DynamicInputFormStep3DC_MC)(Sub(form)
+                                                     Dim means = boxes(form.PanelScroll)
+                                                     enter(means(0), "0.3")
+                                                     enter(means(1), "0.7")
+                                                     enter(means(0), "0")
+                                                     form.ContinueB.PerformClick()
+                                                 End Sub)
+        Assert.True(entry.GetDCmain("MainStepsPtr"), said())
+        Assert.Equal("0", MainSteps.PD.RDC_MC.DCtb_MC_UserDataStr(1, 1, 0))
+        MainSteps.PD.Step_5_complete = True
+        whenShown(Of DynamicInputFormStep3DC_MC)(Sub(form)
+                                                     form.PanelScroll.Controls.OfType(Of ComboBox).OrderBy(Function(c) c.Top).First().SelectedItem = "Uniform"
+                                                     form.ContinueB.PerformClick()
+                                                 End Sub)
+        Assert.True(entry.GetDCmain("MainStepsPtr"), said())
+        Assert.True(messages.Count = 0, said())
+        Assert.Equal("Uniform", MainSteps.PD.RDC_MC.DCtb_MC_Data_Str(1, 0, 0))
+        Assert.False(MainSteps.PD.Step_5_complete)
+    End Sub
+
     ' Job 14: after a clean-up run Step 3 asks which concentrations to use; back-calculated takes
     ' them from backcalc.dat as the risk engine writes it (a header line, then a line per chemical).
     <Fact>
