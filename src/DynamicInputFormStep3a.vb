@@ -591,7 +591,7 @@ GoNextStep:
                     edTextBox.DefaultValueStr = fromProgNum_toNtb(Trim(RISC5.MainSteps.PD.GroupFTDefns(groupIndex).SoilPRJ(index).Soil_ValuesStr(ComboBoxSoilType.SelectedIndex)))
                 End If
                 'outside allowable range?
-                If RISC5.MainSteps.PD.GroupFTDefns(groupIndex).InputValues(index) < edTextBox.RangeMin Or RISC5.MainSteps.PD.GroupFTDefns(groupIndex).InputValues(index) > edTextBox.RangeMax Then
+                If Val(RISC5.MainSteps.PD.GroupFTDefns(groupIndex).InputValues(index)) < edTextBox.RangeMin Or Val(RISC5.MainSteps.PD.GroupFTDefns(groupIndex).InputValues(index)) > edTextBox.RangeMax Then
                     edTextBox.BackColor = myBlueBackColor
                 Else
                     edTextBox.BackColor = myDefaultBackColor
@@ -612,10 +612,10 @@ GoNextStep:
             RISC5.MainSteps.PD.GroupFTDefns(groupIndex).AccessibleNamesRangeLbl(index) = edVariable.AccessibleName
             Dim tempStrMin As String = Str(edTextBox.RangeMin)
             Dim tempStrMax As String = Str(edTextBox.RangeMax)
-            If tempStrMin = "1.0E-32" Then
+            If edTextBox.RangeMin = 1.0E-32 Then
                 tempStrMin = ">0"
             End If
-            If tempStrMax = "1.0E+32" Then
+            If edTextBox.RangeMax = 1.0E+32 Then
                 tempStrMax = "'Large number'"
             End If
             edVariable.Text = Trim(tempStrMin) & " to " & Trim(tempStrMax)
@@ -902,17 +902,16 @@ GotIt:                      NewEntryTextBox.AccessibleName = "Middle_" & Str(ind
                             DegradationType = RISC5.MainSteps.PDNS.DegradationRateIndexInto_DegradationUseDefault(RISC5.MainSteps.PD.GroupIndexCurrentlySelected)
 
                             ' The order of these tests decides the starting value. A flag of 0
-                            ' forces "0". Otherwise an AFS air model always gives 0.1 and the
-                            ' stoichiometric title always gives 3, whatever the flag says. A
-                            ' flag of 1 loads the chemical's low default, and any other flag,
-                            ' such as the 2 written by CheckDegradationsData after a save,
-                            ' reloads the saved DegradationValueStr. So AFS and stoichiometric
-                            ' rows reopen at 0.1 or 3 even after a value was saved.
+                            ' forces "0". With a flag of 1, an AFS air model gives 0.1, the
+                            ' stoichiometric title gives 3, and otherwise the chemical's low
+                            ' default is loaded. Any other flag, such as the 2 written by
+                            ' CheckDegradationsData after a save, reloads the saved
+                            ' DegradationValueStr.
                             If RISC5.MainSteps.PD.DegradationUseDefault(DegradationType, j) = 0 Then
                                 .Text = "0"
-                            ElseIf RISC5.MainSteps.PD.IAirmodel.ToUpper = "AFS" Then
+                            ElseIf RISC5.MainSteps.PD.IAirmodel.ToUpper = "AFS" And RISC5.MainSteps.PD.DegradationUseDefault(DegradationType, j) = 1 Then
                                 .Text = fromProgNum_toNtb("0.1")
-                            ElseIf Name = "Enter stoichiometric coefficient for chemical [M-O2/M chemical degraded]" Then
+                            ElseIf Name = "Enter stoichiometric coefficient for chemical [M-O2/M chemical degraded]" And RISC5.MainSteps.PD.DegradationUseDefault(DegradationType, j) = 1 Then
                                 .Text = fromProgNum_toNtb("3") 'default
                             ElseIf RISC5.MainSteps.PD.DegradationUseDefault(DegradationType, j) = 1 Then
 
@@ -1091,8 +1090,9 @@ GoEndOfDegradation:
 
                                     ' When ContinueFlag is False, non-numeric text is skipped
                                     ' without saving. When it is True, "No" rejects the entry,
-                                    ' while "Yes" and "Maybe" store the text. Each of these
-                                    ' branches ends the check early with a False result.
+                                    ' while "Yes" and "Maybe" store the text. "Yes" moves on to
+                                    ' the next box; the other branches end the check early with
+                                    ' a False result.
                                     If ContinueFlag Then
                                         If RISC5.MainSteps.PD.GroupFTDefns(groupIndex).CalculatedFlag(Column) = "No" Then
                                             outputSt = RISC5.MainSteps.PD.GroupFTDefns(groupIndex).SFTDefnsDescriptions(Column) & " = '" & obj.Text & "'   is not numeric: Please correct"
@@ -1102,7 +1102,7 @@ GoEndOfDegradation:
                                         ElseIf RISC5.MainSteps.PD.GroupFTDefns(groupIndex).CalculatedFlag(Column) = "Yes" Then
 
                                             RISC5.MainSteps.PD.GroupFTDefns(groupIndex).SoilTypeValuesStr(Row, Column) = fromNtb_toProgNum(.Text)
-                                            Exit Function
+                                            Continue For
 
                                         ElseIf RISC5.MainSteps.PD.GroupFTDefns(groupIndex).CalculatedFlag(Column) = "Maybe" Then
                                             MsgBox("Don't yet know how to handle 'Maybe'")
@@ -1186,7 +1186,7 @@ GoEndOfDegradation:
             Dim ij As Integer
             Dim FoundIt As Boolean
             Dim outputSt As String
-            Dim degradationRange As Integer
+            Dim degradationRange As Integer = -1
 
             For i = 0 To PanelBaseDegradation.Controls.Count - 1
 
@@ -1277,15 +1277,16 @@ GoEndOfDegradation:
             Next i
 
             'turn off remaining degradation constants
-            For ij = 0 To RISC5.MainSteps.PDNS.CHEM.Chem_totalCount - 1
-                If RISC5.MainSteps.PDNS.CHEM.Chem_inUse(ij) Then
-                    ' Marks every chemical in use as holding a saved value for this
-                    ' degradation type. The next build of this form then reads
-                    ' DegradationValueStr instead of a default, except where the AFS or
-                    ' stoichiometric branches come first there.
-                    RISC5.MainSteps.PD.DegradationUseDefault(degradationRange, ij) = 2 'corresponds to empty
-                End If
-            Next ij
+            If degradationRange >= 0 Then
+                For ij = 0 To RISC5.MainSteps.PDNS.CHEM.Chem_totalCount - 1
+                    If RISC5.MainSteps.PDNS.CHEM.Chem_inUse(ij) Then
+                        ' Marks every chemical in use as holding a saved value for this
+                        ' degradation type. The next build of this form then reads
+                        ' DegradationValueStr instead of a default.
+                        RISC5.MainSteps.PD.DegradationUseDefault(degradationRange, ij) = 2 'corresponds to empty
+                    End If
+                Next ij
+            End If
 
 
             CheckDegradationsData = True
