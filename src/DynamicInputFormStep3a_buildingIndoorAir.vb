@@ -257,7 +257,7 @@ Public Class DynamicInputFormStep3a_buildingIndoorAir
             PD.lbQsoilUnits(7) = "cm3/cm3"
             PD.lbQsoilUnits(8) = "cm3/cm3"
             PD.lbQsoilUnits(9) = "L/min"
-            PD.lbQsoilUnits(10) = "g/cm2-s"
+            PD.lbQsoilUnits(10) = "g/cm-s2"
             PD.lbQsoilUnits(11) = "cm2"
             PD.lbQsoilUnits(12) = "cm"
 
@@ -395,6 +395,7 @@ Public Class DynamicInputFormStep3a_buildingIndoorAir
             PD.rbDiffusionOnly = rbDiffusionOnly.Checked
             PD.rbQsoil_to_Qb = rbQsoil_to_Qb.Checked
             PD.rbEnterQsoil = rbEnterQsoil.Checked
+            PD.rbCalculateQsoil = rbCalculateQsoil.Checked
             PD.ntbLbValueStr = fromNtb_toProgNum(ntbLb.Text)
             PD.ntbWbValueStr = fromNtb_toProgNum(ntbWb.Text)
             PD.ntbHbValueStr = fromNtb_toProgNum(ntbHb.Text)

@@ -241,6 +241,8 @@ Public Class Step3Tests
                                         whenShown(Of Step3a)(Sub(step3a)
                                                                  whenShown(Of DynamicInputFormStep3a_buildingIndoorAir)(Sub(form)
                                                                                                                              enter(form.ntbLb, "12")
+                                                                                                                             form.rbPressureDriven.Checked = True
+                                                                                                                             form.rbCalculateQsoil.Checked = True
                                                                                                                              form.ContinueB.PerformClick()
                                                                                                                          End Sub)
                                                                  step3a.bIndoor.PerformClick()
@@ -255,6 +257,7 @@ Public Class Step3Tests
         Assert.True(messages.Count = 0, said())
         Assert.True(marked)
         Assert.Equal("12", MainSteps.PD.ntbLbValueStr)
+        Assert.True(MainSteps.PD.rbCalculateQsoil)
         Assert.True(MainSteps.PD.GroupStep3aChecked(13))
     End Sub
 
