@@ -181,6 +181,7 @@ Public Class ExcelFilesMasterProcessor
                         objCombinedReceptorEditor.fullPathFileName = tbFilename.Text
                         If objCombinedReceptorEditor.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         End If
+                        objCombinedReceptorEditor.Dispose()
                         '---------------------------------------------------------------------
                         If MainSteps.exitAndReloadFlag = True Then
                             If SheetName = "Chemical DB" Then
@@ -225,6 +226,7 @@ Public Class ExcelFilesMasterProcessor
                             GoBackB.Visible = False
                             ContinueB.Visible = True
                         End If
+                        objCombinedReceptorEditor.Dispose()
                         If MainSteps.exitAndReloadFlag = True Then
                             objCombinedReceptorEditor.Close()
                             Dim xline As Integer = 100 'to be passed in by reference
@@ -245,6 +247,7 @@ Public Class ExcelFilesMasterProcessor
                             GoBackB.Visible = False
                             ContinueB.Visible = True
                         End If
+                        objCombinedReceptorEditor.Dispose()
                         If MainSteps.exitAndReloadFlag = True Then
                             objCombinedReceptorEditor.Close()
                             Dim xline As Integer = 100 'to be passed in by reference
@@ -259,10 +262,11 @@ Public Class ExcelFilesMasterProcessor
                         objCombinedS = New CombinedEditor
                         objCombinedS.CombinedEditType = 7
                         objCombinedS.ExcelFilesMasterProcessorPtr = Me
-                        ' An error in the soil editor or its reload is reported and not thrown, so
-                        ' the loop continues while exitAndReloadFlag stays True.
+                        ' An error in the soil editor or its reload is reported and not thrown, and
+                        ' exitAndReloadFlag is cleared so the loop ends.
                         Try
                             objCombinedS.ShowDialog() 'NOTE: There were no change values
+                            objCombinedS.Dispose()
                             If MainSteps.exitAndReloadFlag = True Then
                                 If MainSteps.PDNS.CHEM.needToRead_Chem_DB_names = True Then
                                     objCombinedS.Close()
@@ -273,6 +277,7 @@ Public Class ExcelFilesMasterProcessor
                             End If
                         Catch ex As Exception
                             MsgBox("Fatal error trying to edit Soil DB sheet values. " & vbLf & ex.Message)
+                            MainSteps.exitAndReloadFlag = False
                         End Try
                     End While
                 Else
