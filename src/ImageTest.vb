@@ -24,15 +24,19 @@ Public Class ImageTest
 
             BitMapsPath = MainSteps.UIrisc5Path & "\Bitmaps"
 
-            imgFromFile = Image.FromStream(IO.File.OpenRead(BitMapsPath & "\Check_bmp.gif"))
+            Dim imgStream As IO.FileStream = IO.File.OpenRead(BitMapsPath & "\Check_bmp.gif")
+            imgFromFile = Image.FromStream(imgStream)
 
             ' The thumbnail is square with side equal to the button height, so a wider image is
             ' squeezed. The callback is Nothing, so abort is never used.
             btFromFile.Image = imgFromFile.GetThumbnailImage(btFromFile.Height, btFromFile.Height, Nothing, abort)
+            imgFromFile.Dispose()
+            imgStream.Dispose()
             btFromFile.ImageAlign = ContentAlignment.MiddleRight
 
             imgFromResource = MainSteps.ImageListBitMaps.Images("Check_bmp.gif")
             btFromResource.Image = imgFromResource.GetThumbnailImage(btFromResource.Height, btFromResource.Height, Nothing, abort)
+            imgFromResource.Dispose()
             btFromResource.ImageAlign = ContentAlignment.MiddleRight
 
 
@@ -44,9 +48,12 @@ Public Class ImageTest
             imgFromResource = MainSteps.ImageListOnSite.Images(key)
             ' Scaled to a 545 by 545 square, while the file bitmap keeps its own size, so the two
             ' boxes can differ.
-            imgFromResource = imgFromResource.GetThumbnailImage(pbFromResource.Height, pbFromResource.Height, Nothing, abort)
+            Dim imgThumb As Image = imgFromResource.GetThumbnailImage(pbFromResource.Height, pbFromResource.Height, Nothing, abort)
+            imgFromResource.Dispose()
+            imgFromResource = imgThumb
 
             BmpBaseFromResource = New Bitmap(imgFromResource)
+            imgFromResource.Dispose()
 
         Catch ex As Exception
             GlobalCatchMessage("", "imageTest", "imageTest_Load", ex.Message)
