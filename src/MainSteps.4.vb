@@ -83,18 +83,18 @@ Partial Public Class MainSteps
                     ' versions match
                     Exit Do    ' exits do loop
                 Else
-                    fileNameFULLlocalINPUTS = UIrisc5Path & "\InputFiles\" & FileName
+                    fileNameFULLlocalINPUTS = fullPathFileName_RISC5userDirPath
                     ' The backup name is namePrefix plus today's date in the current culture's
                     ' short format. Two updates on the same day give the same name, and the later
                     ' copy replaces the earlier backup. The folder must match the BKUP folder that
                     ' mkBkup creates.
-                    fileNameFULLbkupINPUTS = InputsPath & "\BKUP\" & namePrefix & "_" & Date.Today & ".XLS"
-                    ' These replacements also turn the drive colon into an underscore, so the last
-                    ' step puts "C:\" back.
+                    fileNameFULLbkupINPUTS = namePrefix & "_" & Date.Today & ".XLS"
+                    ' These replacements apply only to the file name part, so the folder and its
+                    ' drive colon are added after them.
                     fileNameFULLbkupINPUTS = Replace(fileNameFULLbkupINPUTS, ":", "_")
                     fileNameFULLbkupINPUTS = Replace(fileNameFULLbkupINPUTS, "/", "_")
                     fileNameFULLbkupINPUTS = Replace(fileNameFULLbkupINPUTS, " ", "_")
-                    fileNameFULLbkupINPUTS = Replace(fileNameFULLbkupINPUTS, "C_\", "C:\") ' restore the drive colon (force c:\ instead of c_\)
+                    fileNameFULLbkupINPUTS = InputsPath & "\BKUP\" & fileNameFULLbkupINPUTS
 
                     Dim mymessage As String
                     mymessage = "The default '" & FileName & "' file includes important updates." & vbLf & _
@@ -107,7 +107,7 @@ Partial Public Class MainSteps
                     ' The box is shown with vbOKOnly, so OK is the only button it offers.
                     If BKgo = vbOK Then
                         ' backup the INPUT file if it exists
-                        mkBkup(FileName, namePrefix, fileNameFULLlocalINPUTS, fileNameFULLbkupINPUTS)
+                        If Not mkBkup(FileName, namePrefix, fileNameFULLlocalINPUTS, fileNameFULLbkupINPUTS) Then Exit Try
                         FileCopy(fullPathFileName_UIrisc5Path, fullPathFileName_RISC5userDirPath)
                         ' copy the default database file into the users "risc5/inputfiles" directory
 

@@ -34,6 +34,33 @@ Public Class ProjectFileTests
         End Using
     End Sub
 
+    ' A user's soil database of an earlier version is backed up to InputFiles\BKUP before the
+    ' shipped one replaces it, so the user's edits are kept in the backup.
+    <Fact>
+    Public Sub StartBacksUpAnOutdatedSoilDatabaseBeforeReplacingIt()
+        Dim inputs = Path.Combine(userDir, "InputFiles")
+        Dim soil = Path.Combine(Directory.CreateDirectory(inputs).FullName, "Soil properties database.XLS")
+        Dim book As NPOI.HSSF.UserModel.HSSFWorkbook
+        Using stream = File.OpenRead(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UIrisc5", "InputFiles", "Soil properties database.XLS"))
+            book = New NPOI.HSSF.UserModel.HSSFWorkbook(stream)
+        End Using
+        book.GetSheet("F&T DB").GetRow(0).GetCell(4).SetCellValue("V1.00")
+        Using stream = File.Create(soil)
+            book.Write(stream)
+        End Using
+
+        Using main = startProgram()
+            Dim backups = Directory.GetFiles(Path.Combine(inputs, "BKUP"))
+            Assert.True(backups.Length = 1, said())
+            Using stream = File.OpenRead(backups(0))
+                Assert.Equal("V1.00", New NPOI.HSSF.UserModel.HSSFWorkbook(stream).GetSheet("F&T DB").GetRow(0).GetCell(4).StringCellValue)
+            End Using
+            Using stream = File.OpenRead(soil)
+                Assert.Equal("V2.00", New NPOI.HSSF.UserModel.HSSFWorkbook(stream).GetSheet("F&T DB").GetRow(0).GetCell(4).StringCellValue)
+            End Using
+        End Using
+    End Sub
+
     ' Job 4: the New button with unsaved changes asks whether to save them; No leaves an empty
     ' project.
     <Fact>
