@@ -353,6 +353,7 @@ NextChem:
             Dim l As Integer
             Dim m As Integer
             Dim checkMatch As Boolean
+            PDNS.numEcoDataMismatches = 0
             If refECOtbPRJ.activated = True Then
                 PDNS.ECOtbVerification.ecoMismatchesData = New ArrayList
                 PDNS.ECOtbVerification.ecoIndexIntoEcoStructure = New ArrayList
