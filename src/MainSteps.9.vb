@@ -257,7 +257,7 @@ Partial Public Class MainSteps
             PD.Step5Risk = True
         Else
             PD.Step5RiskRadioBState = 2
-            Step5Risk.Checked = False
+            PD.Step5Risk = False
         End If
         ' Skips the colour refresh until the form has been activated.
         If MainActivated Then setMainstepsPanelImageColors(Me)
