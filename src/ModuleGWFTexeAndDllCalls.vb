@@ -252,7 +252,7 @@ Module ModuleGWFTexeAndDllCalls
     ''' then reports the outcome in the form's progress list and checks the message file.
     ''' </summary>
     Private Function runDLLorEXEfile(ByRef backCalc As Boolean, ByRef programQW As String, ByRef programDLL As String, ByRef DLLorEXEfirstTemp As String, argStep3dOrStep5 As String, ByRef argStep3d_Me As Step3dGWFT, ByRef argStep5_Me As Step5_CleanupLevels, ByRef exitFlag As Boolean, ByRef myTimer As Timer, ByRef GWFTretYesNoCancel As String) As Boolean
-        Dim retValue As Boolean = False, GWFTdllCallType As String
+        Dim retValue As Boolean = False, GWFTdllCallType As String, runFailed As Boolean = False
         Try
             retValue = False
             ' GWFT.exe is run, then timer.tick is used (every 5000 milliseconds) to check the msgAllOK file for completion of the dos window
@@ -292,7 +292,9 @@ Module ModuleGWFTexeAndDllCalls
                 Dim Fin As String = originalDir & "\GWFT.IN", Fout As String = newCurrentDir & "\GWFT.IN"
                 ' It appears that the .dll file copy should not be necessary if the following line is removed
                 If saveFortranPath("GWFT", Fin) = False Then
-                    Exit Try
+                    runFailed = True
+                    DLLfunctionReturnCode = -1
+                    GoTo reportOutcome
                 End If
                 Dim developmentMode As Boolean
                 developmentMode = False
@@ -301,15 +303,20 @@ Module ModuleGWFTexeAndDllCalls
                 If Mid(ExePath, ExePath.Length - 2, ExePath.Length).ToUpper = "BIN" And developmentMode = False Then
                     ' development code
                     If runDevelopmentCode(GWFTretYesNoCancel, originalDir, newCurrentDir, Fin, Fout, argStep3dOrStep5, argStep3d_Me, argStep5_Me, exitFlag, myTimer, programDLL, programQW, DLLorEXEfirstTemp, GWFTdllCallType) = False Then
-                        Exit Try
+                        runFailed = True
+                        DLLfunctionReturnCode = -1
+                        GoTo reportOutcome
                     End If
                 Else
                     If runInstallationCode(GWFTretYesNoCancel, originalDir, newCurrentDir, Fin, Fout, argStep3dOrStep5, argStep3d_Me, argStep5_Me, exitFlag, myTimer, programDLL, programQW, DLLorEXEfirstTemp, GWFTdllCallType) = False Then
-                        Exit Try
+                        runFailed = True
+                        DLLfunctionReturnCode = -1
+                        GoTo reportOutcome
                     End If
                 End If
                 ' negative error codes are FATAL
 
+reportOutcome:
                 If DLLfunctionReturnCode = -1 Then  ' a -1 code should NOT be used
                     If argStep3dOrStep5.ToUpper = "Step3d".ToUpper Then
                         argStep3d_Me.Visible = True
@@ -364,6 +371,7 @@ Module ModuleGWFTexeAndDllCalls
                 ' form already updated.
                 exitFlag = True
             Catch ex As Exception
+                runFailed = True
                 If argStep3dOrStep5.ToUpper = "Step3d".ToUpper Then
                     argStep3d_Me.ProgressLB.Items.Add("")
                     argStep3d_Me.ProgressLB.Items.Add("Fatal error trying to run function GWFT_DLL_MAIN in GWFT.dll")
@@ -403,7 +411,7 @@ Module ModuleGWFTexeAndDllCalls
                     argStep5_Me.Visible = True
                 End If
             End Try
-            retValue = True
+            retValue = Not runFailed
         Catch ex As Exception
             GlobalCatchMessage("", "ModuleGWFTexeAndDllCalls", "runDLLorEXEfile", ex.Message)
         End Try

@@ -103,6 +103,26 @@ Public Class EngineAndSummaryTests
         Assert.True(messages.Count = 0, said())
     End Sub
 
+    ' Start Simulation with no engine beside the program: the run is reported as not completed,
+    ' Step 3d stays incomplete and the form's controls come back.
+    <Fact>
+    Public Sub GwftMissingEngineIsReportedAsAFailedRun()
+        LoadShippedData()
+        MakeRiverProject()
+        MainSteps.PD.ModelNames = New String() {"River"}
+        MainSteps.ExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
+        MainSteps.TopLevelPath = userDir
+        Using form As New Step3dGWFT
+            form.Show()
+            CType(form.Controls.Find("StartSimulation", True)(0), Button).PerformClick()
+            Assert.Contains("Analysis not completed successfully", CType(form.Controls.Find("ProgressLB", True)(0), ListBox).Items.Cast(Of Object).Select(Function(i) CStr(i)))
+            Assert.True(CType(form.Controls.Find("StartSimulation", True)(0), Button).Enabled)
+            Assert.False(CType(form.Controls.Find("ViewResultsButton", True)(0), Button).Enabled)
+        End Using
+        Assert.False(MainSteps.PD.Step_3d_complete)
+        Assert.Equal(1, messages.Count)
+    End Sub
+
     ' The backward pass of a clean-up: the targets the clean-up pass left in backcalc.dat become
     ' source concentrations (target x DF) that readBackcalculationDataFile takes into Step 3.
     <Fact>
