@@ -272,9 +272,9 @@ Partial Module ModuleGlobalFuncs
                         PDNS.CHEM.Chem_uptakeToxicityOrg(ChemIndex, indexUptake).Add(PDNS.ECO_TOX(indexUptake).Eco_dataPacketsStr(tempIndex, 0 + minColumn)(0))
                         PDNS.CHEM.Chem_uptakeToxicityOrg(ChemIndex, indexUptake).Add(PDNS.ECO_TOX(indexUptake).Eco_dataPacketsStr(tempIndex, 0 + minColumn)(1))
                     ElseIf found = False Then
-                        ' This branch checks only readingFromFileFlag. When reading from a file,
-                        ' the working entry keeps whatever was assigned above.
-                        If Not (readingFromFileFlag) Then
+                        ' When reading from a file without rebuilding the panels, the working
+                        ' entry keeps whatever was assigned above.
+                        If Not (readingFromFileFlag) Or PD.needToCreateLBUptakesToxicityPanels = True Then
                             PDNS.CHEM.Chem_uptakeToxicity(ChemIndex, indexUptake) = New ArrayList
                             PDNS.CHEM.Chem_uptakeToxicity(ChemIndex, indexUptake).Capacity = 3
                             PDNS.CHEM.Chem_uptakeToxicity(ChemIndex, indexUptake).Add(PDNS.CHEM.Chem_CASnumbers(ChemIndex))
