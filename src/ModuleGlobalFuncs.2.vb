@@ -68,6 +68,7 @@ readAllSWQcriteriaData_Exit:
         Dim worksheetName As String
 
         readEcoReceptorDBFile = False
+        Dim closeWkb As Boolean = False
 
         Dim tmp_CI As System.Globalization.CultureInfo
         tmp_CI = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -96,6 +97,7 @@ readAllSWQcriteriaData_Exit:
 
                 Exit Function
             End If
+            closeWkb = (flag = "Reload")
 
             worksheetName = "Eco Receptor DB"
             sEXLinit.EXLsheet = sEXLinit.EXLwkb.Worksheets(worksheetName)
@@ -115,12 +117,20 @@ readAllSWQcriteriaData_Exit:
                 ' Alerts are turned off first so closing the workbook raises no Excel dialog.
                 sEXLinit.EXLapp.DisplayAlerts = False
                 GFcloseMyWorkbook(sEXLinit, False)
+                closeWkb = False
             End If
 
             readEcoReceptorDBFile = True
         Catch ex As Exception
             GlobalCatchMessage("", "MainSteps", "readEcoReceptorDBFile", ex.Message)
         Finally
+            If closeWkb Then
+                Try
+                    sEXLinit.EXLapp.DisplayAlerts = False
+                    GFcloseMyWorkbook(sEXLinit, False)
+                Catch ex As Exception
+                End Try
+            End If
             ' This handles the problem of CultureInfo("en-US") [needed to translate properly] disallowing the drive names
             '  for the project file to be given in the local CultureInfo
             ' Beginning 09-24-2010
@@ -138,6 +148,7 @@ readAllSWQcriteriaData_Exit:
         Dim worksheetName As String
 
         readReceptorDB_MC = False
+        Dim closeWkb As Boolean = False
 
         Dim tmp_CI As System.Globalization.CultureInfo
         tmp_CI = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -162,6 +173,7 @@ readAllSWQcriteriaData_Exit:
 
                 Exit Function
             End If
+            closeWkb = (flag = "Reload")
 
             ' Only 0 and 1 are handled. The value picks both the sheet here and the target array
             ' below, so the two If chains must stay in step.
@@ -188,12 +200,20 @@ readAllSWQcriteriaData_Exit:
                 PDNS.TDS(1) = TimeDateStamp(workbookFullPath)
                 sEXLinit.EXLapp.DisplayAlerts = False
                 GFcloseMyWorkbook(sEXLinit, False)
+                closeWkb = False
             End If
 
             readReceptorDB_MC = True
         Catch ex As Exception
             GlobalCatchMessage("", "MainSteps", "readReceptorDB_MC", ex.Message)
         Finally
+            If closeWkb Then
+                Try
+                    sEXLinit.EXLapp.DisplayAlerts = False
+                    GFcloseMyWorkbook(sEXLinit, False)
+                Catch ex As Exception
+                End Try
+            End If
             ' This handles the problem of CultureInfo("en-US") [needed to translate properly] disallowing the drive names
             '  for the project file to be given in the local CultureInfo
             ' Beginning 09-24-2010
@@ -211,6 +231,7 @@ readAllSWQcriteriaData_Exit:
         Dim worksheetName As String
 
         readFandTDB = False
+        Dim closeWkb As Boolean = False
 
         Dim tmp_CI As System.Globalization.CultureInfo
         tmp_CI = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -234,6 +255,7 @@ readAllSWQcriteriaData_Exit:
             If Not openWithPassword("ProgramLoc = " & Str(programLoc), sEXLinit, workbookFullPath, "") Then
                 Exit Function
             End If
+            closeWkb = (flag = "Reload")
 
             worksheetName = "F&T DB"
             sEXLinit.EXLsheet = sEXLinit.EXLwkb.Worksheets(worksheetName)
@@ -248,12 +270,20 @@ readAllSWQcriteriaData_Exit:
                 PDNS.TDS(4) = TimeDateStamp(workbookFullPath)
                 sEXLinit.EXLapp.DisplayAlerts = False
                 GFcloseMyWorkbook(sEXLinit, False)
+                closeWkb = False
             End If
 
             readFandTDB = True
         Catch ex As Exception
             GlobalCatchMessage("", "MainSteps", "readFandTDB", ex.Message)
         Finally
+            If closeWkb Then
+                Try
+                    sEXLinit.EXLapp.DisplayAlerts = False
+                    GFcloseMyWorkbook(sEXLinit, False)
+                Catch ex As Exception
+                End Try
+            End If
             ' This handles the problem of CultureInfo("en-US") [needed to translate properly] disallowing the drive names
             '  for the project file to be given in the local CultureInfo
             ' Beginning 09-24-2010
@@ -345,24 +375,27 @@ readAllSWQcriteriaData_Exit:
                 ofp = RISC5userDirPath & "\" & dirName & fname
 
                 ' open the binary file for output and write the data
-                Dim lStream As New IO.FileStream(ofp, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+                Dim lStream As New IO.FileStream(ofp, IO.FileMode.Create, IO.FileAccess.Write)
                 Dim lWriter As New IO.BinaryWriter(lStream)
-                lWriter.BaseStream.Seek(0, IO.SeekOrigin.Begin)
+                Try
+                    lWriter.BaseStream.Seek(0, IO.SeekOrigin.Begin)
 
-                With PD.theFiles(indexTheFiles).oneFile(fileNum)
-                    ' A file entry with no data still produces an empty file on disk.
-                    If Not .data Is Nothing Then
-                        ' write the data to disk.
-                        Dim i As Integer
-                        For i = 0 To UBound(.data)
-                            lWriter.Write((.data(i)))
-                        Next
-                    End If
-                End With
+                    With PD.theFiles(indexTheFiles).oneFile(fileNum)
+                        ' A file entry with no data still produces an empty file on disk.
+                        If Not .data Is Nothing Then
+                            ' write the data to disk.
+                            Dim i As Integer
+                            For i = 0 To UBound(.data)
+                                lWriter.Write((.data(i)))
+                            Next
+                        End If
+                    End With
 
-                ' close the file
-                lWriter.Close()
-                lStream.Close()
+                Finally
+                    ' close the file
+                    lWriter.Close()
+                    lStream.Close()
+                End Try
             Next
 
             keepGoing = True
@@ -423,23 +456,26 @@ readAllSWQcriteriaData_Exit:
                         ofp = RISC5userDirPath & "\" & fileNamePrefix & fname
 
                         ' open the binary file for output and write the data
-                        Dim lStream As New IO.FileStream(ofp, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+                        Dim lStream As New IO.FileStream(ofp, IO.FileMode.Create, IO.FileAccess.Write)
                         Dim lWriter As New IO.BinaryWriter(lStream)
-                        lWriter.BaseStream.Seek(0, IO.SeekOrigin.Begin)
+                        Try
+                            lWriter.BaseStream.Seek(0, IO.SeekOrigin.Begin)
 
-                        With PD.theFiles(indexTheFiles).oneFile(i)
-                            If Not .data Is Nothing Then
-                                ' write the data to disk.
-                                Dim j As Integer
-                                For j = 0 To UBound(.data)
-                                    lWriter.Write((.data(j)))
-                                Next
-                            End If
-                        End With
+                            With PD.theFiles(indexTheFiles).oneFile(i)
+                                If Not .data Is Nothing Then
+                                    ' write the data to disk.
+                                    Dim j As Integer
+                                    For j = 0 To UBound(.data)
+                                        lWriter.Write((.data(j)))
+                                    Next
+                                End If
+                            End With
 
-                        ' close the file
-                        lWriter.Close()
-                        lStream.Close()
+                        Finally
+                            ' close the file
+                            lWriter.Close()
+                            lStream.Close()
+                        End Try
                     Next
 
                     Dim messageToUser As String

@@ -87,6 +87,8 @@ Public Class ProjectFileTests
             main.tbProjectDesc.Text = "Former fuel depot"
             Dim result = Path.Combine(MainSteps.fortranOutFwdStep3Dir, "GWFT.OUT")
             File.WriteAllText(result, "step 3 result")
+            Dim graph = Path.Combine(MainSteps.fortranOutFwdStep3Dir, "GWFT.GRF")
+            File.WriteAllText(graph, "step 3 graph")
 
             Dim prj = Path.Combine(ModuleGlobalVariables.ProjectPath, "Fuel depot.PRJ")
             Assert.True(main.write_prj_bin_file(prj), said())
@@ -97,6 +99,8 @@ Public Class ProjectFileTests
             Assert.Equal("", main.tbProjectDesc.Text)
             Assert.False(MainSteps.PD.Step_1_complete)
             File.Delete(result)
+            ' A later run left a longer graph; the project's own one replaces it whole.
+            File.WriteAllText(graph, "a later and longer step 3 graph")
             main.read_prj_bin_file(prj)
 
             Assert.True(messages.Count = 0, said())
@@ -109,6 +113,7 @@ Public Class ProjectFileTests
             Next
             Assert.Equal(chosen, inUse)
             Assert.Equal("step 3 result", File.ReadAllText(result))
+            Assert.Equal("step 3 graph", File.ReadAllText(graph))
         End Using
     End Sub
 
