@@ -19,10 +19,10 @@ Partial Module ModuleGlobalFuncs
             'Open and read the EXCEL file that contains the chemical identifiers and their property categories ----
             If PD.CHEMtbPRJ.numChemsActive > 0 Then
                 ix = PD.CHEMtbPRJ.numChemsActive
-                ' A load failure only shows a message; the function carries on with whatever CHEM
-                ' holds.
+                ' A load failure shows a message and the function returns False.
                 If Not LoadChemical_DBdata(PDNS.XLS_ChemicalDB, PDNS.CHEM) Then
                     MsgBox("Error loading chemical data into internal EXCEL database structure")
+                    Exit Function
                 End If
             Else
                 MsgBox("This file does not contain at least the Step1 data.")
@@ -91,9 +91,9 @@ Partial Module ModuleGlobalFuncs
                 iX = False
                 'Loop over the number of EXCEL chemical names and count all the equal
                 For i = 0 To PDNS.CHEM.Chem_totalCount - 1
-                    ' Names are compared ignoring case, and only the first Chem_totalCount entries
-                    ' are scanned.
-                    If PD.CHEMtbPRJ.chemNamesActive(j).ToUpper = PDNS.CHEM.Chem_names(i).ToUpper Then
+                    ' Names are compared case-sensitively, as in the mapping, and only the first
+                    ' Chem_totalCount entries are scanned.
+                    If PD.CHEMtbPRJ.chemNamesActive(j) = PDNS.CHEM.Chem_names(i) Then
                         iX = True
                         Exit For
                     End If
@@ -256,8 +256,9 @@ Partial Module ModuleGlobalFuncs
                 '--------------------------------------------------------------------------------------------
                 'Load chemicals from EXCEL file to PD.XLS_chemical_Database*********************************
                 If Not LoadChemical_DBdata(PDNS.XLS_ChemicalDB, PDNS.CHEM) Then
-                    ' Only a message is shown; the loop goes on with the next chemical.
+                    ' A message is shown and the remaining chemicals are not inserted.
                     MsgBox("Error loading chemical data into internal EXCEL database structure")
+                    Exit Function
                 End If
 
                 xlApp.EXLapp.ScreenUpdating = True
@@ -354,6 +355,7 @@ Partial Module ModuleGlobalFuncs
                 'Load chemicals from EXCEL file to PD.XLS_chemical_Database*********************************
                 If Not LoadChemical_DBdata(PDNS.XLS_ChemicalDB, PDNS.CHEM) Then
                     MsgBox("Error loading chemical data into internal EXCEL database structure")
+                    Exit Function
                 End If
 
             Next i
