@@ -37,10 +37,10 @@ Partial Module ModuleGlobalFuncs
                     'find matches between RecDBandMC_variableNames() (intermed(text based)RECOUTPUTspreadsheetDATABASE 
                     ' or intermed(text based)RECOUTPUTspreadsheetDATABASEMC) and the receptor being examined
                     For varind = 0 To MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_variableNames.GetUpperBound(0)
-                        ' This comparison is case-sensitive, while the mismatch check compares in
-                        ' upper case. An index entry with no exact match keeps the 0 that ReDim
+                        ' This comparison is in upper case, as in the mismatch check. An index
+                        ' entry with no match keeps the 0 that ReDim
                         ' gave it.
-                        If MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).receptorNamesInUse(recind) = MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_variableNames(varind) Then
+                        If MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).receptorNamesInUse(recind).ToUpper = MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_variableNames(varind).ToUpper Then
                             If argRDBorRDBMC = 0 Then
                                 MainSteps.PDNS.indextbIntoRecDB(recind) = varind
                                 For recDBMCind = 0 To MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_Row_Count - 1
@@ -57,13 +57,13 @@ Partial Module ModuleGlobalFuncs
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(2) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 2)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(3) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 3)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(4) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 4)
-                                    MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(5) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 1)
+                                    MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(5) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 5)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(0) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 0)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(1) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 1)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(2) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 2)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(3) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 3)
                                     MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(4) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 4)
-                                    MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(5) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 1)
+                                    MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_dataPacketsStr(recDBMCind, varind)(5) = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).LBpanels(recind).data(recDBMCind, 5)
                                 Next recDBMCind
                             End If
                         End If
@@ -230,11 +230,11 @@ Partial Module ModuleGlobalFuncs
             For ind = 0 To numrecDBMNameMismatches - 1
                 var_name = Trim(CStr(MainSteps.PDNS.RecDBMCtbVerification(argRDBorRDBMC).recDBMCmismatchesPRJ(ind)))
                 EExists = False
-                ' Exact, case-sensitive match of the trimmed name. After Exit For, indbase stays
-                ' on the matching receptor and selects the LBpanels entry written at row 250, so
-                ' nothing may change indbase between here and that loop.
+                ' Case-sensitive match of the trimmed name against the trimmed project names. After
+                ' Exit For, indbase stays on the matching receptor and selects the LBpanels entry
+                ' written at row 250, so nothing may change indbase between here and that loop.
                 For indbase = 0 To MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).numReceptorsInUse - 1 '0 based array
-                    If var_name = MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).receptorNamesInUse(indbase) Then
+                    If var_name = Trim(MainSteps.PD.RecDBMCtbPRJ(argRDBorRDBMC).receptorNamesInUse(indbase)) Then
                         EExists = True
                         Exit For 'break out on finding a match
                     End If
@@ -280,7 +280,7 @@ Partial Module ModuleGlobalFuncs
                         ' skipped per data row. Example: first data row 5 with row 7 blank gives
                         ' DBrow 0→5, 1→6, 2→8, 3→9.
                         EXLrowDeltaCalc = MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_data_first_row + DBrow + offset
-                        unitname = Trim(MainSteps.PDNS.XLS_ReceptorDBMC(EXLrowDeltaCalc, MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_col))
+                        unitname = Trim(If(argRDBorRDBMC = 0, MainSteps.PDNS.XLS_ReceptorDB, MainSteps.PDNS.XLS_ReceptorDBMC)(EXLrowDeltaCalc, MainSteps.PD.RDBMC(argRDBorRDBMC).RecDBandMC_units_first_col))
                         If unitname = "" Then 'consider this a blank line and skip it
                             offset = offset + 1
                             EXLrowDeltaCalc = EXLrowDeltaCalc + 1

@@ -84,6 +84,11 @@ Public Class ProjectFileTests
         Using main = startWithDatabases()
             Dim chosen = chooseTwoChemicals()
             MainSteps.PD.Step_1_complete = True
+            Assert.True(ModuleGlobalFuncs.ReadEXCELsheets(True, True, True, False, False, False), said())
+            For Each sheet As Integer In {0, 1}
+                RDBorRDBMC = sheet
+                Assert.True(ModuleGlobalFuncs.DescriptionsSetsMatch(), said())
+            Next
             main.tbProjectDesc.Text = "Former fuel depot"
             Dim result = Path.Combine(MainSteps.fortranOutFwdStep3Dir, "GWFT.OUT")
             File.WriteAllText(result, "step 3 result")
@@ -114,6 +119,8 @@ Public Class ProjectFileTests
             Assert.Equal(chosen, inUse)
             Assert.Equal("step 3 result", File.ReadAllText(result))
             Assert.Equal("step 3 graph", File.ReadAllText(graph))
+            ' The adult's body weight keeps its Monte Carlo reference.
+            Assert.Equal("EPA (2014)", MainSteps.PD.RDBMC(1).RecDBandMC_dataPacketsStr(0, 0)(5))
         End Using
     End Sub
 
