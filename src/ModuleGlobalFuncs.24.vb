@@ -119,7 +119,11 @@ Partial Module ModuleGlobalFuncs
                     ' each later row reads panel row (row - numMissing), so the panel holds only
                     ' the non-blank rows packed together. For example, if sheet rows 0 to 2 have
                     ' row 1 blank, sheet row 2 takes panel row 1.
-                    strData = Trim(PDNS.XLS_ReceptorDBMC(XLrow, PD.RDBMC(irec).RecDBandMC_units_first_col))
+                    If argRDBorRDBMC = 0 Then
+                        strData = Trim(PDNS.XLS_ReceptorDB(XLrow, PD.RDBMC(irec).RecDBandMC_units_first_col))
+                    Else
+                        strData = Trim(PDNS.XLS_ReceptorDBMC(XLrow, PD.RDBMC(irec).RecDBandMC_units_first_col))
+                    End If
                     If strData = "" Then
                         numMissing = numMissing + 1
                         GoTo nextRow
@@ -182,7 +186,6 @@ nextRow:
                 End If
 
                 theLabel = PD.RDBMC(irec).RecDBandMC_variables_first_col_Alpha & Trim(Str(PD.RDBMC(irec).RecDBandMC_variables_first_row)) & ":" & PD.RDBMC(irec).RecDBandMC_variables_last_col_Alpha & Trim(Str(PD.RDBMC(irec).RecDBandMC_variables_last_row))
-                PDNS.XLS_ReceptorDB(PD.RDBMC(irec).RecDBandMC_variables_label_row, newcol + 1) = theLabel
 
                 If argRDBorRDBMC = 0 Then
                     PDNS.XLS_ReceptorDB(PD.RDBMC(irec).RecDBandMC_variables_label_row, newcol + 1) = theLabel
@@ -493,8 +496,8 @@ Line999:
                 ' Rows 0 through GetUpperBound - 1 are used, so the last entry of Soil_rowNames is
                 ' not copied into paramDesc.
                 SOILtbPRJ.numLBrows = SOILDB.Soil_rowNames.GetUpperBound(0) ' dimension out 1 less than the index of Upperbound dimension index
-                ' Every soil's panel is sized from soil 0's highestIndex. A soil with a higher
-                ' highestIndex overruns its panel, and the Catch then returns False.
+                ' numLBcols is taken from soil 0's highestIndex. A soil with a higher
+                ' highestIndex gets a panel wide enough for its own columns.
                 SOILtbPRJ.numLBcols = SOILDB.Soil_dataPacketsFlags(0).highestIndex + 1 ' same as dimension out 1 less than the index of Upperbound dimension 
 
 
@@ -511,7 +514,7 @@ Line999:
 
                     SOILtbPRJ.soilNamesInUse(si) = SOILDB.Soil_Types(si)
 
-                    ReDim SOILtbPRJ.LBpanels(si).data(SOILtbPRJ.numLBrows - 1, SOILtbPRJ.numLBcols - 1)
+                    ReDim SOILtbPRJ.LBpanels(si).data(SOILtbPRJ.numLBrows - 1, Math.Max(SOILtbPRJ.numLBcols, SOILDB.Soil_dataPacketsFlags(si).highestIndex + 1) - 1)
 
                     If use_dataPacketsStrFlag Then
                         For j = 0 To SOILtbPRJ.numLBrows - 1
