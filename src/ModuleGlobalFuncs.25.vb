@@ -133,10 +133,10 @@ abort:
                 soilMismatchName = Trim(MainSteps.PDNS.SOILtbVerification.soilMismatchesPRJ(m))
                 reset = False
                 For prj_index = 0 To MainSteps.PD.SOILTest.SOILDBuniquePRJ.Soil_Types.GetUpperBound(0)
-                    ' Exact, case-sensitive match of the trimmed name against the project list. If
+                    ' Case-sensitive match of the trimmed name against the trimmed project names. If
                     ' nothing matches, the function shows a message and aborts, and any soils
                     ' already saved stay in the file.
-                    If (soilMismatchName = MainSteps.PD.SOILTest.SOILDBuniquePRJ.Soil_Types(prj_index)) Then
+                    If (soilMismatchName = Trim(MainSteps.PD.SOILTest.SOILDBuniquePRJ.Soil_Types(prj_index))) Then
                         reset = True
                         Exit For
                     End If
