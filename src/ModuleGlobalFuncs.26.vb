@@ -137,7 +137,7 @@ Partial Module ModuleGlobalFuncs
 SkipMin:
                 ' The max cell accepts only a number or BIG_NUMBER, which becomes 1.0E+32;
                 ' non-numeric is not allowed here, and blank or other text stops the read.
-                minStr = MainSteps.PDNS.XLS_ChemicalSpecific(CS_numLocations, Chemical_Specific_max_col)
+                minStr = Trim(MainSteps.PDNS.XLS_ChemicalSpecific(CS_numLocations, Chemical_Specific_max_col))
                 If Not myIsNumeric(minStr) Then
                     If minStr = "BIG_NUMBER" Then
                         MainSteps.PDNS.CS.Max(j2) = 1.0E+32

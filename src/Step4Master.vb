@@ -440,7 +440,7 @@ finale:
                 End If
 
                 'Max
-                cellValue = MainSteps.PDNS.XLS_PlantUptake(row, Plant_Uptake_max_col)
+                cellValue = Trim(MainSteps.PDNS.XLS_PlantUptake(row, Plant_Uptake_max_col))
                 If Not myIsNumeric(cellValue) Then
                     ' BIG_NUMBER stands for an effectively unbounded maximum (1E+32). A blank Max
                     ' cell stops the read.
