@@ -63,7 +63,7 @@ Partial Module ModuleGlobalFuncs
                 ' Val reads the leading number of the raw cell with a period as the decimal
                 ' separator, whatever the thread culture.
                 PDNS.ECO_CS.Min(c) = Val(PDNS.XLS_ChemicalSpecificEco(r, Chemical_Specific_Eco_min_col))
-minSkip:        s = PDNS.XLS_ChemicalSpecificEco(r, Chemical_Specific_Eco_max_col)
+minSkip:        s = Trim(PDNS.XLS_ChemicalSpecificEco(r, Chemical_Specific_Eco_max_col))
                 If myIsNumeric(s) = False Then
                     ' BIG_NUMBER gives 1.0E+32 as the maximum. A blank or any other text stops
                     ' loading with False.
