@@ -36,9 +36,9 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
                         ' and never replaced by -1.
                         If (PDNS.CHEM.Chem_variableNames(CI_D).ToUpper = "CAS") Then
                             SW.WriteLine("'{0}',      '{1}',  '{2}  ({3})'", PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0), PDNS.CHEM.Chem_variableNames(CI_D), PDNS.CHEM.Chem_parameterNames(CI_D), PDNS.CHEM.Chem_units(CI_D))
-                        ElseIf (PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0).ToUpper = "ND" Or PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0).ToUpper = "NA" Or _
+                        ElseIf (PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0) Is Nothing OrElse (PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0).ToUpper = "ND" Or PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0).ToUpper = "NA" Or _
                                 PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0).ToUpper = "USE KOW" Or PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0).ToUpper = Nothing Or _
-                                Trim(PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0)).ToUpper = "") Then
+                                Trim(PDNS.CHEM.Chem_dataPacketsStr(i_k, CI_D)(0)).ToUpper = "")) Then
                             '-- ND, NA, "Use KOW" or empty values are written to the .prj file as -1
                             SW.WriteLine("{0},      '{1}',  '{2}  ({3})'", -1, PDNS.CHEM.Chem_variableNames(CI_D), PDNS.CHEM.Chem_parameterNames(CI_D), PDNS.CHEM.Chem_units(CI_D))
                             If AllCasAreNull = True Then
@@ -69,7 +69,7 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
                             If degTempStr.ToUpper = "NA" Or degTempStr.ToUpper = "ND" Then
                                 degTempStr = "0"
                             Else                                '-- check to see if the number from the *.prj file (stored in the PD object) has a comma as a thousands separator
-                                If numberContainsComma(degTempStr, "The degradation rate for chemical " & PDNS.CHEM.Chem_names(i_k) & vbLf & "  parameter --- " & PDNS.CHEM.Chem_parameterNames(CLIST_D)) = True Then
+                                If numberContainsComma(degTempStr, "The degradation rate for chemical " & PDNS.CHEM.Chem_names(i_k) & vbLf & "  parameter --- " & PD.DegradationDescriptions(PDNS.CHEM.Chem_variableNames.GetUpperBound(0) + 1 + CLIST_DEG)) = True Then
                                     Exit Function
                                 End If
                             End If
@@ -130,8 +130,8 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
             Dim FNameIn As String = directoryOut & "\logfileStep3D.log"
             Dim FNameOut As String = directoryOut & "\logfileStep3D.txt"
             '-- first copy logfileStep3D.log to logfileStep3D.txt, then open logfileStep3D.log and write it to the listBox
-            FileCopy(FNameIn, FNameOut)
             If IO.File.Exists(FNameIn) Then
+                FileCopy(FNameIn, FNameOut)
                 Dim FS3d As New System.IO.FileStream(FNameIn, IO.FileMode.Open)
                 Dim SR3d As New System.IO.StreamReader(FS3d)
                 ' Blank entries before and after the log separate it from other list box lines.
@@ -232,6 +232,8 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
         myProcess.Start()
     End Sub
 
+    Private globalCatchAddingUserData As Boolean = False
+
     '*********************************************
     '-- pass details of moduleName, functionName, and Ex.Message
     '-- this sub is executed in the CATCH statement of all functions and subs
@@ -258,10 +260,15 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
             MessageErrBox = MessageErrBox & "RISC5 version = " & VersionNumberLong & PD.myUserData.userSystemCode
             ' An error inside getMyUserData is reported through this same sub before this box
             ' appears.
-            If AddUserDataToGlobalErrorRoutine = True Then
+            If AddUserDataToGlobalErrorRoutine = True AndAlso Not globalCatchAddingUserData Then
                 Dim FileName As String
                 Dim MessageTmp As String
-                getMyUserData(FileName, MessageTmp, True)
+                globalCatchAddingUserData = True
+                Try
+                    getMyUserData(FileName, MessageTmp, True)
+                Finally
+                    globalCatchAddingUserData = False
+                End Try
                 MessageErrBox = MessageErrBox & vbLf & vbLf & MessageTmp
             End If
 
@@ -355,9 +362,8 @@ Partial Module ModuleGlobalFuncs              ' file -- ModuleGlobalFuncs.bas
                 ' The value therefore has to end in a backslash for the file test to succeed.
                 excelExeParentPath = RegValue(Microsoft.Win32.RegistryHive.LocalMachine, "Software\Microsoft\Windows\CurrentVersion\App Paths\excel.exe", "path", excelExeParentPathVariableType)
                 Dim excelExeFullPath As String = excelExeParentPath & "excel.exe"
-                ' This path has no drive letter, so File.Exists resolves it against the current
-                ' directory.
-                Dim excelExeFullPathTemp86 As String = "Program Files (x86)\Microsoft Office\Office14\Excel.exe"
+                ' This path is rooted at the system drive (SystemDrive, e.g. "C:").
+                Dim excelExeFullPathTemp86 As String = Environment.GetEnvironmentVariable("SystemDrive") & "\Program Files (x86)\Microsoft Office\Office14\Excel.exe"
                 If IO.File.Exists(excelExeFullPath) = True Then
                     '-- get the Excel program name and version number from the file -- version 14.0.4734.1000 for Office 2010
                     Dim ExcelInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(excelExeFullPath)
