@@ -307,8 +307,10 @@ Partial Module ModuleGlobalFuncs
                 If cellStrRange = "-" And labelUpper <> "FOOTNOTES" Then
                     MsgBox("Range value of  " & "'" & cellStrRange & "'" & "  is invalid for header label  " & "'" & label & "'" & vbLf & "Please correct database entry by inserting valid range entry")
                     Exit Try
-                ElseIf cellStrRange <> "-" And cellStrRange.ToUpper <> "None".ToUpper And cellStrRange IsNot Nothing Then
-                    Call ParseRange(label, cellStrRange, rowTop, colLeft, rowBottom, colRight, colLeftAlpha, colRightAlpha)
+                ElseIf cellStrRange <> "-" And cellStrRange.ToUpper <> "None".ToUpper And cellStrRange IsNot Nothing And cellStrRange <> "" Then
+                    If Not ParseRange(label, cellStrRange, rowTop, colLeft, rowBottom, colRight, colLeftAlpha, colRightAlpha) Then
+                        Exit Try
+                    End If
                 Else
                     If cellStrRange = "-" Or cellStrRange.ToUpper = "None".ToUpper Or BlankCellOKflag Then
                         ' "None", or "-" for FOOTNOTES, yields an empty range. With rowTop 0 and
@@ -370,8 +372,10 @@ Partial Module ModuleGlobalFuncs
                 If cellStrRange = "-" And labelUpper <> "FOOTNOTES" Then
                     MsgBox("Range value of  " & "'" & cellStrRange & "'" & "  is invalid for header label  " & "'" & label & "'" & vbLf & "Please correct database entry by inserting valid range entry")
                     Exit Try
-                ElseIf cellStrRange <> "-" And cellStrRange.ToUpper <> "None".ToUpper And cellStrRange IsNot Nothing Then
-                    Call ParseRange(label, cellStrRange, rowTop, colLeft, rowBottom, colRight, colLeftAlpha, colRightAlpha)
+                ElseIf cellStrRange <> "-" And cellStrRange.ToUpper <> "None".ToUpper And cellStrRange IsNot Nothing And cellStrRange <> "" Then
+                    If Not ParseRange(label, cellStrRange, rowTop, colLeft, rowBottom, colRight, colLeftAlpha, colRightAlpha) Then
+                        Exit Try
+                    End If
                 Else
                     If cellStrRange = "-" Or cellStrRange.ToUpper = "None".ToUpper Or BlankCellOKflag Then
                         rowTop = 0
@@ -452,8 +456,8 @@ Partial Module ModuleGlobalFuncs
     Public Function readBackcalculationDataFile() As Boolean
         Dim modelIndex As Integer
         Dim buffer As String
-        Dim fs As FileStream
-        Dim s As StreamReader
+        Dim fs As FileStream = Nothing
+        Dim s As StreamReader = Nothing
         Dim fName As String
         Dim fExists As Boolean
         Dim i As Integer
@@ -530,6 +534,9 @@ Partial Module ModuleGlobalFuncs
         Catch ex As Exception
             GlobalCatchMessage("", "ModuleGlobalFuncs", "readBackcalculationDataFile", ex.Message)
 
+        Finally
+            If s IsNot Nothing Then s.Close()
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Function
 End Module
