@@ -170,7 +170,7 @@ Partial Module ModuleGlobalFuncs
 
             ReadGRFfileData = False
 
-            FS = New FileStream(filename, FileMode.Open)
+            FS = New FileStream(filename, FileMode.Open, FileAccess.Read)
             SR = New StreamReader(FS)
 
             Call GetLineParts(False, lineCount, itm, SR, parts, delimiters)
@@ -243,8 +243,7 @@ Partial Module ModuleGlobalFuncs
 
                 ReDim newGRFfileData.GRFfileDataArray(i).Yvalues(newGRFfileData.NumDataPointsPerSet)
                 For j = 0 To newGRFfileData.NumDataPointsPerSet - 1
-                    Call GetLineParts(True, lineCount, itm, SR, parts, delimiters)
-                    If Not myIsNumeric(parts(0)) Then
+                    If Not GetLineParts(True, lineCount, itm, SR, parts, delimiters) OrElse Not myIsNumeric(parts(0)) Then
                         MsgBox("Invalid data on line " & Str(lineCount) & ": " & vbLf & itm & Chr(10) & " Expected numeric for 'Data point'")
                         SR.Close() : FS.Close()
                         Exit Function
@@ -282,6 +281,8 @@ Partial Module ModuleGlobalFuncs
             ReadGRFfileData = True
         Catch exError As Exception
             GlobalCatchMessage("", "ModuleGlobalFuncs", "ReadGRFfileData", exError.Message)
+            If SR IsNot Nothing Then SR.Close()
+            If FS IsNot Nothing Then FS.Close()
         End Try
 
     End Function
