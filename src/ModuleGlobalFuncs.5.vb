@@ -51,7 +51,7 @@ Partial Module ModuleGlobalFuncs
                     If X > 0 Then
                         Y = Log10(X)
                         ' location of first sig fig in X
-                        ORDER = CInt(Abs(Y))
+                        ORDER = CInt(-Y)
                         ' shift X so that all sig figs are greater than 1
                         ' and round the value so that decimal point
                         ' is one space past the last significant figure
@@ -69,7 +69,7 @@ Partial Module ModuleGlobalFuncs
                         X = -X
                         Y = Log10(X)
                         ' location of first sig fig in X
-                        ORDER = CInt(Abs(Y))
+                        ORDER = CInt(-Y)
                         ' shift X so that all sig figs are greater than 1
                         ' and round the value so that decimal point
                         ' is one space past the last significant figure
@@ -344,7 +344,7 @@ Partial Module ModuleGlobalFuncs
             ' The first call reads the bounds and initial parameters from the workbook. Later
             ' calls only resize the arrays to match the names that are already loaded.
             If PDNS.CHEM.needToRead_Chem_DB_names Then
-                If ReadFromDB_AllDataBounds(PDNS.XLS_ChemicalDB, PDNS.DB, project_fullPath_RISC_Chem_Properties_Database, "Chemical DB", True) AndAlso Not ReadFromDB_InitialChemicalParameters_PRJ(PDNS.XLS_ChemicalDB, PDNS.CHEM, PDNS.DB) Then
+                If Not ReadFromDB_AllDataBounds(PDNS.XLS_ChemicalDB, PDNS.DB, project_fullPath_RISC_Chem_Properties_Database, "Chemical DB", True) OrElse Not ReadFromDB_InitialChemicalParameters_PRJ(PDNS.XLS_ChemicalDB, PDNS.CHEM, PDNS.DB) Then
                     Exit Function
                 End If
                 ' Cleared here so that later calls take the resize branch instead of reading the
@@ -380,7 +380,7 @@ Partial Module ModuleGlobalFuncs
             Dim sheetName As String = "Chemical DB"
             ' This reads into the DB_XLS argument rather than PDNS.DB, and it reads the workbook
             ' on every call.
-            If ReadFromDB_AllDataBounds(PDNS.XLS_ChemicalDB, DB_XLS, project_fullPath_RISC_Chem_Properties_Database, "Chemical DB", True) AndAlso Not ReadFromDB_InitialChemicalParameters_XLS(PDNS.XLS_ChemicalDB, DB_XLS) Then
+            If Not ReadFromDB_AllDataBounds(PDNS.XLS_ChemicalDB, DB_XLS, project_fullPath_RISC_Chem_Properties_Database, "Chemical DB", True) OrElse Not ReadFromDB_InitialChemicalParameters_XLS(PDNS.XLS_ChemicalDB, DB_XLS) Then
                 Exit Function
             End If
             getChemDataBoundsXLS = True
