@@ -78,7 +78,7 @@ Partial Module ModuleGlobalFuncs
             For col = PDNS.DB.Sheet_keys_first_col To PDNS.DB.Sheet_keys_last_col
                 ' Progress percent over the key columns: with first 3 and last 13, column 8 gives
                 ' 50.
-                SheetReadProgress1.ProgressBar1.Value = CInt(100 * (col - PDNS.DB.Sheet_keys_first_col) / (PDNS.DB.Sheet_keys_last_col - PDNS.DB.Sheet_keys_first_col))
+                SheetReadProgress1.ProgressBar1.Value = CInt(100 * (col - PDNS.DB.Sheet_keys_first_col) / Max(1, PDNS.DB.Sheet_keys_last_col - PDNS.DB.Sheet_keys_first_col))
                 dataPacketStr = Trim(tEXLeco.EXLsheet.Cells(PDNS.DB.Sheet_keys_first_row, col).value)
                 ' Store information for first dataPacketName:
                 If dataPacketStr.ToUpper = Chem_Eco_sheet_dataPacketNames(0).ToUpper Then
@@ -157,7 +157,7 @@ Partial Module ModuleGlobalFuncs
             j = -1
 
             For col = PDNS.DB.Sheet_keys_first_col To PDNS.DB.Sheet_keys_last_col
-                SheetReadProgress1.ProgressBar1.Value = CInt(100 * (col - PDNS.DB.Sheet_keys_first_col) / (PDNS.DB.Sheet_keys_last_col - PDNS.DB.Sheet_keys_first_col))
+                SheetReadProgress1.ProgressBar1.Value = CInt(100 * (col - PDNS.DB.Sheet_keys_first_col) / Max(1, PDNS.DB.Sheet_keys_last_col - PDNS.DB.Sheet_keys_first_col))
                 dataPacketStr = Trim(tEXLeco.EXLsheet.Cells(PDNS.DB.Sheet_keys_first_row, col).value)
 
                 If dataPacketStr.ToUpper = Chem_Eco_sheet_dataPacketNames(0).ToUpper Then
