@@ -234,6 +234,8 @@ Partial Module ModuleGlobalFuncs
 
             Else
 
+                Try : br.Close() : fs.Close() : Catch ex2 As Exception : End Try
+
                 GlobalCatchMessage("", "ModuleGlobalFuncs", "ReadOneByteFile", ex.Message)
 
 
