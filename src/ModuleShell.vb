@@ -206,10 +206,9 @@ Module ModuleShell
 
             '      SAVE RAW DATA BEFORE SCALING
 
-            SaveRawData(fileNameRawData, TITLE, NumBins, XINT, XLIM, PC, PCC)
+            If Not SaveRawData(fileNameRawData, TITLE, NumBins, XINT, XLIM, PC, PCC) Then Exit Function
 
-            ' The result of SaveRawData is not checked, so True means the statistics and binning
-            ' finished.
+            ' True means the statistics, binning and raw data file all finished.
             OUTFOR_RER = True
 
         Catch ex As Exception
@@ -424,7 +423,7 @@ Module ModuleShell
 
 
             '      SAVE RAW DATA BEFORE SCALING
-            SaveRawData(fileNameRawData, TITLE, 70, XINT, XLIM, PC, PCC)
+            If Not SaveRawData(fileNameRawData, TITLE, 70, XINT, XLIM, PC, PCC) Then Exit Function
 
             OUTFOR_RER_old = True
 
@@ -614,7 +613,7 @@ Module ModuleShell
             ' as doubles.
             NI = 1 + Int(0.5 * NVAL - GDR * Math.Sqrt(0.5 * NVAL * 0.5))
             PERC50(2) = RVAL(ICDF, NVAL - NI + 1)
-            NI = 1 + Int(0.5 * NVAL + GDR * Math.Sqrt(0.5 * NVAL * 0.5))
+            NI = Math.Min(NVAL, CInt(1 + Int(0.5 * NVAL + GDR * Math.Sqrt(0.5 * NVAL * 0.5))))
             PERC50(3) = RVAL(ICDF, NVAL - NI + 1)
             If (NVAL >= 5) Then
                 NI = NINT(NVAL * 20.0# / 100.0#)
@@ -627,7 +626,7 @@ Module ModuleShell
             ' = 825, which is RVAL(ICDF, 176).
             NI = 1 + Int(0.8 * NVAL - GDR * Math.Sqrt(0.8 * NVAL * 0.19999999999999996))
             PERC80(2) = RVAL(ICDF, NVAL - NI + 1)
-            NI = 1 + Int(0.8 * NVAL + GDR * Math.Sqrt(0.8 * NVAL * 0.19999999999999996))
+            NI = Math.Min(NVAL, CInt(1 + Int(0.8 * NVAL + GDR * Math.Sqrt(0.8 * NVAL * 0.19999999999999996))))
             PERC80(3) = RVAL(ICDF, NVAL - NI + 1)
             If (NVAL >= 10) Then
                 NI = NINT(NVAL * 10.0# / 100.0#)
@@ -637,7 +636,7 @@ Module ModuleShell
             PERC90(1) = RVAL(ICDF, NI)
             NI = 1 + Int(0.9 * NVAL - GDR * Math.Sqrt(0.9 * NVAL * 0.09999999999999998))
             PERC90(2) = RVAL(ICDF, NVAL - NI + 1)
-            NI = 1 + Int(0.9 * NVAL + GDR * Math.Sqrt(0.9 * NVAL * 0.09999999999999998))
+            NI = Math.Min(NVAL, CInt(1 + Int(0.9 * NVAL + GDR * Math.Sqrt(0.9 * NVAL * 0.09999999999999998))))
             PERC90(3) = RVAL(ICDF, NVAL - NI + 1)
             If (NVAL >= 20) Then
                 NI = NINT(NVAL * 5.0# / 100.0#)
@@ -647,7 +646,7 @@ Module ModuleShell
             PERC95(1) = RVAL(ICDF, NI)
             NI = 1 + Int(0.95 * NVAL - GDR * Math.Sqrt(0.95 * NVAL * 0.050000000000000044))
             PERC95(2) = RVAL(ICDF, NVAL - NI + 1)
-            NI = 1 + Int(0.95 * NVAL + GDR * Math.Sqrt(0.95 * NVAL * 0.050000000000000044))
+            NI = Math.Min(NVAL, CInt(1 + Int(0.95 * NVAL + GDR * Math.Sqrt(0.95 * NVAL * 0.050000000000000044))))
             PERC95(3) = RVAL(ICDF, NVAL - NI + 1)
             AVG = SUMZ / NVALX
             ' This is the sample standard deviation with divisor n − 1. Values 1, 2, 3 give (3·14
@@ -757,18 +756,18 @@ Module ModuleShell
             Next
             ' Only PC(1) to PC(10) hold interval percentages. PDF rows 11 to 70 of the raw file
             ' stay 0, and row 0 of each column keeps its default 0.
-            SaveRawData(fileNameRawData, TITLE, 70, XINT, XLIM, PC, PCI)
+            If Not SaveRawData(fileNameRawData, TITLE, 70, XINT, XLIM, PC, PCI) Then Exit Function
 
             '      WRITE THE NORMAL TABLE
 
-            FRQTAB(fileNameTEROFLtable, PCC, PC, XINT, XLIM, PCVALUE, AVG, SDX, CVX, XMIN, _
-                XMAX, TITLE, PERC80, PERC50, PERC90, PERC95, NVAL, PALPHU)
+            If Not FRQTAB(fileNameTEROFLtable, PCC, PC, XINT, XLIM, PCVALUE, AVG, SDX, CVX, XMIN, _
+                XMAX, TITLE, PERC80, PERC50, PERC90, PERC95, NVAL, PALPHU) Then Exit Function
 
             '      WRITE THE NORMAL PLOT IF SELECTED
             If (PLTOPT > 0) Then
                 ' PCI goes in as the cumulative series and PC as the frequency series, and TEMP is
                 ' printed as the scale factor.
-                FRQPLT(PLTOPT, fileNameTEROFLplot, TITLE, PCMAX, PCI, PC, XCUT, LX, TEMP, XNAME)
+                If Not FRQPLT(PLTOPT, fileNameTEROFLplot, TITLE, PCMAX, PCI, PC, XCUT, LX, TEMP, XNAME) Then Exit Function
             End If
 
             OUTFOR = True
