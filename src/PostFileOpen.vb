@@ -165,6 +165,7 @@ Public Class PostFileOpen
         FormWidth = Me.Width
         Me.Visible = False
         diffsForm.ShowDialog()
+        diffsForm.Dispose()
         Me.Left = FormLeft
         Me.Top = FormTop
         Me.Height = FormHeight
