@@ -5,11 +5,11 @@ Public Class SaveEditsToEXCEL
     Public result As String
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         Me.rbUpdateEXCEL.Checked = True ' Sets 1)  as default selection
+        MyBase.OnLoad(e)
     End Sub
 
     Private Sub SaveEditsToEXCEL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.result = "Cancel"
-        Me.Close()
     End Sub
 
     Private Sub cbOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOK.Click
