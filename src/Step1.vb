@@ -99,6 +99,8 @@ Partial Public Class Step1
             ' The banner line sits at y = 60 with a 20-pixel inset at each side. For a form 800
             ' wide it runs from x 20 to 780.
             picture1.DrawLine(myPen, 20, 60, Me.Size.Width - 20, 60)
+            myPen.Dispose()
+            picture1.Dispose()
             CurrentDatabaseText.Text = "Current database   =   " & tDBname
         Catch ex As Exception
             GlobalCatchMessage("", "Step1", "OnPaint", ex.Message)
