@@ -194,10 +194,13 @@ Partial Public Class Step3a
                 Dim BmpFile As String, tPath As String
                 tPath = UIrisc5Path & "\Bitmaps"
                 BmpFile = tPath & "\Check_bmp.gif"
-                tImage = System.Drawing.Image.FromStream(IO.File.OpenRead(BmpFile))
+                Dim BmpStream As IO.FileStream = IO.File.OpenRead(BmpFile)
+                tImage = System.Drawing.Image.FromStream(BmpStream)
                 ' The thumbnail is square with a side equal to the button height, e.g. a 30 px
                 ' button gets a 30x30 checkmark.
                 tButton.Image = tImage.GetThumbnailImage(tButton.Height, tButton.Height, Nothing, IntPerPtr)
+                tImage.Dispose()
+                BmpStream.Dispose()
                 tButton.ImageAlign = ContentAlignment.MiddleRight
                 PD.GroupStep3aChecked(PD.GroupIndexCurrentlySelected) = True
                 SetGroupStep3aCheckmarkState = True
