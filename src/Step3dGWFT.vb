@@ -284,9 +284,13 @@ Public Class Step3dGWFT
 
             Dim runModel As Boolean = False
             ' myTimer and exitFlag are handed to the run routine, which shares them with
-            ' TimerEventProcessor and checkMsgFile. A False result leaves the method before the
-            ' buttons below are restored.
-            If StartGWFTstep3dAndCleanupSimulations(runModel, "Step3d", Me, startStep, fileNameInput, fileNameMsg, myTimer, exitFlag) = False Then Exit Sub
+            ' TimerEventProcessor and checkMsgFile. A False result restores the controls, with
+            ' View Results disabled, and leaves the method.
+            If StartGWFTstep3dAndCleanupSimulations(runModel, "Step3d", Me, startStep, fileNameInput, fileNameMsg, myTimer, exitFlag) = False Then
+                enableObjects(True)
+                ViewResultsButton.Enabled = False
+                Exit Sub
+            End If
 
 
         Catch ex As Exception
@@ -421,6 +425,7 @@ Public Class Step3dGWFT
                         'status has ended
                         exitFlag = True
                         msgStr = "Simulation complete"
+                        ProgressLB.Items.Add(msgStr)
                         ProgressLB.Update()
 
                         'force an update of the progress listbox
@@ -491,6 +496,7 @@ Public Class Step3dGWFT
     End Sub
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
         ' Stores the geometry so the next step form opens in the same place.
+        RemoveHandler Step3dGWFT.myTimer.Tick, AddressOf TimerEventProcessor
         FormLeft = Me.Left
         FormTop = Me.Top
         FormHeight = Me.Height

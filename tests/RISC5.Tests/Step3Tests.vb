@@ -331,7 +331,8 @@ Public Class Step3Tests
 
     ' Job 19: in a modelled groundwater scenario the user fills 3a (aquifer, groundwater source and
     ' well, each button getting its check mark), 3b and 3c; Start Simulation writes GWFT.IN with
-    ' the values entered, runs the engine and lists its progress to "Completed successfully".
+    ' the values entered, runs the engine and lists its progress to "Completed successfully", then
+    ' "Simulation complete" from the status file.
     <Fact>
     Public Sub FateAndTransportRunHoldsTheValuesEntered()
         scenario(AddressOf modelledGroundwater)
@@ -372,7 +373,7 @@ Public Class Step3Tests
 
         Assert.True(messages.Count = 0, said())
         Assert.Equal({False, True, True, True, True}, marks)
-        Assert.Equal("Completed successfully", progress.Last())
+        Assert.Equal({"Completed successfully", "Simulation complete"}, progress.Skip(progress.Length - 2))
         Dim input = File.ReadAllText(Path.Combine(MainSteps.fortranOutFwdStep3Dir, "GWFT.IN"))
         For Each entered In {"12.5,      'K_aq'", "15,      'W_gw'", "75,      'x_well'", "4.5 ,   'Initial concentration", "2.25 ,   'Initial concentration", "150,      'KOC'"}
             Assert.Contains(entered, input)
