@@ -250,6 +250,7 @@ Public Class Step4Master
                     ContinueB.Visible = True
                     setStep4HumanPanelStates(Me)
                 End If
+                Me.Visible = True
                 tbProjectDesc.Text = MainSteps.PD.ProjectDesc
                 tbCurrentShortFileName.Text = MainSteps.PD.CurrentShortFileName
                 lbSaveDate.Text = MainSteps.PD.SaveDate
@@ -313,9 +314,9 @@ finale:
         If MainSteps.PD.Step_4bHumanMC_Complete Then
             pbCheckMarkStep4b.Visible = True
             If Step4bHumanDeterministic.Checked Then
-                MainSteps.PD.Step4bHumanDeterministicRBstate = 2
-            Else
                 MainSteps.PD.Step4bHumanDeterministicRBstate = 1
+            Else
+                MainSteps.PD.Step4bHumanDeterministicRBstate = 2
             End If
         ElseIf Not MainSteps.PD.Step_4bHumanMC_Complete Then
             pbCheckMarkStep4b.Visible = False

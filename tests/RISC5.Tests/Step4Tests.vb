@@ -225,6 +225,25 @@ Public Class Step4Tests
         Assert.True(MainSteps.PD.Step_4d_complete)
     End Sub
 
+    ' Closing the Monte Carlo receptor editor with Go Back shows the Step 4 screen again.
+    <Fact>
+    Public Sub Step4b_GoBackFromMonteCarloEditorShowsStep4Again()
+        humanSoilProject()
+        Dim shownAgain As Boolean = False
+        whenShown(Of Step4Master)(
+            Sub(s)
+                chooseSoilRoutes(s)
+                s.Step4bHumanMonteCarlo.Checked = True
+                whenShown(Of Step4bHumanMCEditViewReceptorDBMC)(Sub(m) m.GoBackB.PerformClick())
+                s.Step4bHuman.PerformClick()
+                shownAgain = s.Visible
+                s.GoBackB.PerformClick()
+            End Sub)
+        main.Step4.PerformClick()
+
+        Assert.True(shownAgain, said())
+    End Sub
+
     ' Job 24: the receptor's edited body weight is kept; with routes, receptor, toxicity values
     ' and plant uptake done, Step 4 is complete and Step 5 opens.
     <Fact>
