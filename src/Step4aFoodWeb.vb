@@ -99,7 +99,7 @@ Public Class Step4aFoodWeb
             Me.Width = MainSteps.FormWidth
 
             'number of arrows
-            arrowCount = arrowPoints.GetUpperBound(1) + 1
+            If arrowCount > 0 Then arrowCount = arrowPoints.GetUpperBound(1) + 1
 
         Catch ex As System.Exception
             'Enter error information into the log for the user.   Then refresh main display and clean up form
@@ -482,6 +482,7 @@ Public Class Step4aFoodWeb
 
             ' After adding, the last row of the list is displayed.
             If newItemToAdd = True Then
+                If Not Me.saveEditedParameters() Then Exit Sub
                 'create connector
                 Call displayReceptorParameters("Bottom", True)                  'show parameters/arrow of last selection in listview
                 'rebuild web and display receptor parameters
@@ -640,21 +641,21 @@ Public Class Step4aFoodWeb
                         PDNS.ECO_REC.Eco_dataPacketsStr(i, 2)(0) = Me.LabelValueReceptorGroup.Text   'Eco_Receptor_Group
                         PDNS.ECO_REC.Eco_dataPacketsStr(i, 3)(0) = Me.LabelValueToxicityType.Text    'Tox_type
                         '*******New data foodweb
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 4)(0) = fromNtb_toProgNum(ntxtBW.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 8)(0) = fromNtb_toProgNum(ntxtForagingRange.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 9)(0) = fromNtb_toProgNum(ntxtSeasonalUse.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 5)(0) = fromNtb_toProgNum(ntxtIngestionRateTotal.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 6)(0) = fromNtb_toProgNum(ntxtSWIng.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 14)(0) = myStrCDblRate(Me.NumFish.Text)
+                        Call storeIfEdited(i, 4, fromNtb_toProgNum(ntxtBW.Text))
+                        Call storeIfEdited(i, 8, fromNtb_toProgNum(ntxtForagingRange.Text))
+                        Call storeIfEdited(i, 9, fromNtb_toProgNum(ntxtSeasonalUse.Text))
+                        Call storeIfEdited(i, 5, fromNtb_toProgNum(ntxtIngestionRateTotal.Text))
+                        Call storeIfEdited(i, 6, fromNtb_toProgNum(ntxtSWIng.Text))
+                        Call storeIfEdited(i, 14, myStrCDblRate(Me.NumFish.Text))
                         If PD.aquaticFoodWeb = True Then
-                            PDNS.ECO_REC.Eco_dataPacketsStr(i, 11)(0) = myStrCDblRate(Me.NumInvertebrates.Text)
+                            Call storeIfEdited(i, 11, myStrCDblRate(Me.NumInvertebrates.Text))
                         ElseIf PD.terrestrialFoodWeb = True Then
-                            PDNS.ECO_REC.Eco_dataPacketsStr(i, 12)(0) = myStrCDblRate(Me.NumInvertebrates.Text)
+                            Call storeIfEdited(i, 12, myStrCDblRate(Me.NumInvertebrates.Text))
                         End If
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 13)(0) = myStrCDblRate(Me.NumSmallMammals.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 10)(0) = myStrCDblRate(Me.NumPlants.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 15)(0) = myStrCDblRate(Me.NumBirds.Text)
-                        PDNS.ECO_REC.Eco_dataPacketsStr(i, 7)(0) = fromNtb_toProgNum(ntxtSoilSediment.Text)
+                        Call storeIfEdited(i, 13, myStrCDblRate(Me.NumSmallMammals.Text))
+                        Call storeIfEdited(i, 10, myStrCDblRate(Me.NumPlants.Text))
+                        Call storeIfEdited(i, 15, myStrCDblRate(Me.NumBirds.Text))
+                        Call storeIfEdited(i, 7, fromNtb_toProgNum(ntxtSoilSediment.Text))
                         found = True
                         Exit For
                     End If
@@ -669,6 +670,19 @@ Public Class Step4aFoodWeb
             Call GlobalCatchMessage("", "Step4aFoodWeb", "saveEditedParameters", ex.Message)
         End Try
     End Function
+
+    ''' <summary>
+    ''' Keeps the stored text when the new value equals it after the display rounding.
+    ''' </summary>
+    Private Sub storeIfEdited(ByVal i As Integer, ByVal j As Integer, ByVal newValue As String)
+        Dim oldRounded As String = ""
+        Dim newRounded As String = ""
+        If myRoundingRoutine(PDNS.ECO_REC.Eco_dataPacketsStr(i, j)(0), oldRounded, 5) AndAlso myRoundingRoutine(newValue, newRounded, 5) Then
+            If oldRounded = newRounded Then Exit Sub
+            If myIsNumeric(oldRounded) AndAlso myIsNumeric(newRounded) AndAlso Val(oldRounded) = Val(newRounded) Then Exit Sub
+        End If
+        PDNS.ECO_REC.Eco_dataPacketsStr(i, j)(0) = newValue
+    End Sub
 
     ''' <summary>
     ''' Converts a percentage string to a fraction string. Val reads the leading number with a
@@ -837,12 +851,19 @@ Public Class Step4aFoodWeb
                 'penWrite = True ==> Black arrow;   penWrite = False ==> Erase by repainting color of background
                 If penWrite = True Then
                     penDraw.CustomEndCap = aca_2
-                    panFoodWeb.CreateGraphics().DrawLine(penDraw, arrowPoints(0, i), arrowPoints(1, i))
+                    Using g As Graphics = panFoodWeb.CreateGraphics()
+                        g.DrawLine(penDraw, arrowPoints(0, i), arrowPoints(1, i))
+                    End Using
                 Else
                     penErase.CustomEndCap = aca_2
-                    panFoodWeb.CreateGraphics().DrawLine(penErase, arrowPoints(0, i), arrowPoints(1, i))
+                    Using g As Graphics = panFoodWeb.CreateGraphics()
+                        g.DrawLine(penErase, arrowPoints(0, i), arrowPoints(1, i))
+                    End Using
                 End If
             Next
+            penDraw.Dispose()
+            penErase.Dispose()
+            aca.Dispose()
             ' Continue is offered only while at least one arrow exists, otherwise only Go Back.
             ' arrowCount is the field, set in OnLoad and reset to 0 by clearArrows.
             If arrowCount > 0 Then
