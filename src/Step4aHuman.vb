@@ -91,7 +91,7 @@ Public Class Step4aHuman
                 LabelDuplicateSelection.Visible = True
                 ' A loaded project can hold both vegetable routes. Both are unchecked here, and
                 ' their handlers then update routes(3) and routes(10).
-                If cbIrrigVeg.Checked And cbIrrigVeg.Enabled And cbSoilVeg.Checked And cbSoilVeg.Enabled Then
+                If cbIrrigVeg.Checked And cbSoilVeg.Checked Then
                     MsgBox("Error:  The two   '" & cbIrrigVeg.Text & "  ' checkboxes cannot be selected simultaneously." & _
                            Chr(10) & "Only one can be checked at a time." & Chr(10) & "Both will be set unchecked." & Chr(10) & Chr(10) & _
                            "Check one or the other (but not both).")
