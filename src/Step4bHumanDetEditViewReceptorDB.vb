@@ -1412,8 +1412,8 @@ NextRoutesDefnsIndex:
         Try
             makeStep4bHumanDetTextBox = False
 
-            ' r_index is the combo box's current sheet column, used only for the highlight test
-            ' below.
+            ' r_index is the combo box's current sheet column, used for the highlight test and
+            ' the default value below.
             If receptor_index_0_or_1 = 0 Then
                 r_index = comboBoxReceptor1.SelectedIndex
             ElseIf receptor_index_0_or_1 = 1 Then
@@ -1436,13 +1436,13 @@ NextRoutesDefnsIndex:
                     ' again by position.
                     PD.RecTb.RecTB_DataTop(panelIndex_0_to_1, rowIndex) = tTop
                     PD.RecTb.RecTB_DataLeft(panelIndex_0_to_1, rowIndex) = offsetX
-                    PD.RecTb.RecTB_DataName(panelIndex_0_to_1, rowIndex) = .AccessibleName
 
                     ' The name holds seven fields joined by "_", and parseTBname splits them back.
                     ' Str puts a leading space before non-negative numbers. Panel 0, control 2,
                     ' receptor 0, column 0, row 5, column index 0 and text "0.5" therefore give
                     ' "tb_ 0_ 2_ 0_ 0_ 5_ 0_0.5", and parseTBname trims each field.
                     .AccessibleName = makeTBnameDet(panelIndex_0_to_1, cntrlN3, receptor_index_0_or_1, colIndex_0_to_2, rowIndex, colIndex, lText)
+                    PD.RecTb.RecTB_DataName(panelIndex_0_to_1, rowIndex) = .AccessibleName
 
                     newTextBox.UseCommaInNumber = NR.UseCommaInNumber
 
@@ -1465,7 +1465,7 @@ NextRoutesDefnsIndex:
                     .ComboBoxDependent = False
                     .ComboBoxItemSelected = False
                     .ValueCheck = "Default"
-                    .DefaultValueStr = fromProgNum_toNtb(PD.RecTb.RecData_DefaultDataStr(receptor_index_0_or_1, indexDefnsDescriptions))
+                    .DefaultValueStr = fromProgNum_toNtb(PD.RecTb.RecData_DefaultDataStr(r_index, indexDefnsDescriptions))
 
                     panel_012.Controls(cntrlN3).Controls.Add(newTextBox)
 
@@ -1581,7 +1581,8 @@ NextRoutesDefnsIndex:
                 MsgBox("Error parsing textbox name in 'DynamicTextbox_TextChanged function'. ")
                 Exit Sub
             End If
-            defaultValueStr = PD.RecTb.RecData_DefaultDataStr(receptorIndex_0_or_1, indexDefnsDescriptions)
+            indexDefnsDescriptions = PD.RecTb.RecTB_Descriptions_IndexIntoRecDefns(rowIndex)
+            defaultValueStr = PD.RecTb.RecData_DefaultDataStr(PD.ReceptorAdditiveDataIndex(receptorIndex_0_or_1), indexDefnsDescriptions)
             ' When the sheet default is "NONE", any other entry is stored as the user's value. An
             ' entry of "NONE" leaves the stored value as it was.
             If Trim(defaultValueStr).ToUpper = "NONE" Then
@@ -1945,7 +1946,19 @@ NextRoutesDefnsIndex:
                 End If
             End If
 
-            verifyForegroundDataMatchesDefaults(receptorIndex, msg, msgShort, False)
+            If verifyForegroundDataMatchesDefaults(receptorIndex, msg, msgShort, False) = False Then
+                makeVerifyMessage(CStr(receptorIndex + 1), False, msg)
+                If (MsgBox(msg, vbYesNo)) = MsgBoxResult.No Then
+                    suppressAutomaticAndRecursiveCall = True
+                    If receptorIndex = 0 Then
+                        comboBoxReceptor1.SelectedIndex = PD.ReceptorAdditiveDataIndex(receptorIndex)
+                    Else
+                        comboBoxReceptor2.SelectedIndex = PD.ReceptorAdditiveDataIndex(receptorIndex)
+                    End If
+                    suppressAutomaticAndRecursiveCall = False
+                    Exit Function
+                End If
+            End If
             dataDiffersFromDefaults = False
 
         Catch ex As Exception
@@ -2066,7 +2079,7 @@ NextRoutesDefnsIndex:
                                         GoTo setOnePanelColorToDefaultColorERR_OUT
 
                                     Case 3
-                                        If setStep4bHumanTextBoxColorToDefault(cntrlNSingle2, 3, routesSelectedIndex) = True Then GoTo NextRouteIndex
+                                        If setStep4bHumanTextBoxColorToDefault(cntrlNSingle2, 1, routesSelectedIndex) = True Then GoTo NextRouteIndex
                                         GoTo setOnePanelColorToDefaultColorERR_OUT
                                     Case 4
                                         If setStep4bHumanTextBoxColorToDefault(cntrlNAdditive2, 4, routesSelectedIndex) = False Then GoTo setOnePanelColorToDefaultColorERR_OUT

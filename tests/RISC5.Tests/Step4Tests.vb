@@ -244,6 +244,35 @@ Public Class Step4Tests
         Assert.True(shownAgain, said())
     End Sub
 
+    ' Choosing another receptor after an edit asks first; No keeps the edited value and the
+    ' receptor chosen before.
+    <Fact>
+    Public Sub Step4b_OtherReceptorAfterEditAsksAndNoKeepsTheEdit()
+        humanSoilProject()
+        Dim shown As String = Nothing, chosen As Integer = -1
+        whenShown(Of Step4Master)(
+            Sub(s)
+                chooseSoilRoutes(s)
+                whenShown(Of Step4bHumanDetEditViewReceptorDB)(
+                    Sub(b)
+                        enter(controlsOf(Of numberTextBox.numberTextBox)(b.PanelSingleRecp1)(0), "71")
+                        answer = "No"
+                        b.comboBoxReceptor1.SelectedIndex = 1
+                        answer = "OK"
+                        shown = controlsOf(Of numberTextBox.numberTextBox)(b.PanelSingleRecp1)(0).Text
+                        chosen = b.comboBoxReceptor1.SelectedIndex
+                        b.GoBackB.PerformClick()
+                    End Sub)
+                s.Step4bHuman.PerformClick()
+                s.GoBackB.PerformClick()
+            End Sub)
+        main.Step4.PerformClick()
+
+        Assert.Equal(1, messages.Count)
+        Assert.Equal("71", shown)
+        Assert.Equal(0, chosen)
+    End Sub
+
     ' Job 24: the receptor's edited body weight is kept; with routes, receptor, toxicity values
     ' and plant uptake done, Step 4 is complete and Step 5 opens.
     <Fact>
