@@ -546,10 +546,10 @@ NextRecDefnsRow:
                     .Text = Trim(lText)
                     PD.RecTb.RecTB_MC_DataTop(dataColumnIndex_1_to_4, TBrowIndex) = tTop
                     PD.RecTb.RecTB_MC_DataLeft(dataColumnIndex_1_to_4, TBrowIndex) = offsetX
-                    PD.RecTb.RecTB_MC_DataName(dataColumnIndex_1_to_4, TBrowIndex) = tb.AccessibleName
                     ' The "tb_" name with row and column is how the event handlers find this
                     ' cell's row and column.
                     tb.AccessibleName = makeMCname("tb_", TBrowIndex, dataColumnIndex_1_to_4)
+                    PD.RecTb.RecTB_MC_DataName(dataColumnIndex_1_to_4, TBrowIndex) = tb.AccessibleName
 
                     tb.UseCommaInNumber = NR.UseCommaInNumber
 
@@ -580,6 +580,7 @@ NextRecDefnsRow:
                     RecDefns_indexColIndex = PD.RecTb.RecTB_MC_Descriptions_IndexIntoRecDefns(TBrowIndex)
                     .DefaultValueStr = fromProgNum_toNtb(PD.RecTb.RecData_MC_DefaultDataStr(lbReceptor.SelectedIndex, dataColumnIndex_1_to_4, RecDefns_indexColIndex))
                     PanelScroll.Controls.Add(tb)
+                    AddHandler tb.TextChanged, AddressOf DynamicTextbox_TextChanged
                     ' Hidden rather than removed, so a later distribution change can still find
                     ' the box and show it.
                     tb.Visible = tbVisible_1_to_4
@@ -660,8 +661,8 @@ NextRecDefnsRow:
                     .SelectedIndex = lSelectedIndex
                     PD.RecTb.RecTB_MC_DataTop(dataColumnIndex_0_to_4, TBrowIndex) = tTop
                     PD.RecTb.RecTB_MC_DataLeft(dataColumnIndex_0_to_4, TBrowIndex) = offsetX
-                    PD.RecTb.RecTB_MC_DataName(dataColumnIndex_0_to_4, TBrowIndex) = cb.AccessibleName
                     cb.AccessibleName = makeMCname("cb_", TBrowIndex, dataColumnIndex_0_to_4)
+                    PD.RecTb.RecTB_MC_DataName(dataColumnIndex_0_to_4, TBrowIndex) = cb.AccessibleName
                     PanelScroll.Controls.Add(cb)
                     RecDefns_indexColIndex = PD.RecTb.RecTB_MC_Descriptions_IndexIntoRecDefns(TBrowIndex)
                     ' Blue marks a distribution that differs from the selected receptor's default.
@@ -734,10 +735,12 @@ NextRecDefnsRow:
             'TBindex and dataColumnIndex start at zero
             ' ==> Use zero based indexes and EXCEL spreadsheet zero based indexes
 
-            val_root = PD.RecTb.RecData_MC_DefaultDataStr(lbReceptor.SelectedIndex, indexCol, indexRow)
+            val_root = PD.RecTb.RecData_MC_DefaultDataStr(lbReceptor.SelectedIndex, indexCol, PD.RecTb.RecTB_MC_Descriptions_IndexIntoRecDefns(indexRow))
             'Only update the DietChoice_Unscaled_Data entry if the combo box or text box data has changed
             If Val(val_root) <> Val(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text)) Or Not myIsNumeric(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text)) Then
                 PD.RecTb.RecTB_MC_UserDataStr(indexCol, indexRow) = Trim(fromNtb_toProgNum(CType(sender, numberTextBox.numberTextBox).Text))
+            Else
+                PD.RecTb.RecTB_MC_UserDataStr(indexCol, indexRow) = val_root
             End If
 
         Catch ex As Exception
@@ -777,7 +780,7 @@ NextRecDefnsRow:
                 Exit Sub
             End If
 
-            If cb.SelectedItem = PD.RecTb.RecData_MC_DefaultDataStr(lbReceptor.SelectedIndex, datacolumnindex_0_to_4, indexrow) Then
+            If cb.SelectedItem = PD.RecTb.RecData_MC_DefaultDataStr(lbReceptor.SelectedIndex, datacolumnindex_0_to_4, PD.RecTb.RecTB_MC_Descriptions_IndexIntoRecDefns(indexrow)) Then
                 cb.BackColor = myDefaultBackColor
             Else
                 cb.BackColor = myBlueBackColor
