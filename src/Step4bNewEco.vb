@@ -439,7 +439,7 @@ Partial Public Class Step4bNewEco
         Dim TAlen As Integer
         ' TAlen is the total allocated length of TextboxAccessibleName()
         ' which is eventually a "0" based index.
-        Dim TAindex As Integer
+        Dim TAindex As Integer = -1
 
         Try
             buildDynamicTextboxes = False
@@ -507,8 +507,8 @@ Partial Public Class Step4bNewEco
 
                         'Load InputValue into NumberTextBox
                         TAindex = TAindex + 1
-                        ' TAindex starts at 0 and is incremented before use, so the first entry
-                        ' written is index 1.
+                        ' TAindex starts at -1 and is incremented before use, so the first entry
+                        ' written is index 0.
                         With InputNumberValue
                             .Left = ntbMamVal1.Left
                             .Width = ntbMamVal1.Width
@@ -736,7 +736,7 @@ Partial Public Class Step4bNewEco
             ' The four mammalian and avian values are all checked before any of them is written,
             ' so Cancel leaves them untouched. Each uptake value is checked and written one at a
             ' time. Cancelling at Worm, for example, leaves Small Mammalian already saved.
-            msgi = tbVerifyDataValid(ntbSMval.Text, "Uptake Toxicity", "Small Mammalian", "Value")
+            msgi = tbVerifyDataValid(fromNtb_toProgNum(ntbSMval.Text), "Uptake Toxicity", "Small Mammalian", "Value")
             If msgi = -1 Then
                 Exit Function
             ElseIf msgi = 0 Then
@@ -748,7 +748,7 @@ Partial Public Class Step4bNewEco
             PDNS.CHEM.Chem_uptakeToxicity(lvSelectionIndexIntoFullChemSetArg, index)(2) = tbSMref.Text
 
             Dim index1 As Integer = 1
-            msgi = tbVerifyDataValid(ntbWormVal.Text, "Uptake Toxicity", "Worm", "Value")
+            msgi = tbVerifyDataValid(fromNtb_toProgNum(ntbWormVal.Text), "Uptake Toxicity", "Worm", "Value")
             If msgi = -1 Then
                 Exit Function
             ElseIf msgi = 0 Then
@@ -760,7 +760,7 @@ Partial Public Class Step4bNewEco
             PDNS.CHEM.Chem_uptakeToxicity(lvSelectionIndexIntoFullChemSetArg, index1)(2) = tbWormRef.Text
 
             Dim index2 As Integer = 2
-            msgi = tbVerifyDataValid(ntbBenthicVal.Text, "Uptake Toxicity", "Benthic", "Value")
+            msgi = tbVerifyDataValid(fromNtb_toProgNum(ntbBenthicVal.Text), "Uptake Toxicity", "Benthic", "Value")
             If msgi = -1 Then
                 Exit Function
             ElseIf msgi = 0 Then
@@ -772,7 +772,7 @@ Partial Public Class Step4bNewEco
             PDNS.CHEM.Chem_uptakeToxicity(lvSelectionIndexIntoFullChemSetArg, index2)(2) = tbBenthicRef.Text
 
             Dim index3 As Integer = 3
-            msgi = tbVerifyDataValid(ntbFishVal.Text, "Uptake Toxicity", "Fish", "Value")
+            msgi = tbVerifyDataValid(fromNtb_toProgNum(ntbFishVal.Text), "Uptake Toxicity", "Fish", "Value")
             If msgi = -1 Then
                 Exit Function
             ElseIf msgi = 0 Then
@@ -784,7 +784,7 @@ Partial Public Class Step4bNewEco
             PDNS.CHEM.Chem_uptakeToxicity(lvSelectionIndexIntoFullChemSetArg, index3)(2) = tbFishRef.Text
 
             Dim index4 As Integer = 4
-            msgi = tbVerifyDataValid(ntbPlantVal.Text, "Uptake Toxicity", "Plant", "Value")
+            msgi = tbVerifyDataValid(fromNtb_toProgNum(ntbPlantVal.Text), "Uptake Toxicity", "Plant", "Value")
             If msgi = -1 Then
                 Exit Function
             ElseIf msgi = 0 Then
@@ -1132,7 +1132,11 @@ Partial Public Class Step4bNewEco
                 ' The edits shown belong to the previous chemical and are saved before the new one
                 ' is loaded. If saving is cancelled, the previous indices stay unchanged, so the
                 ' next selection tries to save the same chemical again.
-                If updatePRJToxicityData(lvSelectionIndexPreviousIntoFullChemSet) = False Then Exit Sub
+                If updatePRJToxicityData(lvSelectionIndexPreviousIntoFullChemSet) = False Then
+                    lvSelectionIndex = lvSelectionIndexPrevious
+                    lvSelectionIndexIntoFullChemSet = lvSelectionIndexPreviousIntoFullChemSet
+                    Exit Sub
+                End If
 
                 lvSelectionIndexPrevious = lvSelectionIndex
                 lvSelectionIndexPreviousIntoFullChemSet = lvSelectionIndexIntoFullChemSet
