@@ -1095,6 +1095,7 @@ Partial Public Class Step5_CleanupLevels
         FormTop = Me.Top
         FormHeight = Me.Height
         FormWidth = Me.Width
+        RemoveHandler myTimer.Tick, AddressOf TimerEventProcessor
     End Sub
 
     Protected Overrides Sub GoBackB_Click(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -507,6 +507,7 @@ Public Class Step5_Risk
         MainSteps.FormTop = Me.Top
         MainSteps.FormHeight = Me.Height
         MainSteps.FormWidth = Me.Width
+        RemoveHandler myTimer.Tick, AddressOf TimerEventProcessor
     End Sub
 
     Protected Overrides Sub GoBackB_Click(sender As Object, e As EventArgs)
