@@ -147,7 +147,7 @@ Public Class WinDiffComparisons
             Next
 
             lvSelectionIndex = 0
-            Dim nameToFind As String = PDNS.CHEM.Chem_names(PDNS.CHEMtbVerification.chemIndexIntoChemStructure(lvSelectionIndex))
+            Dim nameToFind As String = LVselections.Items(lvSelectionIndex).Text
 
             ' The list position and the position among active chemicals differ. The first entry's
             ' name is therefore looked up in chemNamesActive, and when no name matches,
@@ -156,7 +156,7 @@ Public Class WinDiffComparisons
                 If nameToFind = PDNS.CHEMtbEXCEL.chemNamesActive(k) Then
                     lvSelectionIndexIntoFullChemSet = k
                     ' The Zero copy is what findLVselections_DataIndex returns when the list has
-                    ' no selection.
+                    ' no selection and the first item's name is not found.
                     lvSelectionIndexPreviousIntoFullChemSetZero = k
                     Exit For
                 End If
@@ -373,7 +373,7 @@ Public Class WinDiffComparisons
                     labTempOutput.Left = leftX + ReferenceLabel.Left - ParametersLabel.Left
                     labTempOutput.Width = refScaleFactor * ReferenceLabel.Width
                     labTempOutput.Top = topY + 24 * ii
-                    If PDNS.CHEMtbEXCEL.LBpanels(lvSelectionIndexIntoFullChemSet).data(kk, 1) = "NOREF" Then
+                    If PD.CHEMtbPRJ.LBpanels(lvSelectionIndexIntoFullChemSet).data(kk, 1) = "NOREF" Then
                         labTempOutput.Text = ""
                     Else
                         labTempOutput.Text = PD.CHEMtbPRJ.LBpanels(lvSelectionIndexIntoFullChemSet).data(kk, 1) 'reference
@@ -437,7 +437,7 @@ Public Class WinDiffComparisons
             Next
 
             lvSelectionIndex = 0
-            Dim nameToFind As String = PDNS.ECO_REC.Eco_receptorNames(PDNS.ECOtbVerification.ecoIndexIntoEcoStructure(lvSelectionIndex))
+            Dim nameToFind As String = LVselections.Items(lvSelectionIndex).Text
 
             ' Looks up the first entry's name among all receptorCountTotal receptor names to set
             ' the full-set index and its Zero copy.
@@ -460,8 +460,8 @@ Public Class WinDiffComparisons
 
 #Region "MoveEcoData"
     ''' <summary>
-    ''' Rebuilds the scroll panel for a receptor. Here the database and project LBpanels are indexed
-    ''' by indexLV directly, and the layout is the same as in MoveChemData.
+    ''' Rebuilds the scroll panel for a receptor. Here indexLV is set to lvSelectionIndexIntoFullChemSet,
+    ''' which then indexes the database and project LBpanels, and the layout is the same as in MoveChemData.
     ''' </summary>
     Private Function MoveEcoData(ByVal indexLV As Int32) As Boolean
 
@@ -476,6 +476,7 @@ Public Class WinDiffComparisons
         Try
             Dim act As Int32
             MoveEcoData = False
+            indexLV = lvSelectionIndexIntoFullChemSet
             PanelScroll.AutoScroll = False
 
             For nn As Int32 = 0 To PanelScroll.Controls.Count - 1
@@ -908,7 +909,7 @@ Public Class WinDiffComparisons
     ''' <summary>
     ''' Maps the selected list item to its data index and redraws the panel. ListView raises this
     ''' event for a deselection as well. With nothing selected, findLVselections_DataIndex falls
-    ''' back to the first entry's saved index, so changing the selection can draw that entry before
+    ''' back to the first list entry, so changing the selection can draw that entry before
     ''' the new one.
     ''' </summary>
     Private Sub LVselections_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LVselections.SelectedIndexChanged
@@ -983,10 +984,25 @@ Public Class WinDiffComparisons
             Next
 
             ' Reached only when nothing was matched, including when the list has no selection. The
-            ' result is the first list entry's saved full-set index.
+            ' result is the full-set index of the current first list entry.
             lvSelectionIndex = 0
             Title.Text = "Compare " & LVselections.Items(lvSelectionIndex).Text & " Database Parameters to Project Parameters"
             findLVselections_DataIndex = lvSelectionIndexPreviousIntoFullChemSetZero
+            If winnDiffSelection = "Step1_Diff" Then
+                For ip = 0 To PDNS.CHEMtbEXCEL.numChemsActive - 1
+                    If LVselections.Items(lvSelectionIndex).Text.ToUpper = PDNS.CHEMtbEXCEL.chemNamesActive(ip).ToUpper Then
+                        findLVselections_DataIndex = ip
+                        Exit For
+                    End If
+                Next
+            ElseIf winnDiffSelection = "Step4bEco" Then
+                For n = 0 To PDNS.ECOtbEXCEL.receptorCountTotal - 1
+                    If LVselections.Items(lvSelectionIndex).Text.ToUpper = PDNS.ECOtbEXCEL.receptorNames(n).ToUpper Then
+                        findLVselections_DataIndex = n
+                        Exit For
+                    End If
+                Next
+            End If
         Catch exc As Exception
             GlobalCatchMessage("", "WinDiffComparisons", "findLVselections_DataIndex", exc.Message)
         End Try
