@@ -390,7 +390,7 @@ exitFunction:
             ElseIf menuType = "Sediment" Then 'sed
                 sheetName = "Sediment summary"
             ElseIf menuType = "Soil" Then
-                sheetName = "Soll Summary"
+                sheetName = "Soil Summary"
             End If
 
             ' The steps depend on each other in this order. The test table gives the selected
@@ -847,6 +847,11 @@ exitFunction:
 
         Finally
             Cursor.Current = Cursors.Default
+            If EXLinstance.EXLapp IsNot Nothing Then
+                EXLinstance.EXLapp.DisplayAlerts = False
+                EXLinstance.EXLapp.Quit()
+                EXLinstance = Nothing
+            End If
             If EXCELcultureOverrideOn = "True" Then
                 System.Threading.Thread.CurrentThread.CurrentCulture = ci
             End If
