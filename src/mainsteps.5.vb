@@ -480,7 +480,7 @@ Partial Public Class MainSteps
             SheetReadProgress.ProgressBar1.Value = 100
             SheetReadProgress.ProgressBar1.Update()   ' force progress bar to update
             '
-            PDNS.TDS(2) = TimeDateStamp(i)
+            PDNS.TDS(2) = TimeDateStamp(project_fullPath_RISC_Chem_Properties_Database)
             ' 10/13/2011
             WholeChemicalDB.EXLapp.DisplayAlerts = False
             '
@@ -539,9 +539,9 @@ Partial Public Class MainSteps
                 Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
                 '
             End If
-            ' ReDim without Preserve clears all five time stamps. Workbooks that are not reread
-            ' here lose their stamps as well.
-            ReDim PDNS.TDS(4)
+            ' ReDim Preserve keeps all five time stamps. Workbooks that are not reread
+            ' here keep their stamps.
+            ReDim Preserve PDNS.TDS(4)
             '
             If PDNS.willNeedToFlushXLS_Eco_ReceptorDB Then
                 ' 1/25/2008
