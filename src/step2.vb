@@ -403,6 +403,7 @@ Public Class Step2
             If aquaticFoodWeb Then
                 rbSWSedSource.Visible = True
                 SourceChosen = "SWSed"
+                SourceChosenNo = 6
                 rbModeled.Visible = True
             Else
                 rbSoilSource.Visible = True
@@ -953,8 +954,8 @@ Public Class Step2
         If Not allowSideEffects Then Exit Sub
         Select Case SourceChosen
             Case "Soil", "SatSoil", "GW"
-                ' Visibility is not tested here, unlike the other getters.
-                If cbGWIngestion.Checked Then
+                ' As in the other getters, a hidden box does not count.
+                If cbGWIngestion.Checked And cbGWIngestion.Visible Then
                     ExposureMediaGW = True
                 Else
                     ExposureMediaGW = False
@@ -1193,6 +1194,10 @@ Public Class Step2
             Summers = False
             AT123D = False
             Well = False
+            JnE = False
+            DomLayer = False
+            Oxygen = False
+            OAirfromSoil = False
 
             sourcemodel = Nothing
 
@@ -1367,6 +1372,10 @@ Public Class Step2
             MainSteps.PD.OnDirectSoil = DirectSoil
             MainSteps.PD.OffGWtoSW = OffGWtoSW
 
+            Dim orgGWModel As String = MainSteps.PD.GWmodel
+            Dim orgSWModel As String = MainSteps.PD.SWmodel
+            Dim orgIAirModel As String = MainSteps.PD.IAirmodel
+            Dim orgOAirModel As String = MainSteps.PD.OAirModel
             MainSteps.PD.SWmodel = SWModel
             MainSteps.PD.GWmodel = GWModel
             MainSteps.PD.IAirmodel = iAirModel
@@ -1402,16 +1411,16 @@ Public Class Step2
 
             'if any exposure medias or model names are changed the reports and models must be processed again
             If SourceChosen = "Soil" Then
-                If GWModel <> MainSteps.PD.GWmodel Or SWModel <> MainSteps.PD.SWmodel Or iAirModel <> MainSteps.PD.IAirmodel _
-                        Or oAirModel <> MainSteps.PD.OAirModel Then
+                If GWModel <> orgGWModel Or SWModel <> orgSWModel Or iAirModel <> orgIAirModel _
+                        Or oAirModel <> orgOAirModel Then
                     MainSteps.modelsChosenChanged = True
                 End If
             ElseIf SourceChosen = "GW" Then
-                If iAirModel <> MainSteps.PD.IAirmodel Or GWModel <> MainSteps.PD.GWmodel Then
+                If iAirModel <> orgIAirModel Or GWModel <> orgGWModel Then
                     MainSteps.modelsChosenChanged = True
                 End If
             ElseIf (SourceChosen = "SoilGas" Or SourceChosen = "SoiltoIAir") Then
-                If iAirModel <> MainSteps.PD.IAirmodel Then
+                If iAirModel <> orgIAirModel Then
                     MainSteps.modelsChosenChanged = True
                 End If
             End If
@@ -1508,7 +1517,7 @@ Public Class Step2
             AT123D = True
             Summers = False
             ' A well is needed for groundwater use or for indoor air reached through groundwater.
-            If GWIngestion Or VolIAir Then
+            If (GWIngestion And cbGWIngestion.Visible) Or VolIAir Then
                 Well = True
             End If
             ' The surface-water model follows the River/Lake radio buttons only when the transport
@@ -1620,7 +1629,7 @@ Public Class Step2
                         MainSteps.PD.ExposureMediaOAir <> ExposureMediaOAir Or _
                         MainSteps.PD.ExposureMediaIAir <> ExposureMediaIAir Or _
                         MainSteps.PD.ExposureMediaSW <> ExposureMediaSW Or _
-                        MainSteps.PD.ExposureMediaSed <> ExposureMediaSed Or Step2Choice <> MainSteps.PD.Step2Choice Then
+                        MainSteps.PD.ExposureMediaSed <> ExposureMediaSed Or Step2Choice <> step2Choice_org Then
                 MainSteps.exposureMediaChanged = True
                 CheckExposureMediaForChanges = True
             End If
@@ -1681,6 +1690,7 @@ Public Class Step2
             bmpDir = MainSteps.UIrisc5Path & "\Bitmaps_bmp\offsite\"
         End If
         Dim bmpFName As String = "blank.gif"
+        Dim oldBmp As Bitmap = BmpBase1
 
         Try
             If SourceChosen = "Soil" Then
@@ -1721,6 +1731,8 @@ Public Class Step2
             Return True
         Catch ex As Exception
             Return True
+        Finally
+            If oldBmp IsNot Nothing AndAlso oldBmp IsNot BmpBase1 Then oldBmp.Dispose()
         End Try
     End Function   'GetBitmapFile
     '=============================================================================

@@ -238,6 +238,25 @@ Public Class Step1Step2Tests
         Assert.True(stepEnabled(Function(m) m.Step3))
     End Sub
 
+    ' Specified surface water concentrations for an aquatic ecological assessment keep the source
+    ' number of surface water and sediment (6) with the source.
+    <Fact>
+    Public Sub Step2_AquaticSpecifiedConcentrationsKeepTheSurfaceWaterSourceNumber()
+        MainSteps.PD.Step_1_complete = True
+        Dim step2 = openStep2()
+        step2.rbEcological.PerformClick()
+        step2.rbAquatic.PerformClick()
+        step2.rbDirect.PerformClick()
+        step2.cbSurfaceWaterPathways.Checked = True
+        step2.ContinueB.PerformClick()
+
+        Assert.True(messages.Count = 0, said())
+        With MainSteps.PD
+            Assert.Equal("SWSed", .SourceChosen)
+            Assert.Equal(6, .SourceChosenNo)
+        End With
+    End Sub
+
     ' Changing a completed modelled scenario to specified groundwater concentrations leaves no
     ' models and one medium to enter, and clears Steps 4 and 5; Step 3 stays open.
     <Fact>
