@@ -54,7 +54,7 @@ Public Class DatabaseEditorTests
                messages(1) = "Modifications to Excel database file complete"
     End Function
 
-    ' Job 34: Benzene's molecular weight changed, Ethylbenzene added between Benzene and Toluene,
+    ' Benzene's molecular weight changed, Ethylbenzene added between Benzene and Toluene,
     ' Trichloroethylene removed; the chemical lists read again after Return show all three.
     <Fact>
     Public Sub ChemicalDatabase_EditAddAndRemoveReachTheWorkbook()
@@ -80,7 +80,7 @@ Public Class DatabaseEditorTests
         End With
     End Sub
 
-    ' Job 35: the kingfisher's body weight changed, a Mallard added in order, the shrew removed.
+    ' The kingfisher's body weight changed, a Mallard added in order, the shrew removed.
     <Fact>
     Public Sub EcoReceptorDatabase_EditAddAndRemoveReachTheWorkbook()
         Dim type As Integer
@@ -103,7 +103,7 @@ Public Class DatabaseEditorTests
         End With
     End Sub
 
-    ' Job 36, deterministic: an industrial worker added (a copy of the child, as the one selected),
+    ' Deterministic: an industrial worker added (a copy of the child, as the one selected),
     ' the child removed, then the adult's body weight changed and kept on Return.
     <Fact>
     Public Sub HumanReceptorDatabase_EditAddAndRemoveReachTheWorkbook()
@@ -131,7 +131,7 @@ Public Class DatabaseEditorTests
         End With
     End Sub
 
-    ' Job 36, Monte Carlo: each receptor shows its own distributions, and a receptor added takes
+    ' Monte Carlo: each receptor shows its own distributions, and a receptor added takes
     ' the selected one's; no edit was made, so nothing is offered for saving.
     <Fact>
     Public Sub MonteCarloReceptorDatabase_AddedReceptorTakesTheSelectedDistributions()
@@ -153,7 +153,7 @@ Public Class DatabaseEditorTests
         End With
     End Sub
 
-    ' Job 37: Clay's total porosity changed (written to Clay's columns, not to those of the soil
+    ' Clay's total porosity changed (written to Clay's columns, not to those of the soil
     ' chosen next), Silt added, Loamy sand removed.
     <Fact>
     Public Sub SoilDatabase_EditAddAndRemoveReachTheWorkbook()

@@ -20,7 +20,7 @@ Public Class ProjectFileTests
         End With
     End Function
 
-    ' Job 1: start-up through the licence dialog's Use Free Time copies the databases into the
+    ' Start-up through the licence dialog's Use Free Time copies the databases into the
     ' user folder, reads them, and shows the main window with only Step 1 open.
     <Fact>
     Public Sub StartReachesTheMainWindowThroughFreeTime()
@@ -61,7 +61,7 @@ Public Class ProjectFileTests
         End Using
     End Sub
 
-    ' Job 4: the New button with unsaved changes asks whether to save them; No leaves an empty
+    ' The New button with unsaved changes asks whether to save them; No leaves an empty
     ' project.
     <Fact>
     Public Sub NewAsksToSaveUnsavedChanges()
@@ -155,7 +155,7 @@ Public Class ProjectFileTests
         End Using
     End Sub
 
-    ' Job 6: a project whose chemical value the database no longer holds offers the comparison when
+    ' A project whose chemical value the database no longer holds offers the comparison when
     ' opened; Yes and View Differences list that chemical, and Finished closes the offer.
     <Fact>
     Public Sub ChangedDatabaseValueIsOfferedAfterOpen()
@@ -182,7 +182,7 @@ Public Class ProjectFileTests
         End Using
     End Sub
 
-    ' Job 8: closing the main window with unsaved changes asks whether to save them; No closes it.
+    ' Closing the main window with unsaved changes asks whether to save them; No closes it.
     <Fact>
     Public Sub ExitAsksToSaveUnsavedChanges()
         Dim main = startProgram()

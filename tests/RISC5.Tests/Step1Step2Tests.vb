@@ -61,7 +61,7 @@ Public Class Step1Step2Tests
         Return stepButton(mainWindow).Enabled
     End Function
 
-    ' Job 9: the chemicals moved to the right list are in use once Continue is clicked; Step 1 is
+    ' The chemicals moved to the right list are in use once Continue is clicked; Step 1 is
     ' complete and the main window opens Step 2.
     <Fact>
     Public Sub Step1_ContinueStoresTheChosenChemicals()
@@ -114,7 +114,7 @@ Public Class Step1Step2Tests
         End With
     End Sub
 
-    ' Job 10: a value edited in the chemical editor is kept in the project, through Save and Open.
+    ' A value edited in the chemical editor is kept in the project, through Save and Open.
     <Fact>
     Public Sub EditedChemicalValueIsKeptInTheProject()
         Dim step1 = openStep1()
@@ -179,7 +179,7 @@ Public Class Step1Step2Tests
         Assert.Equal("1790", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 2)(0))
     End Sub
 
-    ' Job 11: Step 1's Summary Table writes the chemical summary workbook with a row for each
+    ' Step 1's Summary Table writes the chemical summary workbook with a row for each
     ' chosen chemical from row 6.
     <Fact>
     Public Sub SummaryTableHasARowPerChosenChemical()
@@ -218,7 +218,7 @@ Public Class Step1Step2Tests
         End Using
     End Sub
 
-    ' Job 12: a modelled groundwater scenario, off-site at a well downgradient: Continue sets the
+    ' A modelled groundwater scenario, off-site at a well downgradient: Continue sets the
     ' groundwater transport and well models with groundwater as the exposure medium, and Step 3
     ' opens.
     <Fact>

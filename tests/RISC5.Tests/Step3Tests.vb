@@ -54,7 +54,7 @@ Public Class Step3Tests
         Return panel.Controls.OfType(Of numberTextBox.numberTextBox).Where(Function(b) b.Visible).OrderBy(Function(b) b.Top).ToList()
     End Function
 
-    ' Job 13: the choice of method is switched off (showDetOrMCSelection), so Step 3 records
+    ' The choice of method is switched off (showDetOrMCSelection), so Step 3 records
     ' deterministic, even for a project left in Monte Carlo mode, and opens the one-value form.
     <Fact>
     Public Sub DirectConcentrationsAreDeterministic()
@@ -75,7 +75,7 @@ Public Class Step3Tests
         Assert.True(MainSteps.PD.Step3HumanDCdeterministicChosen)
     End Sub
 
-    ' Job 15: measured groundwater concentrations, one per chemical, are kept: Continue stores them
+    ' Measured groundwater concentrations, one per chemical, are kept: Continue stores them
     ' and Step 3 shows them again.
     <Fact>
     Public Sub MeasuredConcentrationsAreKept()
@@ -198,7 +198,7 @@ Public Class Step3Tests
         Assert.False(MainSteps.PD.Step_5_complete)
     End Sub
 
-    ' Job 14: after a clean-up run Step 3 asks which concentrations to use; back-calculated takes
+    ' After a clean-up run Step 3 asks which concentrations to use; back-calculated takes
     ' them from backcalc.dat as the risk engine writes it (a header line, then a line per chemical).
     <Fact>
     Public Sub BackCalculatedConcentrationsComeFromBackcalcDat()
@@ -226,7 +226,7 @@ Public Class Step3Tests
         Assert.Equal("1.2", MainSteps.PD.RDC.DCchemConcentrationsStr(1, 1))
     End Sub
 
-    ' Job 16: the building group of an indoor-air scenario opens the building form; what is
+    ' The building group of an indoor-air scenario opens the building form; what is
     ' entered there is kept and the group's button gets its check mark.
     <Fact>
     Public Sub BuildingDataForTheIndoorAirModel()
@@ -261,7 +261,7 @@ Public Class Step3Tests
         Assert.True(MainSteps.PD.GroupStep3aChecked(13))
     End Sub
 
-    ' Job 17: a soil source takes a TPH concentration per chemical and the mixture's molecular
+    ' A soil source takes a TPH concentration per chemical and the mixture's molecular
     ' weight when the chemicals are part of a TPH mixture.
     <Fact>
     Public Sub SourceConcentrationsWithTPH()
@@ -299,7 +299,7 @@ Public Class Step3Tests
         End With
     End Sub
 
-    ' Job 18: the chemical properties editor of Step 3c checks each value against its own
+    ' The chemical properties editor of Step 3c checks each value against its own
     ' parameter's range: a log Kow of 11 (above 10) is refused, a Koc of 150 is kept.
     <Fact>
     Public Sub ChemicalPropertiesAreCheckedAgainstTheirOwnRange()
@@ -329,7 +329,7 @@ Public Class Step3Tests
         Assert.Equal("150", MainSteps.PDNS.CHEM.Chem_dataPacketsStr(0, 6)(0))
     End Sub
 
-    ' Job 19: in a modelled groundwater scenario the user fills 3a (aquifer, groundwater source and
+    ' In a modelled groundwater scenario the user fills 3a (aquifer, groundwater source and
     ' well, each button getting its check mark), 3b and 3c; Start Simulation writes GWFT.IN with
     ' the values entered, runs the engine and lists its progress to "Completed successfully", then
     ' "Simulation complete" from the status file.
@@ -381,7 +381,7 @@ Public Class Step3Tests
         Assert.True(MainSteps.PD.Step_3d_complete)
     End Sub
 
-    ' Job 20: View Results copies the macro workbook to Step3.xls in the Step 3 work folder and
+    ' View Results copies the macro workbook to Step3.xls in the Step 3 work folder and
     ' runs its macro through Excel (the stand-in runs none).
     <Fact>
     Public Sub ViewResultsCopiesTheMacroWorkbook()

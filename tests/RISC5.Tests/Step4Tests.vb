@@ -141,7 +141,7 @@ Public Class Step4Tests
         Return File.ReadAllLines(Path.Combine(MainSteps.fortranOutFwdStep5Dir, "RiskCalcV5.out")).Single(Function(l) l.StartsWith(String.Join(vbTab, start) & vbTab)).Split(ControlChars.Tab)
     End Function
 
-    ' Job 21: the routes checked on Step 4a are kept in PD.Routes by route number and Step 4a is
+    ' The routes checked on Step 4a are kept in PD.Routes by route number and Step 4a is
     ' complete; ingestion of vegetables brings in the plant uptake step 4d.
     <Fact>
     Public Sub Step4a_CheckedRoutesAreKept()
@@ -163,7 +163,7 @@ Public Class Step4Tests
         Assert.True(plantUptakeOffered)
     End Sub
 
-    ' Job 22: with an inhalation route, the slope factor chosen on the Step 4 screen is the one
+    ' With an inhalation route, the slope factor chosen on the Step 4 screen is the one
     ' the toxicity editor offers (the unit risk factor is greyed out); an edited slope factor is
     ' kept and Step 4c is complete.
     <Fact>
@@ -203,7 +203,7 @@ Public Class Step4Tests
         Assert.True(MainSteps.PD.Step_4c_complete)
     End Sub
 
-    ' Job 23: a plant uptake parameter changed on Step 4d is kept and Step 4d is complete.
+    ' A plant uptake parameter changed on Step 4d is kept and Step 4d is complete.
     <Fact>
     Public Sub Step4d_PlantUptakeValueIsKept()
         humanSoilProject()
@@ -273,7 +273,7 @@ Public Class Step4Tests
         Assert.Equal(0, chosen)
     End Sub
 
-    ' Job 24: the receptor's edited body weight is kept; with routes, receptor, toxicity values
+    ' The receptor's edited body weight is kept; with routes, receptor, toxicity values
     ' and plant uptake done, Step 4 is complete and Step 5 opens.
     <Fact>
     Public Sub Step4_ReceptorValueIsKeptAndStep5Opens()
@@ -310,7 +310,7 @@ Public Class Step4Tests
         Assert.Equal((0.001 + 86.4 * 0.3 * 10) / (0.002 * 800), vegetables / soil, 3)
     End Sub
 
-    ' Job 25: once Step 4 is done, Database > Copy Receptor Parameters to Excel builds the
+    ' Once Step 4 is done, Database > Copy Receptor Parameters to Excel builds the
     ' "Receptor Parameters" sheet without an error. (Excel would then ask whether to save the new
     ' book; the stand-in closes it unsaved.)
     <Fact>
@@ -323,7 +323,7 @@ Public Class Step4Tests
         Assert.True(messages.Count = 0, said())
     End Sub
 
-    ' Job 26: one Yes on the ecological screening checklist means an evaluation may be needed:
+    ' One Yes on the ecological screening checklist means an evaluation may be needed:
     ' the answers are kept and the first criteria button opens.
     <Fact>
     Public Sub Checklist_AYesOpensTheCriteria()
@@ -363,7 +363,7 @@ Public Class Step4Tests
         Assert.False(MainSteps.PD.Step_4_EcoPre_EcologicalScreeningChecklist_Complete)
     End Sub
 
-    ' Job 27: the chosen surface water criteria are written to the summary workbook beside the
+    ' The chosen surface water criteria are written to the summary workbook beside the
     ' site concentrations (mg/L entered, ug/L shown). Opening the table afterwards needs Excel
     ' itself, which is not on this machine; that message box is closed like any other.
     <Fact>
@@ -435,7 +435,7 @@ Public Class Step4Tests
         step4.Step4a_eco_web.PerformClick()
     End Sub
 
-    ' Job 28: the receptor chosen for the food web is a receptor of concern, the site size is
+    ' The receptor chosen for the food web is a receptor of concern, the site size is
     ' kept and Step 4a is complete.
     <Fact>
     Public Sub FoodWeb_ReceptorOfConcernAndSiteSizeAreKept()
@@ -451,7 +451,7 @@ Public Class Step4Tests
         Assert.True(MainSteps.PD.Step_4aEco_Complete)
     End Sub
 
-    ' Job 29: an edited mammalian NOAEL is put back by Restore, a new one is kept on Continue and
+    ' An edited mammalian NOAEL is put back by Restore, a new one is kept on Continue and
     ' the ecological Step 4 is complete.
     <Fact>
     Public Sub EcoToxicity_EditedValueIsKeptAndRestoreGivesTheDatabaseValue()

@@ -30,7 +30,7 @@ Public Class Step5Step6Tests
         Return form.Controls.Find("PanelChemicals", True)(0).Controls.Cast(Of Control).Single(Function(c) c.AccessibleName = name)
     End Function
 
-    ' Job 31: the form builds a row of individual targets per chemical, Start runs the clean-up
+    ' The form builds a row of individual targets per chemical, Start runs the clean-up
     ' pass, reads backcalc.dat and runs the final risk pass on the back-calculated concentrations,
     ' which Step 3 then offers.
     <Fact>
@@ -52,7 +52,7 @@ Public Class Step5Step6Tests
         Assert.Equal(0.00001, Double.Parse(arsenicSoil.Split(ControlChars.Tab)(6), Globalization.CultureInfo.InvariantCulture), 9)
     End Sub
 
-    ' Job 32: after a clean-up run, Step 6 copies the macro workbook to Step6.xls in the backward
+    ' After a clean-up run, Step 6 copies the macro workbook to Step6.xls in the backward
     ' folder and runs its macro there through Excel.
     <Fact>
     Public Sub ResultsOfACleanupRunOpenInTheBackwardFolder()
