@@ -1,6 +1,6 @@
 Imports System.Data.SqlTypes
 
-Friend Module Module1
+Friend Module ModuleFcallDll
     Public Class Development
         ''' <summary>
         ''' Declare marshals STR_IN as an ANSI string, and DBL_OUT is passed by reference so the
