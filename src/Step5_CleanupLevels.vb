@@ -41,6 +41,8 @@ Partial Public Class Step5_CleanupLevels
     ''' </summary>
     Dim simulationCount1to3 As Integer
     Dim RiskCalcV5_msg_FileName As String
+    ' The status checkMsgFile last read from the message file.
+    Dim simulationStatus As String
 
     Dim numTextBoxEnabledTrueColor As Color = Color.White
     Dim numTextBoxEnabledFalseColor As Color = Color.Silver
@@ -820,7 +822,6 @@ Partial Public Class Step5_CleanupLevels
     Friend Function checkMsgFile(ByVal alwaysCheckMsgFile As Boolean) As Boolean
         Dim line1, line2, line3 As String
         Dim secondLineExits As Boolean
-        Dim simulationStatus As String
 
         Try
             checkMsgFile = False
@@ -1040,7 +1041,7 @@ Partial Public Class Step5_CleanupLevels
             ' DoEvents, so nothing can set it in between.
             exitFlag = False
 
-            Dim tempStr As String
+            simulationStatus = ""
             ' The loop pumps messages so timer ticks and button clicks keep working while the
             ' external program runs. It ends when checkMsgFile or the exit branch below sets
             ' exitFlag.
@@ -1053,7 +1054,7 @@ Partial Public Class Step5_CleanupLevels
                     If checkMsgFile(False) = False Then
                         Exit Function
                     End If
-                    If tempStr = "Simulation NOT completed successfully" Then
+                    If simulationStatus = "Simulation NOT completed successfully" Then
                         Exit Function
                     End If
                     exitFlag = True

@@ -76,6 +76,27 @@ Public Class Step5Step6Tests
         Assert.False(MainSteps.PD.BackCalcComplete)
     End Sub
 
+    ' With the Debug menu's QuickWin code the message file is read after each pass: a first pass
+    ' that the engine reports as failed ends the run there, with no back-calculation recorded.
+    <Fact>
+    Public Sub FailedCleanupPassEndsTheRun()
+        Dim codeBefore = MainSteps.GWFTfortranCode
+        MainSteps.GWFTfortranCode = "QuickWin"
+        ' A folder in the place of the engine's output file, which it then cannot write.
+        Directory.CreateDirectory(Path.Combine(MainSteps.fortranOutBkwStep5Dir, "RiskCalcV5.out"))
+        Try
+            Using form = openCleanup()
+                CType(form.Controls.Find("StartSimulation", True)(0), Button).PerformClick()
+                Assert.Contains("Simulation NOT completed successfully", CType(form.Controls.Find("ProgressLB", True)(0), ListBox).Items.Cast(Of String)())
+            End Using
+        Finally
+            MainSteps.GWFTfortranCode = codeBefore
+        End Try
+        Assert.True(messages.Count = 0, said())
+        Assert.False(MainSteps.PD.BackCalcComplete)
+        Assert.False(File.Exists(Path.Combine(MainSteps.fortranOutBkwStep5Dir, "RiskCalcV5_1.in")))
+    End Sub
+
     ' With a groundwater model each row also offers a target concentration, the chemical's MCL,
     ' used while its box is ticked; clearing the tick switches the row to risk and hazard targets.
     <Fact>
