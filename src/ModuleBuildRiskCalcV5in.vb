@@ -159,7 +159,7 @@ Module ModuleBuildRiskCalcV5in
             If PD.PlantUptakeModelUsed Then
                 SW.WriteLine("{0},   'Number of plant uptake parameters'", PD.PU.Count)
                 For j = 0 To PD.PU.Count - 1
-                    SW.WriteLine("{0},   '{1}',   '{2}  ({3})'", Trim(fromNtb_toProgNum(PD.PU.InputValuesStr(j))), PD.PU.VariableName(j), PD.PU.Descriptions(j), PD.PU.Units(j))
+                    SW.WriteLine("{0},   '{1}',   '{2}  ({3})'", Trim(PD.PU.InputValuesStr(j)), PD.PU.VariableName(j), PD.PU.Descriptions(j), PD.PU.Units(j))
                 Next j
             End If
 

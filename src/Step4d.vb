@@ -363,7 +363,7 @@ Public Class Step4d
                                             End If
                                         End If
                                         'save value to PD
-                                        PD.PU.InputValuesStr(jj) = CType(ct, TextBox).Text
+                                        PD.PU.InputValuesStr(jj) = fromNtb_toProgNum(CType(ct, TextBox).Text)
                                     End If
                                 Else
                                     If CType(ct, TextBox).Text = "" Then 'added June 2005

@@ -203,25 +203,31 @@ Public Class Step4Tests
         Assert.True(MainSteps.PD.Step_4c_complete)
     End Sub
 
-    ' A plant uptake parameter changed on Step 4d is kept and Step 4d is complete.
+    ' A plant uptake parameter changed on Step 4d is kept, in the program's form when the boxes
+    ' show a decimal comma, and Step 4d is complete.
     <Fact>
     Public Sub Step4d_PlantUptakeValueIsKept()
         humanSoilProject()
-        whenShown(Of Step4Master)(
-            Sub(s)
-                chooseSoilRoutes(s)
-                whenShown(Of Step4d)(
-                    Sub(d)
-                        enter(controlsOf(Of numberTextBox.numberTextBox)(d)(0), "6")
-                        continueOn(d)
-                    End Sub)
-                s.Step4dHuman.PerformClick()
-                continueOn(s)
-            End Sub)
-        main.Step4.PerformClick()
+        MainSteps.NR.UseCommaInNumber = True
+        Try
+            whenShown(Of Step4Master)(
+                Sub(s)
+                    chooseSoilRoutes(s)
+                    whenShown(Of Step4d)(
+                        Sub(d)
+                            enter(controlsOf(Of numberTextBox.numberTextBox)(d)(0), "6,5")
+                            continueOn(d)
+                        End Sub)
+                    s.Step4dHuman.PerformClick()
+                    continueOn(s)
+                End Sub)
+            main.Step4.PerformClick()
+        Finally
+            MainSteps.NR.UseCommaInNumber = False
+        End Try
 
         Assert.True(messages.Count = 0, said())
-        Assert.Equal(6.0, Val(MainSteps.PD.PU.InputValuesStr(0)))
+        Assert.Equal("6.5", MainSteps.PD.PU.InputValuesStr(0))
         Assert.True(MainSteps.PD.Step_4d_complete)
     End Sub
 
