@@ -918,11 +918,11 @@ Public Class WinDiffComparisons
 
             lvSelectionIndexPrevious = lvSelectionIndex
             lvSelectionIndexPreviousIntoFullChemSet = lvSelectionIndexIntoFullChemSet
-            ' Only the chemical and ecological views are redrawn here; for the human views the
-            ' panel stays as it is.
+            ' The human views list the same receptors as the ecological view, and are redrawn
+            ' the same way.
             If winnDiffSelection = "Step1_Diff" Then
                 MoveChemData(lvSelectionIndex)
-            ElseIf winnDiffSelection = "Step4bEco" Then
+            ElseIf winnDiffSelection Like "Step4b*" Then
                 MoveEcoData(lvSelectionIndex)
             End If
 
@@ -972,7 +972,7 @@ Public Class WinDiffComparisons
                 End If
                 ' A receptor that is not found shows the message, then drops through to the
                 ' no-selection fallback below.
-                If winnDiffSelection = "Step4bEco" Then
+                If winnDiffSelection Like "Step4b*" Then
                     For n = 0 To PDNS.ECOtbEXCEL.receptorCountTotal - 1
                         If LI.Text.ToUpper = PDNS.ECOtbEXCEL.receptorNames(n).ToUpper Then
                             findLVselections_DataIndex = n
@@ -995,7 +995,7 @@ Public Class WinDiffComparisons
                         Exit For
                     End If
                 Next
-            ElseIf winnDiffSelection = "Step4bEco" Then
+            ElseIf winnDiffSelection Like "Step4b*" Then
                 For n = 0 To PDNS.ECOtbEXCEL.receptorCountTotal - 1
                     If LVselections.Items(lvSelectionIndex).Text.ToUpper = PDNS.ECOtbEXCEL.receptorNames(n).ToUpper Then
                         findLVselections_DataIndex = n
