@@ -363,18 +363,19 @@ ByVal lbSelectionsIndexArg As Integer _
                                 'do EXCEL DB
                                 '#2 InsertDefaults for Chem Eco (RecepChnem, RecepDeriv) and MC
                                 sEXL_FT_DB.EXLsheet.Cells(DB_XLS_Soil.Sheet_data_first_row + colTB, _
-                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbSelectionsIndexArg + jParamType) _
+                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbDataPreviousSelectionIndex + jParamType) _
                                      .Value = fromNtb_toProgNum(CType(ctrl, Windows.Forms.TextBox).Text)
                                 ' The cell just written is at Sheet_data_first_row + colTB, and
                                 ' its column uses a fixed block width of 4 (def, min, max, sou).
-                                ' For example, first column 3, lbSelectionsIndexArg 2 and jParamType
-                                ' 1 give column 12. The packet string is updated as well, so flags
-                                ' 3 and 7 compare against and revert to what the sheet now holds.
+                                ' For example, first column 3, lbDataPreviousSelectionIndex 2 and
+                                ' jParamType 1 give column 12. The packet string is updated as
+                                ' well, so flags 3 and 7 compare against and revert to what the
+                                ' sheet now holds.
                                 DB_XLS_Soil.Sheet_dataPacketsStr(colTB, lbDataPreviousSelectionIndex)(jParamType) = fromNtb_toProgNum(CType(ctrl, Windows.Forms.TextBox).Text)
                             ElseIf ctrl.GetType() Is GetType(Windows.Forms.TextBox) Then
                                 'rfm, mcr
                                 sEXL_FT_DB.EXLsheet.Cells(DB_XLS_Soil.Sheet_data_first_row + colTB, _
-                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbSelectionsIndexArg + jParamType) _
+                                DB_XLS_Soil.Sheet_variables_first_col + 4 * lbDataPreviousSelectionIndex + jParamType) _
                                      .Value = CType(ctrl, Windows.Forms.TextBox).Text
                                 DB_XLS_Soil.Sheet_dataPacketsStr(colTB, lbDataPreviousSelectionIndex)(jParamType) = CType(ctrl, Windows.Forms.TextBox).Text
                             End If
