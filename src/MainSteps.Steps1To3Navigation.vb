@@ -647,7 +647,7 @@ Partial Public Class MainSteps
                             groupLocationAlreadyEnterrd = 0
                             For i = 0 To groupingCount
                                 'find which button this title is refereing to
-                                If row = PDNS.MapStep3aIndexGroupButtonsRequired(i) Then
+                                If row - Map_Step3a_data_first_row = PDNS.MapStep3aIndexGroupButtonsRequired(i) Then
                                     'this location has been found so stop searching
                                     groupLocationAlreadyEnterrd = -1
                                     Exit For

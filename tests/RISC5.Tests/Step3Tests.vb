@@ -374,6 +374,8 @@ Public Class Step3Tests
         Assert.True(messages.Count = 0, said())
         Assert.Equal({False, True, True, True, True}, marks)
         Assert.Equal({"Completed successfully", "Simulation complete"}, progress.Skip(progress.Length - 2))
+        ' A group title row that two of the models share is listed once.
+        Assert.Equal(MainSteps.PDNS.MapStep3aIndexGroupButtonsRequired.Distinct(), MainSteps.PDNS.MapStep3aIndexGroupButtonsRequired)
         Dim input = File.ReadAllText(Path.Combine(MainSteps.fortranOutFwdStep3Dir, "GWFT.IN"))
         For Each entered In {"12.5,      'K_aq'", "15,      'W_gw'", "75,      'x_well'", "4.5 ,   'Initial concentration", "2.25 ,   'Initial concentration", "150,      'KOC'"}
             Assert.Contains(entered, input)
