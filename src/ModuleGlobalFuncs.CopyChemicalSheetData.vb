@@ -297,13 +297,12 @@ Partial Module ModuleGlobalFuncs
                     MainSteps.PDNS.CHEM.Chem_dataPacketsStrOrg(indexChem, j).Add(MainSteps.PDNS.DB.Sheet_dataPacketsStr(indexChem, j)(i))      ' 543-0    07May12 added
                 Next
             Next
-            ' Runs before the in-use flags are set below. The default handling inside it therefore
-            ' applies only if this chemical was already marked in use by an earlier call;
-            ' otherwise it only widens the per-chemical arrays. On failure both in-use flags keep
-            ' their previous values.
-            If Not UpdateOneUseDefaultFlagsAndArrays(indexChem, True) Then Exit Function         ' 16Mar09 add True
+            ' The in-use flags are set first, so UpdateOneUseDefaultFlagsAndArrays initialises the
+            ' default degradation, source and mesh flags for this chemical, and then clears the
+            ' use-defaults flag when there are source types.
             MainSteps.PDNS.CHEM.Chem_inUse(indexChem) = True
             MainSteps.PDNS.CHEM.Chem_inUse_UseDefaults(indexChem) = True
+            If Not UpdateOneUseDefaultFlagsAndArrays(indexChem, True) Then Exit Function         ' 16Mar09 add True
 
             copySheetDataFrom_DBtoOneCHEM = True
 
